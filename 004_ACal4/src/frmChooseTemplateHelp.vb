@@ -1,0 +1,18 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' Callers read which option is checked after OK. The designer leaves all four unchecked.
+''' </summary>
+Public Class frmChooseTemplateHelp
+
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
+        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+End Class
