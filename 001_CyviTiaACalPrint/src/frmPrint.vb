@@ -814,14 +814,14 @@ Public Class frmPrint
             Next
         End If
 
-        If OutlookAppointments IsNot Nothing Then Marshal.ReleaseComObject(OutlookAppointments)
-        If NavigationFolder IsNot Nothing Then Marshal.ReleaseComObject(NavigationFolder)
-        If NavigationFolder IsNot Nothing Then Marshal.ReleaseComObject(NavigationFolder)
-        If NavigationGroup IsNot Nothing Then Marshal.ReleaseComObject(NavigationGroup)
-        If NavigationGroups IsNot Nothing Then Marshal.ReleaseComObject(NavigationGroups)
-        If CurrentModule IsNot Nothing Then Marshal.ReleaseComObject(CurrentModule)
-        If NavigationPane IsNot Nothing Then Marshal.ReleaseComObject(NavigationPane)
-        If AllSelectedCalendars IsNot Nothing Then Marshal.ReleaseComObject(AllSelectedCalendars)
+        If OutlookAppointments IsNot Nothing Then ComObjects.ReleaseComObject(OutlookAppointments)
+        If NavigationFolder IsNot Nothing Then ComObjects.ReleaseComObject(NavigationFolder)
+        If NavigationFolder IsNot Nothing Then ComObjects.ReleaseComObject(NavigationFolder)
+        If NavigationGroup IsNot Nothing Then ComObjects.ReleaseComObject(NavigationGroup)
+        If NavigationGroups IsNot Nothing Then ComObjects.ReleaseComObject(NavigationGroups)
+        If CurrentModule IsNot Nothing Then ComObjects.ReleaseComObject(CurrentModule)
+        If NavigationPane IsNot Nothing Then ComObjects.ReleaseComObject(NavigationPane)
+        If AllSelectedCalendars IsNot Nothing Then ComObjects.ReleaseComObject(AllSelectedCalendars)
 
 
     End Sub
@@ -864,7 +864,7 @@ Public Class frmPrint
 
             ThisAppointment = CType(olAppointments.FindNext(), Outlook.AppointmentItem)
         End While
-        If ThisAppointment IsNot Nothing Then Marshal.ReleaseComObject(ThisAppointment)
+        If ThisAppointment IsNot Nothing Then ComObjects.ReleaseComObject(ThisAppointment)
     End Sub
 
     ''' <summary>

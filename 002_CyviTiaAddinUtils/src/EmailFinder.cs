@@ -61,7 +61,7 @@ namespace CyviTia.AddinUtils
                 {
                     if (olFirstItemFound != null)
                     {
-                        System.Runtime.InteropServices.Marshal.ReleaseComObject(olFirstItemFound);
+                        CyviTia.AddinUtils.ComObjects.ReleaseComObject(olFirstItemFound);
                     }
 
                     olFirstItemFound = (MailItem)olItems.FindNext();
@@ -82,12 +82,12 @@ namespace CyviTia.AddinUtils
             {
                 if (olItems != null)
                 {
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(olItems);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(olItems);
                 }
 
                 if (rootInbox != null)
                 {
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(rootInbox);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(rootInbox);
                 }
             }
         }

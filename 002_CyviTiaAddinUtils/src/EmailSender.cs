@@ -53,7 +53,7 @@ namespace CyviTia.AddinUtils
                 olMailToSend.Send();
             }
 
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(olMailToSend);
+            CyviTia.AddinUtils.ComObjects.ReleaseComObject(olMailToSend);
         }
 
         /// <summary>

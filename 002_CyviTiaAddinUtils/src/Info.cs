@@ -246,7 +246,7 @@ namespace CyviTia.AddinUtils
                 // The address entry from GetUserAddressEntry is released here, on every path out
                 // of the method.
                 if (sender != null)
-                    Marshal.ReleaseComObject(sender);
+                    ComObjects.ReleaseComObject(sender);
             }
         }
 
@@ -297,16 +297,16 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (mailItem != null)
-                    Marshal.ReleaseComObject(mailItem);
+                    ComObjects.ReleaseComObject(mailItem);
 
                 if (inboxItems != null)
-                    Marshal.ReleaseComObject(inboxItems);
+                    ComObjects.ReleaseComObject(inboxItems);
 
                 if (inbox != null)
-                    Marshal.ReleaseComObject(inbox );
+                    ComObjects.ReleaseComObject(inbox );
 
                 if (olNamespace != null)
-                    Marshal.ReleaseComObject(olNamespace);
+                    ComObjects.ReleaseComObject(olNamespace);
             }
             return string.Empty;
         }
@@ -351,9 +351,9 @@ namespace CyviTia.AddinUtils
                 // Only the recipient and namespace are released here. The address entry is
                 // returned still live, and the caller must release it.
                 if (currentUser != null)
-                    Marshal.ReleaseComObject(currentUser);
+                    ComObjects.ReleaseComObject(currentUser);
                 if (olNameSpace != null)
-                    Marshal.ReleaseComObject(olNameSpace);
+                    ComObjects.ReleaseComObject(olNameSpace);
             }
         }
         private static string GetUsersSMTPEmailAddressFromExchange(Outlook.AddressEntry olAddressEntry)
@@ -390,7 +390,7 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (exchAddress != null)
-                    Marshal.ReleaseComObject(exchAddress);
+                    ComObjects.ReleaseComObject(exchAddress);
             }
         }
         private static string CorrectKnownProblemEmailAddress(string address)
@@ -571,13 +571,13 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (mailItem != null)
-                    Marshal.ReleaseComObject(mailItem);
+                    ComObjects.ReleaseComObject(mailItem);
 
                 if (sentItems != null)
-                    Marshal.ReleaseComObject(sentItems);
+                    ComObjects.ReleaseComObject(sentItems);
 
                 if (olNamespace != null)
-                    Marshal.ReleaseComObject(olNamespace);
+                    ComObjects.ReleaseComObject(olNamespace);
             }
         }
         private static void CompileListOfPossibleEmailAddresses(string exchangeName, ArrayList possibleEmails)
@@ -628,16 +628,16 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (item != null)
-                    Marshal.ReleaseComObject(item);
+                    ComObjects.ReleaseComObject(item);
 
                 if (olNamespace != null)
-                    Marshal.ReleaseComObject(olNamespace);
+                    ComObjects.ReleaseComObject(olNamespace);
 
                 if (inbox != null)
-                    Marshal.ReleaseComObject(inbox);
+                    ComObjects.ReleaseComObject(inbox);
 
                 if (recip != null)
-                    Marshal.ReleaseComObject(recip);
+                    ComObjects.ReleaseComObject(recip);
             }
         }
         private static int GetOutlookMajorVersion()
@@ -932,7 +932,7 @@ namespace CyviTia.AddinUtils
                             // PrimarySmtpAddress throws.
                             return exchangeUser.GetType().InvokeMember("PrimarySmtpAddress", BindingFlags.GetProperty, null, exchangeUser, new object[0]).ToString();
                         }
-                        finally { Marshal.ReleaseComObject(exchangeUser); }
+                        finally { ComObjects.ReleaseComObject(exchangeUser); }
                 }
                 return string.Empty;
             }
@@ -1055,7 +1055,7 @@ namespace CyviTia.AddinUtils
                 {
                     // The address book wrapper is released on every path once the lookup has been
                     // tried.
-                    Marshal.ReleaseComObject(addressBook);
+                    ComObjects.ReleaseComObject(addressBook);
                 }
             return smtpAddress;
         }
@@ -1095,7 +1095,7 @@ namespace CyviTia.AddinUtils
                                         finally { Marshal.Release(ab); }
                                 }
                             }
-                            finally { Marshal.ReleaseComObject(session); }
+                            finally { ComObjects.ReleaseComObject(session); }
                     }
                     finally { Marshal.Release(mapiSession); }
             }

@@ -192,7 +192,7 @@ namespace CyviTia.AddinUtils
             Application.DoEvents();
             if (oAttachments != null)
             {
-                Marshal.ReleaseComObject(oAttachments);
+                ComObjects.ReleaseComObject(oAttachments);
             }
         }
 
@@ -284,7 +284,7 @@ namespace CyviTia.AddinUtils
             catch (Exception ex) { ErrorHandler.Handle(ex); }
             finally
             {
-                if (oAttachments != null) Marshal.ReleaseComObject(oAttachments);
+                if (oAttachments != null) ComObjects.ReleaseComObject(oAttachments);
             }
         }
 
@@ -307,7 +307,7 @@ namespace CyviTia.AddinUtils
             catch (Exception ex) { ErrorHandler.Handle(ex); }
             finally
             {
-                if (oAttachments != null) Marshal.ReleaseComObject(oAttachments);
+                if (oAttachments != null) ComObjects.ReleaseComObject(oAttachments);
             }
             return attachmentsList;
         }
@@ -344,7 +344,7 @@ namespace CyviTia.AddinUtils
             catch (Exception ex) { ErrorHandler.Handle(ex); }
             finally
             {
-                if (oAttachments != null) Marshal.ReleaseComObject(oAttachments);
+                if (oAttachments != null) ComObjects.ReleaseComObject(oAttachments);
             }
             return strAttachments;
         }

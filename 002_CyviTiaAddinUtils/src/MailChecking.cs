@@ -124,13 +124,13 @@ namespace CyviTia.AddinUtils
                             }
                             finally
                             {
-                                System.Runtime.InteropServices.Marshal.ReleaseComObject(mail);
+                                CyviTia.AddinUtils.ComObjects.ReleaseComObject(mail);
 
                             }
                         }
                     }
 
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(targetItem);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(targetItem);
 
 
                 }
@@ -144,7 +144,7 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (NS is object)
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(NS);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(NS);
             }
 
 
@@ -177,10 +177,10 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (mail is object)
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(mail);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(mail);
 
                 if (NS is object)
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(NS);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(NS);
 
             }
         }
@@ -278,10 +278,10 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (attach is object)
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(attach);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(attach);
 
                 if (oMail is object)
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(oMail);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(oMail);
 
             }
         }
@@ -309,7 +309,7 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (attach is object)
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(attach);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(attach);
 
                 oMail.Delete();
             }
@@ -357,7 +357,7 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (inBoxFolder is object)
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(inBoxFolder);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(inBoxFolder);
             }
         }
 
@@ -380,7 +380,7 @@ namespace CyviTia.AddinUtils
 
                     string filter = $"[ReceivedTime] >= '{ receivedTime.AddMinutes(-1).ToString("g")}'";
                     Outlook.Items items = folderItems.Restrict(filter);
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(folderItems);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(folderItems);
 
                     for (int i = 1, loopTo = items.Count; i <= loopTo; i++)
                     {
@@ -401,7 +401,7 @@ namespace CyviTia.AddinUtils
                             }
                         }
 
-                        System.Runtime.InteropServices.Marshal.ReleaseComObject(item);
+                        CyviTia.AddinUtils.ComObjects.ReleaseComObject(item);
 
                     }
                 }
@@ -431,7 +431,7 @@ namespace CyviTia.AddinUtils
                         {
                             if (thingoo is object)
 
-                                System.Runtime.InteropServices.Marshal.ReleaseComObject(thingoo);
+                                CyviTia.AddinUtils.ComObjects.ReleaseComObject(thingoo);
                         }
                     }
                 }
@@ -454,7 +454,7 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (SubFolders is object)
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(SubFolders);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(SubFolders);
             }
 
 
@@ -524,7 +524,7 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (thisFolder is object)
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(thisFolder);
+                    CyviTia.AddinUtils.ComObjects.ReleaseComObject(thisFolder);
             }
 
             return itemAccount;

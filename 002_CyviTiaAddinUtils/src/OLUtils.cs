@@ -31,7 +31,7 @@ namespace CyviTia.AddinUtils
 				finally
 				{
 					if (oFolder != null)
-						Marshal.ReleaseComObject(oFolder);
+						ComObjects.ReleaseComObject(oFolder);
 				}
 			}
 		}
@@ -56,10 +56,10 @@ namespace CyviTia.AddinUtils
 			// Releases run on the success and the error path, inner folder first, then the
 			// explorer. On failure the name is empty.
 			if (oItems != null)
-				Marshal.ReleaseComObject(oItems);
+				ComObjects.ReleaseComObject(oItems);
 
 			if (oFolder != null)
-				Marshal.ReleaseComObject(oFolder);
+				ComObjects.ReleaseComObject(oFolder);
 
 			return folderName;
 		}
@@ -84,10 +84,10 @@ namespace CyviTia.AddinUtils
 			}
 
 			if (oItems != null)
-				Marshal.ReleaseComObject(oItems);
+				ComObjects.ReleaseComObject(oItems);
 
 			if (oFolder != null)
-				Marshal.ReleaseComObject(oFolder);
+				ComObjects.ReleaseComObject(oFolder);
 
 			// Any name that could not be read before a failure stays empty, so the text may have
 			// an empty folder or view part.
@@ -119,7 +119,7 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (outlookNamespace != null)
-                    Marshal.ReleaseComObject(outlookNamespace);
+                    ComObjects.ReleaseComObject(outlookNamespace);
             }
         }
 
@@ -140,7 +140,7 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (outlookNamespace != null)
-                    Marshal.ReleaseComObject(outlookNamespace);
+                    ComObjects.ReleaseComObject(outlookNamespace);
             }
         }
 
@@ -166,7 +166,7 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (outlookNamespace != null)
-                    Marshal.ReleaseComObject(outlookNamespace);
+                    ComObjects.ReleaseComObject(outlookNamespace);
             }
         }
 
@@ -187,7 +187,7 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (outlookNamespace != null)
-                    Marshal.ReleaseComObject(outlookNamespace);
+                    ComObjects.ReleaseComObject(outlookNamespace);
             }
         }
 
@@ -200,7 +200,7 @@ namespace CyviTia.AddinUtils
             itemType = oFolder.DefaultItemType;
 
 			if (oFolder != null)
-				Marshal.ReleaseComObject(oFolder);
+				ComObjects.ReleaseComObject(oFolder);
 
 			// itemType is always set from the folder above, so Value does not throw here.
 			return itemType.Value;
@@ -406,7 +406,7 @@ namespace CyviTia.AddinUtils
 			finally
 			{
 				if (oFolder != null)
-					Marshal.ReleaseComObject(oFolder);
+					ComObjects.ReleaseComObject(oFolder);
 			}
 		}
 
@@ -418,7 +418,7 @@ namespace CyviTia.AddinUtils
 			Microsoft.Office.Interop.Outlook.Items oItems = oFolder.Items;
 
 			if (oFolder != null)
-				Marshal.ReleaseComObject(oFolder);
+				ComObjects.ReleaseComObject(oFolder);
 
 			return oItems;
 		}
@@ -562,7 +562,7 @@ namespace CyviTia.AddinUtils
 			finally
 			{
 				if (oFolder != null)
-					Marshal.ReleaseComObject(oFolder);
+					ComObjects.ReleaseComObject(oFolder);
 			}
 		}
 
@@ -582,7 +582,7 @@ namespace CyviTia.AddinUtils
 			finally
 			{
 				if (oFolder != null)
-					Marshal.ReleaseComObject(oFolder);
+					ComObjects.ReleaseComObject(oFolder);
 			}
 		}
 
@@ -601,7 +601,7 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (oFolder != null)
-                    Marshal.ReleaseComObject(oFolder);
+                    ComObjects.ReleaseComObject(oFolder);
             }
         }
 
@@ -620,7 +620,7 @@ namespace CyviTia.AddinUtils
             finally
             {
                 if (oFolder != null)
-                    Marshal.ReleaseComObject(oFolder);
+                    ComObjects.ReleaseComObject(oFolder);
             }
         }
 
@@ -660,10 +660,10 @@ namespace CyviTia.AddinUtils
 			finally
 			{
 				if (currentView != null)
-					Marshal.ReleaseComObject(currentView);
+					ComObjects.ReleaseComObject(currentView);
 
 				if (oExplorer != null)
-					Marshal.ReleaseComObject(oExplorer);
+					ComObjects.ReleaseComObject(oExplorer);
 			}
 		}
 

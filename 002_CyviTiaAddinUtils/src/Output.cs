@@ -195,11 +195,11 @@ namespace CyviTia.AddinUtils
             {
                 if (oDoc != null)
                 {
-                    Marshal.ReleaseComObject(oDoc);
+                    ComObjects.ReleaseComObject(oDoc);
                 }
                 if (oWord != null)
                 {
-                    Marshal.ReleaseComObject(oWord);
+                    ComObjects.ReleaseComObject(oWord);
                 }
             }
         }
@@ -913,7 +913,7 @@ namespace CyviTia.AddinUtils
             {
                 if (tempDoc != null)
                 {
-                    Marshal.ReleaseComObject(tempDoc);
+                    ComObjects.ReleaseComObject(tempDoc);
                 }
             }
         }
@@ -963,7 +963,7 @@ namespace CyviTia.AddinUtils
             {
                 if (tempDoc != null)
                 {
-                    Marshal.ReleaseComObject(tempDoc);
+                    ComObjects.ReleaseComObject(tempDoc);
                 }
             }
         }
@@ -1029,7 +1029,7 @@ namespace CyviTia.AddinUtils
                 Log.Error(eX);
                 if (tempDoc != null)
                 {
-                    Marshal.ReleaseComObject(tempDoc);
+                    ComObjects.ReleaseComObject(tempDoc);
                 }
                 return null;
             }

@@ -109,7 +109,7 @@ namespace CyviTia.AddinUtils
                         PopulateDatasetFromSingleEmail(message);
                         // Releases the COM object for each opened file so that Outlook does not
                         // keep the file open across the loop.
-                        System.Runtime.InteropServices.Marshal.ReleaseComObject(message);
+                        CyviTia.AddinUtils.ComObjects.ReleaseComObject(message);
                     }
 
                     if (filename.ToLower().EndsWith(".eml"))

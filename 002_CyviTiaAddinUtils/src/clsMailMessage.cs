@@ -1025,7 +1025,7 @@ namespace CyviTia.AddinUtils
                 }
                 if (destinationFolder != null)
                 {
-                    Marshal.ReleaseComObject(destinationFolder);
+                    ComObjects.ReleaseComObject(destinationFolder);
                 }
             }
         }
@@ -1063,7 +1063,7 @@ namespace CyviTia.AddinUtils
             {
                 if (MAPI != null)
                 {
-                    Marshal.ReleaseComObject(MAPI);
+                    ComObjects.ReleaseComObject(MAPI);
                 }
                 MAPI = null;
             }

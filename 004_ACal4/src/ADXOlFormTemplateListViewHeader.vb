@@ -86,11 +86,11 @@ Public Class ADXOlFormTemplateListViewHeader
         ' Release the COM references taken here, the folder before the explorer it came from, so
         ' none are held after this returns.
         If olFolder IsNot Nothing Then
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(olFolder)
+            CyviTia.AddinUtils.ComObjects.ReleaseComObject(olFolder)
         End If
 
         If olExplorer IsNot Nothing Then
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(olExplorer)
+            CyviTia.AddinUtils.ComObjects.ReleaseComObject(olExplorer)
         End If
     End Sub
 

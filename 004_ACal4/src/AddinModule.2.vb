@@ -188,14 +188,14 @@ Partial Public Class AddinModule
                     If oSelection.Count = 1 Then
                         Dim oitem As Object = oSelection(1)
                         outlookItemEvents.ConnectTo(oitem, True)
-                        Marshal.ReleaseComObject(oSelection)
+                        ComObjects.ReleaseComObject(oSelection)
                     End If
                 End If
             Catch ex As Exception
                 ' On failure the selection is released if it was obtained. The error itself is
                 ' dropped.
                 If Not (oSelection Is Nothing) Then
-                    Marshal.ReleaseComObject(oSelection)
+                    ComObjects.ReleaseComObject(oSelection)
                 End If
             End Try
 
@@ -368,7 +368,7 @@ Partial Public Class AddinModule
         Catch ex As Exception
         Finally
             If olExplorers IsNot Nothing Then
-                Marshal.ReleaseComObject(olExplorers)
+                ComObjects.ReleaseComObject(olExplorers)
             End If
             If explorerCount = 0 Then
                 canConnectToItemEvents = False
@@ -416,7 +416,7 @@ Partial Public Class AddinModule
                         ' The MailItem wrapper is released after processing.
                         ' blnDataHasBeenReceived is set only when the item really was a MailItem.
                         If mail IsNot Nothing Then
-                            Marshal.ReleaseComObject(mail)
+                            ComObjects.ReleaseComObject(mail)
                         End If
                 End Select
             Catch ex As Exception

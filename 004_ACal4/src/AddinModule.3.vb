@@ -137,7 +137,7 @@ Handles AdxRibbonButtonSendDataToColleage5c.OnClick
             ErrorHandler.Handle(ex, "", "")
         Finally
             If olAppt IsNot Nothing Then
-                Marshal.ReleaseComObject(olAppt)
+                ComObjects.ReleaseComObject(olAppt)
             End If
         End Try
 
@@ -611,7 +611,7 @@ Handles AdxRibbonCheckBoxApplyTemplateToCurrentMyTimetable.OnClick
         Finally
             ' The COM reference is released on every path, including errors, so Outlook does not
             ' keep the item alive.
-            If appt IsNot Nothing Then Marshal.ReleaseComObject(appt)
+            If appt IsNot Nothing Then ComObjects.ReleaseComObject(appt)
         End Try
     End Sub
 

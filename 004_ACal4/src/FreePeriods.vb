@@ -25,8 +25,8 @@ Module FreePeriods
         Finally
             ' Runs on every path; only the namespace and calendar are released, and the returned
             ' subfolder belongs to the caller.
-            If Not appns Is Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(appns)
-            If Not fldCurrentCalendar Is Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(fldCurrentCalendar)
+            If Not appns Is Nothing Then CyviTia.AddinUtils.ComObjects.ReleaseComObject(appns)
+            If Not fldCurrentCalendar Is Nothing Then CyviTia.AddinUtils.ComObjects.ReleaseComObject(fldCurrentCalendar)
         End Try
     End Function
 

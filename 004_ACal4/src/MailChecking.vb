@@ -92,18 +92,18 @@ Module MailChecking
                                 AddinUtils.ErrorHandler.Handle(ex)
                             End If
                         Finally
-                            Marshal.ReleaseComObject(oMail)
+                            ComObjects.ReleaseComObject(oMail)
                         End Try
 
                     End If
                 End If
-                Marshal.ReleaseComObject(oItem)
+                ComObjects.ReleaseComObject(oItem)
             Next
 
         Catch ex As System.Exception
             AddinUtils.Log.Error(ex)
         Finally
-            If oNS IsNot Nothing Then Marshal.ReleaseComObject(oNS)
+            If oNS IsNot Nothing Then ComObjects.ReleaseComObject(oNS)
         End Try
 
     End Sub
@@ -124,8 +124,8 @@ Module MailChecking
         Catch ex As System.Exception
             AddinUtils.Log.Error(ex)
         Finally
-            If oMail IsNot Nothing Then Marshal.ReleaseComObject(oMail)
-            If oNS IsNot Nothing Then Marshal.ReleaseComObject(oNS)
+            If oMail IsNot Nothing Then ComObjects.ReleaseComObject(oMail)
+            If oNS IsNot Nothing Then ComObjects.ReleaseComObject(oNS)
         End Try
 
     End Sub
@@ -361,8 +361,8 @@ Module MailChecking
         Catch ex As System.Exception
             AddinUtils.ErrorHandler.Handle(ex, CurrentState)
         Finally
-            If oAtt IsNot Nothing Then Marshal.ReleaseComObject(oAtt)
-            If olMail IsNot Nothing Then Marshal.ReleaseComObject(olMail)
+            If oAtt IsNot Nothing Then ComObjects.ReleaseComObject(oAtt)
+            If olMail IsNot Nothing Then ComObjects.ReleaseComObject(olMail)
         End Try
 
     End Sub
@@ -397,7 +397,7 @@ Module MailChecking
             AddinUtils.ErrorHandler.Handle(ex)
 
         Finally
-            If oAtt IsNot Nothing Then Marshal.ReleaseComObject(oAtt)
+            If oAtt IsNot Nothing Then ComObjects.ReleaseComObject(oAtt)
             oMail.Delete()
 
         End Try
@@ -435,7 +435,7 @@ Module MailChecking
         Catch ex As System.Exception
             Log.Error(ex)
         Finally
-            If oFolder IsNot Nothing Then Marshal.ReleaseComObject(oFolder)
+            If oFolder IsNot Nothing Then ComObjects.ReleaseComObject(oFolder)
         End Try
 
     End Sub
@@ -463,7 +463,7 @@ Module MailChecking
                 Dim Items As Outlook.Items = folder.Items
                 Dim filterString As String = String.Format("[ReceivedTime] >= '{0}'", receivedTime.AddMinutes(-1).ToString("g"))
                 Dim filteredItems As Outlook.Items = Items.Restrict(filterString)
-                Marshal.ReleaseComObject(Items)
+                ComObjects.ReleaseComObject(Items)
                 Dim lngCount As Integer = filteredItems.Count
 
                 For i As Integer = 1 To lngCount
@@ -483,7 +483,7 @@ Module MailChecking
                             End If
                         End If
                     End If
-                    Marshal.ReleaseComObject(item)
+                    ComObjects.ReleaseComObject(item)
                 Next
             End If
 
@@ -500,7 +500,7 @@ Module MailChecking
                         Log.Error(ex, "Getting sub-folder")
                     Finally
                         If subFolder IsNot Nothing Then
-                            Marshal.ReleaseComObject(subFolder)
+                            ComObjects.ReleaseComObject(subFolder)
                         End If
                     End Try
                 Next
@@ -524,7 +524,7 @@ Module MailChecking
                 End If
             End If
         Finally
-            If subFolders IsNot Nothing Then Marshal.ReleaseComObject(subFolders)
+            If subFolders IsNot Nothing Then ComObjects.ReleaseComObject(subFolders)
         End Try
 
     End Sub
@@ -568,7 +568,7 @@ Module MailChecking
             AddinUtils.ErrorHandler.Handle(ex)
             Return account
         Finally
-            If folder IsNot Nothing Then Marshal.ReleaseComObject(folder)
+            If folder IsNot Nothing Then ComObjects.ReleaseComObject(folder)
         End Try
 
     End Function

@@ -1152,7 +1152,7 @@ Partial Module Module1
         If cats Is Nothing Then Exit Sub
         CyviTia.ACalWinFormLib.Data.ACalData.BasicData.AddOrUpdateCategoriesToLocalUsersMasterList(cats)
         CyviTia.ACalWinFormLib.Data.ACalData.Timetable.AddOrUpdateCategoriesToLocalUsersMasterList(cats)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(cats)
+        CyviTia.AddinUtils.ComObjects.ReleaseComObject(cats)
         cats = Nothing
     End Sub
 
@@ -1750,11 +1750,11 @@ Partial Module Module1
             CyviTia.AddinUtils.ErrorHandler.Handle(ex, "", ApptPAram)
         Finally
             If olApt IsNot Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(olApt)
+                CyviTia.AddinUtils.ComObjects.ReleaseComObject(olApt)
             End If
             olApt = Nothing
             If oldApt IsNot Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oldApt)
+                CyviTia.AddinUtils.ComObjects.ReleaseComObject(oldApt)
             End If
             oldApt = Nothing
         End Try
@@ -2079,7 +2079,7 @@ Partial Module Module1
             Return False
         Finally
             If olExistingApt IsNot Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(olExistingApt)
+                CyviTia.AddinUtils.ComObjects.ReleaseComObject(olExistingApt)
             End If
             olExistingApt = Nothing
         End Try
@@ -2168,7 +2168,7 @@ Partial Module Module1
                                                                         System.Reflection.BindingFlags.GetProperty,
                                                                          Nothing, exchangeRecipient, New Object() {}).ToString()
         Finally
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(exchangeRecipient)
+            CyviTia.AddinUtils.ComObjects.ReleaseComObject(exchangeRecipient)
         End Try
         Return primarySmtpAddress
     End Function
@@ -2191,7 +2191,7 @@ Partial Module Module1
         Catch ex As Exception
             CyviTia.AddinUtils.ErrorHandler.Handle(ex)
         Finally
-            If olMail IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(olMail)
+            If olMail IsNot Nothing Then CyviTia.AddinUtils.ComObjects.ReleaseComObject(olMail)
         End Try
         Return String.Empty
     End Function
@@ -2301,7 +2301,7 @@ Partial Module Module1
                 End Try
 
             Finally
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(objAddressBook)
+                CyviTia.AddinUtils.ComObjects.ReleaseComObject(objAddressBook)
             End Try
         End If
         Return SMTPAddress
@@ -2351,7 +2351,7 @@ Partial Module Module1
                                 End Try
                             End If
                         Finally
-                            System.Runtime.InteropServices.Marshal.ReleaseComObject(objSession)
+                            CyviTia.AddinUtils.ComObjects.ReleaseComObject(objSession)
                         End Try
                     End If
                 Finally

@@ -228,8 +228,8 @@ Friend Module Templates
             ' ErrorSource holds the last step reached, so the log shows where creation stopped.
             ErrorHandler.Handle(ex, ErrorSource, String.Format("Subject: {0}   Folder: {1}", subject, destinationFolder.Name))
         Finally
-            If wordDoc IsNot Nothing Then Marshal.ReleaseComObject(wordDoc)
-            If newTemplate IsNot Nothing Then Marshal.ReleaseComObject(newTemplate)
+            If wordDoc IsNot Nothing Then ComObjects.ReleaseComObject(wordDoc)
+            If newTemplate IsNot Nothing Then ComObjects.ReleaseComObject(newTemplate)
             blnGettingWordTextFromInspector = False
         End Try
     End Sub
@@ -285,7 +285,7 @@ Friend Module Templates
         Catch ex As Exception
             ErrorHandler.Handle(ex, "", "")
         Finally
-            If olForeignTemplates IsNot Nothing Then Marshal.ReleaseComObject(olForeignTemplates)
+            If olForeignTemplates IsNot Nothing Then ComObjects.ReleaseComObject(olForeignTemplates)
         End Try
     End Sub
 
@@ -353,9 +353,9 @@ Friend Module Templates
         Catch ex As Exception
             ErrorHandler.Handle(ex, "", "")
         Finally
-            If olUserTemplates IsNot Nothing Then Marshal.ReleaseComObject(olUserTemplates)
-            If olPublicTemplates IsNot Nothing Then Marshal.ReleaseComObject(olPublicTemplates)
-            If olUserItem IsNot Nothing Then Marshal.ReleaseComObject(olUserItem)
+            If olUserTemplates IsNot Nothing Then ComObjects.ReleaseComObject(olUserTemplates)
+            If olPublicTemplates IsNot Nothing Then ComObjects.ReleaseComObject(olPublicTemplates)
+            If olUserItem IsNot Nothing Then ComObjects.ReleaseComObject(olUserItem)
         End Try
 
     End Sub
@@ -392,8 +392,8 @@ Friend Module Templates
         Catch ex As Exception
             ErrorHandler.Handle(ex, "", "")
         Finally
-            If olTemplate IsNot Nothing Then Marshal.ReleaseComObject(olTemplate)
-            If olTemplates IsNot Nothing Then Marshal.ReleaseComObject(olTemplates)
+            If olTemplate IsNot Nothing Then ComObjects.ReleaseComObject(olTemplate)
+            If olTemplates IsNot Nothing Then ComObjects.ReleaseComObject(olTemplates)
         End Try
     End Sub
 
@@ -475,8 +475,8 @@ Friend Module Templates
         Catch ex As Exception
             Log.Error(ex, "", "", False)
         Finally
-            If daExpl IsNot Nothing Then Marshal.ReleaseComObject(daExpl)
-            If currentFldr IsNot Nothing Then Marshal.ReleaseComObject(currentFldr)
+            If daExpl IsNot Nothing Then ComObjects.ReleaseComObject(daExpl)
+            If currentFldr IsNot Nothing Then ComObjects.ReleaseComObject(currentFldr)
         End Try
 
     End Sub
@@ -533,8 +533,8 @@ Friend Module Templates
         Catch ex As Exception
             ErrorHandler.Handle(ex, "", "")
         Finally
-            If NewTemplate IsNot Nothing Then Marshal.ReleaseComObject(NewTemplate)
-            If olUserFldr IsNot Nothing Then Marshal.ReleaseComObject(olUserFldr)
+            If NewTemplate IsNot Nothing Then ComObjects.ReleaseComObject(NewTemplate)
+            If olUserFldr IsNot Nothing Then ComObjects.ReleaseComObject(olUserFldr)
         End Try
     End Sub
 
@@ -619,7 +619,7 @@ Friend Module Templates
         Catch ex As Exception
             ErrorHandler.Handle(ex, "", "")
         Finally
-            Marshal.ReleaseComObject(olUserCopyOfTemplate)
+            ComObjects.ReleaseComObject(olUserCopyOfTemplate)
         End Try
     End Sub
 
@@ -681,9 +681,9 @@ Friend Module Templates
         Catch ex As Exception
             ErrorHandler.Handle(ex, "", "")
         Finally
-            If olPublicTemplates IsNot Nothing Then Marshal.ReleaseComObject(olPublicTemplates)
-            If oCopyOfData IsNot Nothing Then Marshal.ReleaseComObject(oCopyOfData)
-            If olPublicTemplatesFolder IsNot Nothing Then Marshal.ReleaseComObject(olPublicTemplatesFolder)
+            If olPublicTemplates IsNot Nothing Then ComObjects.ReleaseComObject(olPublicTemplates)
+            If oCopyOfData IsNot Nothing Then ComObjects.ReleaseComObject(oCopyOfData)
+            If olPublicTemplatesFolder IsNot Nothing Then ComObjects.ReleaseComObject(olPublicTemplatesFolder)
         End Try
     End Sub
 
@@ -1259,8 +1259,8 @@ Friend Module Templates
             Catch ex As Exception
                 ErrorHandler.Handle(ex, "", "")
             Finally
-                If CalendarFldr IsNot Nothing Then Marshal.ReleaseComObject(CalendarFldr)
-                If olns IsNot Nothing Then Marshal.ReleaseComObject(olns)
+                If CalendarFldr IsNot Nothing Then ComObjects.ReleaseComObject(CalendarFldr)
+                If olns IsNot Nothing Then ComObjects.ReleaseComObject(olns)
             End Try
         End If
         CheckWhetherSampleTemplatesHaveBeenCreated()
@@ -1323,8 +1323,8 @@ Friend Module Templates
         Catch ex As Exception
             ErrorHandler.Handle(ex, "", "")
         Finally
-            If olPblcTmpltItms IsNot Nothing Then Marshal.ReleaseComObject(olPblcTmpltItms)
-            If olPblcTmpltFldr IsNot Nothing Then Marshal.ReleaseComObject(olPblcTmpltFldr)
+            If olPblcTmpltItms IsNot Nothing Then ComObjects.ReleaseComObject(olPblcTmpltItms)
+            If olPblcTmpltFldr IsNot Nothing Then ComObjects.ReleaseComObject(olPblcTmpltFldr)
         End Try
     End Sub
 
@@ -1342,7 +1342,7 @@ Friend Module Templates
         Catch ex As Exception
             ErrorHandler.Handle(ex, "", "")
         Finally
-            If inspector IsNot Nothing Then Marshal.ReleaseComObject(inspector)
+            If inspector IsNot Nothing Then ComObjects.ReleaseComObject(inspector)
         End Try
 
     End Function

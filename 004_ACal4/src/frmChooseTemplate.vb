@@ -104,8 +104,8 @@ Public Class frmChooseTemplate
     Private Sub frmChooseTemplate_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' These references are released on close, so TemplateItem must not be used after the form
         ' closes.
-        If Not _templateItem Is Nothing Then Marshal.ReleaseComObject(_templateItem)
-        If Not olTemplates Is Nothing Then Marshal.ReleaseComObject(olTemplates)
-        If Not olTemplateFolder Is Nothing Then Marshal.ReleaseComObject(olTemplateFolder)
+        If Not _templateItem Is Nothing Then ComObjects.ReleaseComObject(_templateItem)
+        If Not olTemplates Is Nothing Then ComObjects.ReleaseComObject(olTemplates)
+        If Not olTemplateFolder Is Nothing Then ComObjects.ReleaseComObject(olTemplateFolder)
     End Sub
 End Class

@@ -532,7 +532,7 @@ namespace CyviTia.ACalWinFormLib.Forms
 					appt.Display(Type.Missing);
 					// Releases the COM reference at once rather than waiting for garbage
 					// collection.
-					System.Runtime.InteropServices.Marshal.ReleaseComObject(appt);
+					CyviTia.AddinUtils.ComObjects.ReleaseComObject(appt);
 				}
 			}
 		}
@@ -580,7 +580,7 @@ namespace CyviTia.ACalWinFormLib.Forms
 						appointmentsBindingSource.EndEdit();
 						appointmentsDataGridView.ReadOnly = true;
 					}
-					System.Runtime.InteropServices.Marshal.ReleaseComObject(appt);
+					CyviTia.AddinUtils.ComObjects.ReleaseComObject(appt);
 				}
 			}
 		}

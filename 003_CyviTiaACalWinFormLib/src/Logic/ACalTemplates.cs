@@ -116,7 +116,7 @@ namespace CyviTia.ACalWinFormLib.Logic
             {
                 // Only the last item fetched is released here; earlier ones are left to the
                 // runtime.
-                if (oTemplate != null) Marshal.ReleaseComObject(oTemplate);
+                if (oTemplate != null) ComObjects.ReleaseComObject(oTemplate);
             }
         }
 
@@ -179,7 +179,7 @@ namespace CyviTia.ACalWinFormLib.Logic
             }
             finally
             {
-                if (oTemplate != null) Marshal.ReleaseComObject(oTemplate);
+                if (oTemplate != null) ComObjects.ReleaseComObject(oTemplate);
             }
 
         }
@@ -232,8 +232,8 @@ namespace CyviTia.ACalWinFormLib.Logic
                 }
                 finally
                 {
-                    if (oSubFolders != null) Marshal.ReleaseComObject(oSubFolders);
-                    if (oCalendarFolder != null) Marshal.ReleaseComObject(oCalendarFolder);
+                    if (oSubFolders != null) ComObjects.ReleaseComObject(oSubFolders);
+                    if (oCalendarFolder != null) ComObjects.ReleaseComObject(oCalendarFolder);
                 }
             }        
         }
@@ -330,8 +330,8 @@ namespace CyviTia.ACalWinFormLib.Logic
             {
                 // Both references point at the same Word document, so it is released through each
                 // reference that was obtained.
-                if (oDoc != null) Marshal.ReleaseComObject(oDoc);
-                if (iFrom != null) Marshal.ReleaseComObject(iFrom);
+                if (oDoc != null) ComObjects.ReleaseComObject(oDoc);
+                if (iFrom != null) ComObjects.ReleaseComObject(iFrom);
             }
         }     
     }

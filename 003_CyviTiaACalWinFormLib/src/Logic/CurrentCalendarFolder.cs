@@ -251,7 +251,7 @@ namespace CyviTia.ACalWinFormLib.Logic
 			finally
 			{
 				// Only the namespace is released here; oFolder is kept as the current folder.
-				if (ns != null) { Marshal.ReleaseComObject(ns); }
+				if (ns != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(ns); }
 			}
 		}
 
@@ -271,8 +271,8 @@ namespace CyviTia.ACalWinFormLib.Logic
 			ApplyDefaultViewToCurrentCalendarFolder();
 			ShowFolder();
 
-			if (folder != null) { Marshal.ReleaseComObject(folder); }
-			if (ex != null) { Marshal.ReleaseComObject(ex); }
+			if (folder != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(folder); }
+			if (ex != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(ex); }
 		}
 
 		public static bool SetFolderSelectedInDatasetToCurrentCalendar()
@@ -423,8 +423,8 @@ namespace CyviTia.ACalWinFormLib.Logic
 			}
 			finally
 			{
-				if (fldr != null) { Marshal.ReleaseComObject(fldr); }
-				if (ns != null) { Marshal.ReleaseComObject(ns); }
+				if (fldr != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(fldr); }
+				if (ns != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(ns); }
 			}
 
 		}
@@ -444,7 +444,7 @@ namespace CyviTia.ACalWinFormLib.Logic
 			}
 			finally
 			{
-				if (explorer1 != null) { Marshal.ReleaseComObject(explorer1); }
+				if (explorer1 != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(explorer1); }
 			}
 
 		}
@@ -481,8 +481,8 @@ namespace CyviTia.ACalWinFormLib.Logic
 				}
 				// oViews is released here yet still held in the static field, so the next use
 				// needs it refreshed by CheckAndRememberFolderProperties.
-				if (calView != null) { Marshal.ReleaseComObject(calView); }
-				if (oViews != null) { Marshal.ReleaseComObject(oViews); }
+				if (calView != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(calView); }
+				if (oViews != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(oViews); }
 			}
 		}
 
@@ -512,10 +512,10 @@ namespace CyviTia.ACalWinFormLib.Logic
 				Log.Error(e, "Applying olCalendarViewh when OL version > 12", "viewMode: " + viewMode.ToString());
 			}
 
-			if (folder != null) { Marshal.ReleaseComObject(folder); }
-			if (calView != null) { Marshal.ReleaseComObject(calView); }
-			if (views != null) { Marshal.ReleaseComObject(views); }
-			if (ex != null) { Marshal.ReleaseComObject(ex); }
+			if (folder != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(folder); }
+			if (calView != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(calView); }
+			if (views != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(views); }
+			if (ex != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(ex); }
 		}
 
 		public static void ApplyCategoryTableview()
@@ -586,14 +586,14 @@ namespace CyviTia.ACalWinFormLib.Logic
 			}
 			finally
 			{
-				if (nm != null) { Marshal.ReleaseComObject(nm); }
-				if (navigationFolder != null) { Marshal.ReleaseComObject(navigationFolder); }
-				if (navigationFolders != null) { Marshal.ReleaseComObject(navigationFolders); }
-				if (navigationGroup != null) { Marshal.ReleaseComObject(navigationGroup); }
-				if (navigationGroups != null) { Marshal.ReleaseComObject(navigationGroups); }
-				if (calendarModule != null) { Marshal.ReleaseComObject(calendarModule); }
-				if (navigationPane != null) { Marshal.ReleaseComObject(navigationPane); }
-				if (explorer != null) { Marshal.ReleaseComObject(explorer); }
+				if (nm != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(nm); }
+				if (navigationFolder != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(navigationFolder); }
+				if (navigationFolders != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(navigationFolders); }
+				if (navigationGroup != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(navigationGroup); }
+				if (navigationGroups != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(navigationGroups); }
+				if (calendarModule != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(calendarModule); }
+				if (navigationPane != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(navigationPane); }
+				if (explorer != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(explorer); }
 			}
 		}
 
@@ -672,9 +672,9 @@ namespace CyviTia.ACalWinFormLib.Logic
 			}
 			finally
 			{
-				if (fldr != null) { Marshal.ReleaseComObject(fldr); }
-				if (explorer != null) { Marshal.ReleaseComObject(explorer); }
-				if (ns != null) { Marshal.ReleaseComObject(ns); }
+				if (fldr != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(fldr); }
+				if (explorer != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(explorer); }
+				if (ns != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(ns); }
 			}
 		}
 
@@ -727,14 +727,14 @@ namespace CyviTia.ACalWinFormLib.Logic
 					SetToDefaultCalendar();
 				}
 			}
-			if (nm != null) { Marshal.ReleaseComObject(nm); }
-			if (navigationFolder != null) { Marshal.ReleaseComObject(navigationFolder); }
-			if (navigationFolders != null) { Marshal.ReleaseComObject(navigationFolders); }
-			if (navigationGroup != null) { Marshal.ReleaseComObject(navigationGroup); }
-			if (navigationGroups != null) { Marshal.ReleaseComObject(navigationGroups); }
-			if (calendarModule != null) { Marshal.ReleaseComObject(calendarModule); }
-			if (navigationPane != null) { Marshal.ReleaseComObject(navigationPane); }
-			if (explorer != null) { Marshal.ReleaseComObject(explorer); }
+			if (nm != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(nm); }
+			if (navigationFolder != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(navigationFolder); }
+			if (navigationFolders != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(navigationFolders); }
+			if (navigationGroup != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(navigationGroup); }
+			if (navigationGroups != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(navigationGroups); }
+			if (calendarModule != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(calendarModule); }
+			if (navigationPane != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(navigationPane); }
+			if (explorer != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(explorer); }
 
 		}
 
@@ -764,8 +764,8 @@ namespace CyviTia.ACalWinFormLib.Logic
 			}
 			finally
 			{
-				if (fldr != null) { Marshal.ReleaseComObject(fldr); }
-				if (olExplorer != null) { Marshal.ReleaseComObject(olExplorer); }
+				if (fldr != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(fldr); }
+				if (olExplorer != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(olExplorer); }
 			}
 		}
 
@@ -790,9 +790,9 @@ namespace CyviTia.ACalWinFormLib.Logic
 			}
 			finally
 			{
-				if (module != null) { Marshal.ReleaseComObject(module); }
-				if (panel != null) { Marshal.ReleaseComObject(panel); }
-				if (ex != null) { Marshal.ReleaseComObject(ex); }
+				if (module != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(module); }
+				if (panel != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(panel); }
+				if (ex != null) { CyviTia.AddinUtils.ComObjects.ReleaseComObject(ex); }
 			}
 		}
 

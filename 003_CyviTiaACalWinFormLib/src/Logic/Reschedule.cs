@@ -62,7 +62,7 @@ namespace CyviTia.ACalWinFormLib.Logic
 
                 SearchForRelatedAppointments(oAppt);
 
-                Marshal.ReleaseComObject(oAppt);
+                ComObjects.ReleaseComObject(oAppt);
 
                 frm.Cursor = Cursors.Default;
                 // Step2 is set once the search has been started. The grid rows arrive later, in
@@ -162,7 +162,7 @@ namespace CyviTia.ACalWinFormLib.Logic
             {
                 // Only this reference is released. The search itself still completes and raises
                 // its event.
-                if (oSearch != null) Marshal.ReleaseComObject(oSearch);
+                if (oSearch != null) ComObjects.ReleaseComObject(oSearch);
             }
         }
 
@@ -255,7 +255,7 @@ namespace CyviTia.ACalWinFormLib.Logic
                     if (currentApt != null)
                     {
                         AddAppointmentToAptsToReschedule(currentApt, true);
-                        Marshal.ReleaseComObject(currentApt);
+                        ComObjects.ReleaseComObject(currentApt);
                     }
                 }
                 //ensures that rowstate of all rows is unchanged and prevents the UpdateOutook method
@@ -585,8 +585,8 @@ namespace CyviTia.ACalWinFormLib.Logic
                 }
             }
             // Only the last fetched item is released.
-            if (aptToBeChanged != null) Marshal.ReleaseComObject(aptToBeChanged);
-            if (nsMAPI != null) Marshal.ReleaseComObject(nsMAPI);
+            if (aptToBeChanged != null) ComObjects.ReleaseComObject(aptToBeChanged);
+            if (nsMAPI != null) ComObjects.ReleaseComObject(nsMAPI);
         }
     }
 }

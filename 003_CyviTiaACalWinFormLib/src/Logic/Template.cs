@@ -19,7 +19,7 @@ namespace CyviTia.ACalWinFormLib.Logic {
             // clipboard.
             templateWordDoc.Range().Copy();
             if (templateWordDoc != null)
-                _ = Marshal.ReleaseComObject(templateWordDoc);
+                _ = CyviTia.AddinUtils.ComObjects.ReleaseComObject(templateWordDoc);
         }
 
         /// <summary>(2023-08-18) Paste the current saved template as the body of an Outlook Appointment item.</summary>
@@ -30,7 +30,7 @@ namespace CyviTia.ACalWinFormLib.Logic {
             // Paste over the whole range replaces the appointment's existing body.
             wordDocToUpdate.Range().Paste();
             if (wordDocToUpdate != null)
-                _ = Marshal.ReleaseComObject(wordDocToUpdate);
+                _ = CyviTia.AddinUtils.ComObjects.ReleaseComObject(wordDocToUpdate);
         }
     }
 }

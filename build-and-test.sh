@@ -1,0 +1,19 @@
+#!/usr/bin/env bash
+# Builds every project of ACal.sln and runs every test project under Mono with the xunit console runner.
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build ACal.sln -c Release -nologo -v q
+runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net481/xunit.console.exe"
+passed=0; failed=0; rc=0
+for proj in tests/*/*.*proj; do
+  grep -q "$(basename "$proj")" ACal.sln || continue
+  name=$(basename "$proj" | sed 's/\.[a-z]*proj$//')
+  dll="$(dirname "$proj")/bin/Release/$name.dll"
+  xml=$(mktemp)
+  xvfb-run -a mono "$runner" "$dll" -parallel none -noappdomain -xml "$xml" || rc=1
+  read -r p f < <(python3 -c "import sys,xml.etree.ElementTree as E;a=E.parse(sys.argv[1]).getroot().find('assembly');print(a.get('passed'),a.get('failed'))" "$xml")
+  passed=$((passed + p)); failed=$((failed + f))
+done
+echo "$passed passed, $failed failed"
+exit $rc
