@@ -602,7 +602,7 @@ Public Class frmPrint
             strWeekB = selectedYear.WeekBname
 
             If blnTimetabled Then
-                If TermDate("StartWithWeek") = strWeekA Then
+                If strStartWithWeek = strWeekA Then
                     CurrentWeekType = WeekType.A
                 Else
                     CurrentWeekType = WeekType.B
@@ -1235,16 +1235,16 @@ Public Class frmPrint
         txtSession4 = CType(crSectDayFooterSession4.ReportObjects("txtSession4"), TextObject)
         txtSession5 = CType(crSectDayFooterSession5.ReportObjects("txtSession5"), TextObject)
         txtSession6 = CType(crSectDayFooterSession6.ReportObjects("txtSession6"), TextObject)
-        txtSession7 = CType(crSectDayFooterSession6.ReportObjects("txtSession7"), TextObject)
-        txtSession8 = CType(crSectDayFooterSession6.ReportObjects("txtSession8"), TextObject)
-        txtSession9 = CType(crSectDayFooterSession6.ReportObjects("txtSession9"), TextObject)
-        txtSession10 = CType(crSectDayFooterSession6.ReportObjects("txtSession10"), TextObject)
-        txtSession11 = CType(crSectDayFooterSession6.ReportObjects("txtSession11"), TextObject)
-        txtSession12 = CType(crSectDayFooterSession6.ReportObjects("txtSession12"), TextObject)
-        txtSession13 = CType(crSectDayFooterSession6.ReportObjects("txtSession13"), TextObject)
-        txtSession14 = CType(crSectDayFooterSession6.ReportObjects("txtSession14"), TextObject)
-        txtSession15 = CType(crSectDayFooterSession6.ReportObjects("txtSession15"), TextObject)
-        txtSession16 = CType(crSectDayFooterSession6.ReportObjects("txtSession16"), TextObject)
+        txtSession7 = CType(crSectDayFooterSession7.ReportObjects("txtSession7"), TextObject)
+        txtSession8 = CType(crSectDayFooterSession8.ReportObjects("txtSession8"), TextObject)
+        txtSession9 = CType(crSectDayFooterSession9.ReportObjects("txtSession9"), TextObject)
+        txtSession10 = CType(crSectDayFooterSession10.ReportObjects("txtSession10"), TextObject)
+        txtSession11 = CType(crSectDayFooterSession11.ReportObjects("txtSession11"), TextObject)
+        txtSession12 = CType(crSectDayFooterSession12.ReportObjects("txtSession12"), TextObject)
+        txtSession13 = CType(crSectDayFooterSession13.ReportObjects("txtSession13"), TextObject)
+        txtSession14 = CType(crSectDayFooterSession14.ReportObjects("txtSession14"), TextObject)
+        txtSession15 = CType(crSectDayFooterSession15.ReportObjects("txtSession15"), TextObject)
+        txtSession16 = CType(crSectDayFooterSession16.ReportObjects("txtSession16"), TextObject)
 
 
         crDayFooterLast = crptAcademicCalendar1.ReportDefinition.Sections("sectDayFooterLast")
@@ -1934,7 +1934,7 @@ Public Class frmPrint
         My.Settings.Save()
     End Sub
     Private Sub btnHelp_Click(sender As Object, e As EventArgs) Handles btnHelp.Click
-        ACalHelp.ShowWebPage(ACalHelp.ACalWebPage.ReadPdfInSumatra)
+        ACalHelp.ShowWebPage(ACalHelp.ACalWebPage.Print)
 
     End Sub
     Private Sub UnlicencedAttemptToPrintOrExport()

@@ -10,7 +10,7 @@ namespace CyviTia.AddinUtils
     {
         public static int ReleaseComObject(object o)
         {
-            return o != null && Marshal.IsComObject(o) ? ComObjects.ReleaseComObject(o) : 0;
+            return o != null && Marshal.IsComObject(o) ? Marshal.ReleaseComObject(o) : 0;
         }
     }
 }

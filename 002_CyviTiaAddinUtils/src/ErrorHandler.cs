@@ -34,7 +34,7 @@ namespace CyviTia.AddinUtils
 
         public static Outlook._Application OutlookApplication { get; set; }
         
-        public static void Handle(System.Exception ex, string context, string parameters)
+        public static void Handle(System.Exception ex, string context = "", string parameters = "")
         {
             // Pending log entries are written out before any dialog appears, so the log file
             // already exists if a report is attached later.

@@ -144,7 +144,7 @@ namespace CyviTia.AddinUtils
             }
         }
 
-        public static void MessageWithLink(string title, string message, string linkText, string linkURL, int x, int y)
+        public static void MessageWithLink(string title, string message, string linkText, string linkURL, int x = 0, int y = 0)
         {
             var frm = new CyviTia.AddinUtils.Forms.frmMessageWithWebLink();
 

@@ -16,7 +16,7 @@ namespace CyviTia.AddinUtils
     {
 
         public enum AppToLicence { ACal, PJ1, P4T, none };
-        public enum LicenceDeliveryMethod { Registry, SendByEmail, None };
+        public enum LicenceDeliveryMethod { Registry, SendByEmail, None, WebService, FAIL };
         public enum LicenceFileLocation { MyDocs, AppData, both };
 
         private static CyviTia.AddinUtils.PP1Service.PP1Service PP1;
@@ -395,7 +395,7 @@ namespace CyviTia.AddinUtils
             }
             else
             {
-                ErrorHandler.Handle(args.Error, args.Result, args.ToString());
+                ErrorHandler.Handle(args.Error, productCode, args.ToString());
             }
         }
 
@@ -411,7 +411,7 @@ namespace CyviTia.AddinUtils
             else
             {
                 problemCallingWebService = true;
-                ErrorHandler.Handle(args.Error, args.Result, args.ToString());
+                ErrorHandler.Handle(args.Error, productCode, args.ToString());
             }
         }
 
@@ -429,6 +429,8 @@ namespace CyviTia.AddinUtils
             {
                 case LicenceDeliveryMethod.Registry:
                 case LicenceDeliveryMethod.None:
+                case LicenceDeliveryMethod.WebService:
+                case LicenceDeliveryMethod.FAIL:
                     ParseWebLicenceString(unencryptedLicence);
                     StoreEncryptedLicenceInRegistry(encryptedLicence);
                     break;
@@ -462,6 +464,11 @@ namespace CyviTia.AddinUtils
         private static void PP1CurrentVersionCompleted(object sender,
            CyviTia.AddinUtils.PP1Service.CurrentVersionCompletedEventArgs args)
         {
+            if (args.Error != null)
+            {
+                ErrorHandler.Handle(args.Error, productCode, args.ToString());
+                return;
+            }
             try
             {
                 if (!string.IsNullOrEmpty(args.Result))

@@ -247,7 +247,7 @@ namespace CyviTia.AddinUtils
     }
 
 
-    public static void Error(Exception ex, string context, string parameters, bool messageShownToUser)
+    public static void Error(Exception ex, string context = "", string parameters = "", bool messageShownToUser = false)
     {
       string strTargetSite = string.Empty;
       if (!(ex.TargetSite == null))

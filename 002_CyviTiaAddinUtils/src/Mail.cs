@@ -166,7 +166,7 @@ namespace CyviTia.AddinUtils
 
             string mailID = Mail.SetMessageID(oMail);
 
-            Attachments oAttachments = oMail.Attachments;
+            Microsoft.Office.Interop.Outlook.Attachments oAttachments = oMail.Attachments;
             if (oAttachments != null)
             {
                 LogAttachmentNames(oMail);
@@ -242,7 +242,7 @@ namespace CyviTia.AddinUtils
         public static int CountOfNonEmbeddedAttachments(MailItem oMail)
         {
 
-            Attachments oAttachments = oMail.Attachments;
+            Microsoft.Office.Interop.Outlook.Attachments oAttachments = oMail.Attachments;
             int count = default(int);
 
             // In plain-text mail every attachment is counted and the embedded check is skipped.
@@ -265,7 +265,7 @@ namespace CyviTia.AddinUtils
 
         private static void LogAttachmentNames(MailItem oMail)
         {
-            Attachments oAttachments = null;
+            Microsoft.Office.Interop.Outlook.Attachments oAttachments = null;
             try
             {
                 oAttachments = oMail.Attachments;
@@ -290,7 +290,7 @@ namespace CyviTia.AddinUtils
 
         public static List<string> AttachmentDisplayNamesList(MailItem oMail)
         {
-            Attachments oAttachments = null;
+            Microsoft.Office.Interop.Outlook.Attachments oAttachments = null;
             var attachmentsList = new List<string>();
             try
             {
@@ -314,7 +314,7 @@ namespace CyviTia.AddinUtils
 
         public static string AttachmentDisplayNames(MailItem oMail)
         {
-            Attachments oAttachments = null;
+            Microsoft.Office.Interop.Outlook.Attachments oAttachments = null;
             string strAttachments = string.Empty;
             int NonEmbeddedAttachmentsCount = 0;
             try

@@ -29,7 +29,7 @@ namespace CyviTia.AddinUtils
 
                 oSyncItems.NewMailReceived += new CyviTia.AddinUtils.SyncItems.NewMailReceivedHandler(NewMailAddedToSyncedList);
 
-                if (File.Exists(oSyncItems.FileName))
+                if (!File.Exists(oSyncItems.FileName))
                 {
                     //Reset the sync times using items from all accounts
                     oSyncItems.InitializeInboxSyncTimes(DateTime.Now, Info.OutlookApplication);

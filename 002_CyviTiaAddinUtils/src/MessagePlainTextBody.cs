@@ -14,7 +14,7 @@ namespace CyviTia.AddinUtils
 
             // start by tidying it - taking out things that 
             // confuse the text reader
-            htmlBody = Mail.TidyBody(htmlBody, retrieveBodyFromOutlook: true);
+            htmlBody = Mail.TidyBody(htmlBody, isHtml: true);
 
             // and then get the plaintext version
             // because it is easier to deal with a plain text format

@@ -1,5 +1,4 @@
 using Microsoft.Win32;
-using Phileas_Error_Handling__.Support;
 using System;
 using System.Collections.Generic;
 using System.Drawing;

@@ -499,6 +499,31 @@ namespace CyviTia.AddinUtils
             }
             return false;
         }
+
+        public static bool IsMonthName(this string word)
+        {
+            return DateUtils.IsMonthName(word);
+        }
+
+        public static string Translate(this string word)
+        {
+            return DateUtils.Translate(word);
+        }
+
+        public static bool LineContainsFromOrEquivalent(this string line)
+        {
+            return MessageUtils.LineContainsFromOrEquivalent(line);
+        }
+
+        public static bool LineContainsItemInList(this string line, System.Collections.Generic.List<string> list)
+        {
+            return MessageUtils.LineContainsItemInList(line, list);
+        }
+
+        public static string IntListAsString(this System.Collections.Generic.List<int> intList)
+        {
+            return Utils.IntListAsString(intList);
+        }
         #endregion
     }
 }

@@ -206,6 +206,18 @@ namespace CyviTia.AddinUtils
         }
 
         /// <summary>
+        /// Sets single line spacing and no space before or after on every paragraph of the document
+        /// </summary>
+        public static Word.Document DocumentWithSinglespacingAndSpaceBeforeAndAfterParagraphaRemoved(Word.Document oDoc)
+        {
+            Word.ParagraphFormat format = oDoc.Content.ParagraphFormat;
+            format.LineSpacingRule = Word.WdLineSpacing.wdLineSpaceSingle;
+            format.SpaceBefore = 0f;
+            format.SpaceAfter = 0f;
+            return oDoc;
+        }
+
+        /// <summary>
         /// Add final paragraph to message
         /// </summary>
         public static Word.Paragraph AddFinalParagraph(Word.Document oDoc, string text, bool centre, bool bold)

@@ -748,7 +748,7 @@ Handles AdxRibbonButtonUseExistingTemplate.OnClick
                 Case frm.optShowMeWhatIs.Checked
                     ACalHelp.ShowWebPage(ACalHelp.ACalWebPage.WhatIsATemplate)
                 Case frm.optTemplateWebPage.Checked
-                    ACalHelp.ShowWebPage(ACalHelp.ACalWebPage.HowToUseTemplates)
+                    ACalHelp.ShowWebPage(ACalHelp.ACalWebPage.Templates)
 
             End Select
         End If

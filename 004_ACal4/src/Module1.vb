@@ -17,9 +17,10 @@ Partial Module Module1
     Friend olActiveExplorer As Outlook.Explorer
     Friend WithEvents adxRibbonUI As AddinExpress.MSO.IRibbonUI
     ''' <summary>
-    ''' WithEvents: olMail_Send handles whichever item is assigned here.
+    ''' olMail_Send handles whichever item is assigned here, through its events interface.
     ''' </summary>
-    Friend WithEvents olMail As Outlook.MailItem
+    Friend olMail As Outlook.MailItem
+    Private WithEvents olMailEvents As Outlook.ItemEvents_10_Event
     Friend olSelectedStore As Outlook.MAPIFolder
     Friend olAppointment As Outlook.AppointmentItem
     Friend olSelectedTemplate As Outlook.AppointmentItem
@@ -44,8 +45,8 @@ Partial Module Module1
     Friend strTerm As String = "Term"
     Friend strWeek As String = "Week"
     Friend strDay As String = "Day"
-    Friend FolderList As New ComponentModel.BindingList(Of String)
-    Friend SharedFolderList As New ComponentModel.BindingList(Of String)
+    Friend FolderList As New System.ComponentModel.BindingList(Of String)
+    Friend SharedFolderList As New System.ComponentModel.BindingList(Of String)
 
     Friend blnCopyingTemplatesComplated As Boolean
     Friend blnCreatingPublicTemplates As Boolean
@@ -641,7 +642,7 @@ Partial Module Module1
                     My.Settings.EvalCounter = .EvalCounter
                     My.Settings.Save()
                     currentTtID = .CurrentTimetableID
-                    If .ExitMode = CyviTia.ACalWinFormLib.Forms.frmDataSetup.ExitModes.CreateAppointments Then
+                    If .ExitMode = CyviTia.ACalWinFormLib.Forms.frmDataSetup.ExitModes.CreateOutlookAppointments Then
                         CreateOutlookAppointmentsWithDialog()
                     ElseIf .ExitMode = CyviTia.ACalWinFormLib.Forms.frmDataSetup.ExitModes.UpdateTimetables Then
                         UpdateTimetables()
@@ -705,7 +706,7 @@ Partial Module Module1
                 If frm.DialogResult = DialogResult.OK Then
                     ' The subject extension lists the MMC items selected in the dialog.
                     DisplayEmailReadyToSend(EmailPurpose.SendSchoolDataToColleague,
-                                            CyviTia.ACalWinFormLib.Data.ACalData.MMCDataset().SelectedItmesAsString())
+                                            CyviTia.ACalWinFormLib.Data.ACalData.MMCDataset.SelectedItmesAsString())
                 End If
             End Using
         Catch ex As Exception
@@ -737,9 +738,10 @@ Partial Module Module1
         ' item.
         blnMailSent = False
         Try
-            ' olMail is the module's WithEvents field, so assigning a new item moves the Send
-            ' handler to it.
+            ' olMailEvents is the module's WithEvents field, so assigning the new item to it
+            ' moves the Send handler to it.
             olMail = CyviTia.AddinUtils.Info.OutlookApplication.CreateItem(Outlook.OlItemType.olMailItem)
+            olMailEvents = olMail
         Catch ex As Exception
             MsgBox(ex.StackTrace(), , "ACal error: " & ex.Message)
         End Try
@@ -978,7 +980,7 @@ Partial Module Module1
     ''' so addresses typed in by the user are included. Only data mails, recognised by the subject
     ''' prefix, are logged.
     ''' </summary>
-    Private Sub olMail_Send(ByRef Cancel As Boolean) Handles olMail.Send
+    Private Sub olMail_Send(ByRef Cancel As Boolean) Handles olMailEvents.Send
         blnMailSent = True
 
         If olMail.Subject.StartsWith(CyviTia.ACalWinFormLib.Logic.ACalStrings.EmailSubjectForSendingData) Then
@@ -2501,6 +2503,18 @@ Partial Module Module1
         Catch ex As Exception
 
             CyviTia.AddinUtils.ErrorHandler.Handle(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs the wizard that removes ACal appointments from the calendars of the selected staff.
+    ''' </summary>
+    Friend Sub DeleteAppointmentsInMultipleCalendars()
+        CyviTia.AddinUtils.Log.Record("In Module1: DeleteAppointmentsInMultipleCalendars")
+        Try
+            CyviTia.ACalWinFormLib.Logic.MMC.RunDeleteAppointmentsWizard()
+        Catch ex As Exception
+            CyviTia.AddinUtils.ErrorHandler.Handle(ex, "", "")
         End Try
     End Sub
 

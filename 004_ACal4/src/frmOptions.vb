@@ -177,7 +177,7 @@ Public Class frmOptions
         My.Settings.ShowExchangeControls = chkShowMultipleCalendarManager.Checked
         My.Settings.ShowMmcWizardAsDialog = chkShowMmcFormNonModel.Checked
         My.Settings.Save()
-        If chkForNewerVersion.Checked Then
+        If Not chkForNewerVersion.Checked Then
             RegManager.Write("ProhibitVersionChecking", "true")
         Else
             RegManager.Write("ProhibitVersionChecking", "false")

@@ -148,9 +148,9 @@ Public Class frmSendData
     Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
         Select Case selectedMode
             Case Mode.SendDataToColleague
-                Logic.ACalHelp.ShowWebPage(Logic.ACalHelp.ACalWebPage.SendingEmailToColleagues)
+                Logic.ACalHelp.ShowWebPage(Logic.ACalHelp.ACalWebPage.SendDataToColleague)
             Case Mode.ManageManyCalendars
-                Logic.ACalHelp.ShowWebPage(Logic.ACalHelp.ACalWebPage.sendDataTimetableOptions)
+                Logic.ACalHelp.ShowWebPage(Logic.ACalHelp.ACalWebPage.SendDataToManyCalendars)
         End Select
 
 

@@ -394,11 +394,12 @@ namespace CyviTia.ACalWinFormLib.Data {
 
         public string CurrentTimetableWeek(DateTime dtToCheck) {
             string weekName = string.Empty;
+            DateTime termStart = dtToCheck;
             try {
                 foreach (TermsRow term in Terms) {
                     if (dtToCheck >= term.StartDate
                         && dtToCheck <= term.EndDate) {
-                        DateTime termStart = term.StartDate;
+                        termStart = term.StartDate;
                         weekName = term.StartWithWeek;
                     }
                 }
@@ -407,22 +408,22 @@ namespace CyviTia.ACalWinFormLib.Data {
             }
 
             string returnWeekName = weekName;
-            DateTime weekStart = DateTime.MinValue;
+            DateTime weekStart = termStart;
             YearsRow yr = LastSelectedYear();
 
             try {
-                do {
+                while (weekStart.Date < dtToCheck.Date) {
                     weekStart = weekStart.AddDays(1);
                     if ((int)weekStart.DayOfWeek == yr.WeekStartDoW) {
                         if (returnWeekName == yr.WeekAname) {
                             returnWeekName = yr.WeekBname;
                         }
 
-                        if (returnWeekName == yr.WeekBname) {
+                        else if (returnWeekName == yr.WeekBname) {
                             returnWeekName = yr.WeekAname;
                         }
                     }
-                } while (weekStart.Date != dtToCheck.Date);
+                }
 
             } catch (Exception ex1) {
                 ErrorHandler.Handle(ex1, "Getting week");
@@ -864,7 +865,7 @@ namespace CyviTia.ACalWinFormLib.Data {
             foreach (YearsRow yr in Years) {
                 weekEndDoW = yr.WeekStartDoW + DaysInWorkingWeek() - 1;
 
-                if (weekEndDoW > 7) {
+                if (weekEndDoW > 6) {
                     weekEndDoW -= 7;
                 }
             }

@@ -13,7 +13,7 @@ namespace CyviTia.ACalWinFormLib.Data {
     [global::System.Xml.Serialization.XmlRootAttribute("ACalMcmDataset")]
     [global::System.ComponentModel.Design.HelpKeywordAttribute("vs.data.DataSet")]
     public partial class ACalMcmDataset : global::System.Data.DataSet {
-        public enum FileType { SimsAllStaffTimetables, SimsStafftimetableWithDaysAsColumnNames, SimsStaffTimetableWithPeriodsAsColumnNames, UnknownFormat, NoFileFound }
+        public enum FileType { SimsAllStaffTimetables, SimsStafftimetableWithDaysAsColumnNames, SimsStaffTimetableWithPeriodsAsColumnNames, UnknownFormat, NoFileFound, MMC }
         public FileType SelectedFileType;
 
         public void ReadACalManagerDatatFromXML() {

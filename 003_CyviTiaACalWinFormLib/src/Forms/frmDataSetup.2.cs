@@ -5,14 +5,10 @@ using System.Linq;
 using System.Text;
 using System.Windows.Forms;
 using CyviTia.AddinUtils;
-using ACalLibVB;
 
 
 using CyviTia.ACalWinFormLib.Data;
 using CyviTia.ACalWinFormLib.Logic;
-using CyviTia.ACalWinFormLib.Properties;
-using ListColors;
-using UtilsVB;
 
 
 namespace CyviTia.ACalWinFormLib.Forms

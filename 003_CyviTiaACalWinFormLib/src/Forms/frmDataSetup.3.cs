@@ -9,14 +9,11 @@ using System.Data;
 
 using Microsoft.VisualBasic;
 
-using CyviTia.ACalLibVB.AcalConstants;
 using CyviTia.AddinUtils;
 using CyviTia.ACalWinFormLib.Data;
-using CyviTia.Actions;
 using CyviTia.ACalWinFormLib.Logic;
-using CyviTia.ACalLibVB;
 
-using CyviTia.ACalWinFormLib.Data.ACalData;
+using static CyviTia.ACalWinFormLib.Data.ACalData;
 
 namespace CyviTia.ACalWinFormLib.Forms
 {
@@ -426,7 +423,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             {
                 // Subjects left blank are replaced with missingEventName during row validation.
                 // That placeholder is shown in red here so it stands out.
-                if (e.Value.ToString() == this.missingEventName) e.CellStyle.BackColor = System.Drawing.Color.Red;
+                if (e.Value.ToString() == missingEventName) e.CellStyle.BackColor = System.Drawing.Color.Red;
 
             }
 
@@ -570,7 +567,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             if (e.ColumnIndex == EventCategoryComboBoxColumn.Index)
             {
                 // The "no category" choice is stored as null rather than as its display text.
-                if (eventsDataGridView.CurrentCell.Value.ToString() == this.strNoCategory) eventsDataGridView.CurrentCell.Value = null;
+                if (eventsDataGridView.CurrentCell.Value.ToString() == strNoCategory) eventsDataGridView.CurrentCell.Value = null;
             }
 
             
@@ -619,7 +616,7 @@ namespace CyviTia.ACalWinFormLib.Forms
 
             // The comparison ignores case, so the "new category" entry is recognised however its
             // text is cased.
-            if (cb.EditingControlFormattedValue.ToString().ToLower() == this.strNewCategory.ToLower())
+            if (cb.EditingControlFormattedValue.ToString().ToLower() == strNewCategory.ToLower())
             {
                 string strNewCategoryEntered = string.Empty;
                 try

@@ -1,8 +1,6 @@
 using CyviTia.AddinUtils;
 using CyviTia.ACalWinFormLib.Data;
-using CyviTia.ACalWinFormLib.Data.ACalDatasetTableAdapters;
 using CyviTia.ACalWinFormLib.Logic;
-using Syncfusion.Windows.Forms.Tools;
 using System;
 using System.Collections.Generic;
 using System.Data;

@@ -60,6 +60,17 @@ namespace CyviTia.ACalWinFormLib.Forms
         private bool allowCreateExchangeAppointments;
         private List<TabPage> hiddenPages = new List<TabPage>();
 
+        /// <summary>
+        /// What the caller is to do once the form is hidden: create the year's appointments in
+        /// Outlook, update the timetables, or nothing.
+        /// </summary>
+        public enum ExitModes
+        {
+            NotSet,
+            CreateOutlookAppointments,
+            UpdateTimetables
+        }
+
         private ExitModes exitMode;
         private int numEvalAppointmentsAllowed;
         private int evalCounter;

@@ -253,7 +253,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                     strbTemp3.AppendLine();
                     // The modes are tested separately. UpdateTT adds no selection line, so that
                     // mode gets only the editing and navigation text.
-                    if (MMC.SelectedActionMode == MMC.ActionMode.AddAppointments)
+                    if (MMC.SelectedActionMode == MMC.ActionMode.Create)
                     {
                         if (MMCDataset.TaskSettings[0].IndividualTimetables)
                         {
@@ -448,9 +448,9 @@ namespace CyviTia.ACalWinFormLib.Forms
                     break;
 
                 case WizardStep.ShowTimetable:
-                    // AddAppointments and UpdateTT are checked one after the other. In any other
+                    // Create and UpdateTT are checked one after the other. In any other
                     // mode, such as Delete, this step leaves the title and text unchanged.
-                    if (MMC.SelectedActionMode == MMC.ActionMode.AddAppointments)
+                    if (MMC.SelectedActionMode == MMC.ActionMode.Create)
                     {
                         lblWizardStepTitle.Text = "Timetable data";
 
@@ -497,7 +497,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                         panTopHeight = 225;
                     }
                     // The UpdateTT text appends to the same builder. In that mode the
-                    // AddAppointments block above has not run, so the builder is still empty.
+                    // Create block above has not run, so the builder is still empty.
                     if (MMC.SelectedActionMode == MMC.ActionMode.UpdateTT)
                     {
                         lblWizardStepTitle.Text = "Timetable Updates";
@@ -600,7 +600,7 @@ namespace CyviTia.ACalWinFormLib.Forms
 
                     strbTemp9.AppendLine("You are currently connected to Exchange Server.");
                     strbTemp9.AppendLine();
-                    if (MMC.SelectedActionMode == MMC.ActionMode.AddAppointments)
+                    if (MMC.SelectedActionMode == MMC.ActionMode.Create)
                     {
                         strbTemp9.AppendLine("Click Next to make the selected appointments for the selected staff.");
                     }

@@ -1,19 +1,13 @@
-using CyviTia.ACalWinFormLib.BindableCollections;
 using CyviTia.ACalWinFormLib.Data;
 using CyviTia.ACalWinFormLib.Logic;
-using CyviTia.ACalWinFormLib.Logic.ACalHelp;
-using CyviTia.ACalWinFormLib.Logic.EWS;
-using CyviTia.ACalWinFormLib.Logic.MMC;
-using CyviTia.ACalWinFormLib.Logic.MsGraph;
-using ACalLibVB;
-using AddinUtils;
+using static CyviTia.ACalWinFormLib.Logic.ACalHelp;
+using static CyviTia.ACalWinFormLib.Logic.MMC;
 using System;
 using System.IO;
 using System.Linq;
 using System.Text;
 using System.Windows.Forms;
 using System.Xml.Serialization;
-using static CyviTia.ACalWinFormLib.Logic.MMC.MMC;
 
 namespace CyviTia.ACalWinFormLib.Forms
 {
@@ -416,11 +410,11 @@ namespace CyviTia.ACalWinFormLib.Forms
             }
             // The method strings must match those written in optMethod_CheckedChanged exactly, or
             // no deployment option is restored.
-            if (ACalData.MMCDataset.TaskSettings[0].Method == "Deploy to Exchange")
+            if (ACalData.MMCDataset.TaskSettings[0].DeploymentMethod == "Deploy to Exchange")
                 optExchange.Checked = true;
-            if (ACalData.MMCDataset.TaskSettings[0].Method == "Deploy to Office365")
+            if (ACalData.MMCDataset.TaskSettings[0].DeploymentMethod == "Deploy to Office365")
                 optDeployToOffice365.Checked = true;
-            if (ACalData.MMCDataset.TaskSettings[0].Method == "Deploy via email")
+            if (ACalData.MMCDataset.TaskSettings[0].DeploymentMethod == "Deploy via email")
                 optDeployByEmail.Checked = true;
         }
 
@@ -478,17 +472,17 @@ namespace CyviTia.ACalWinFormLib.Forms
             // immediately.
             if (optExchange.Checked)
             {
-                ACalData.MMCDataset.TaskSettings[0].Method = "Deploy to Exchange";
+                ACalData.MMCDataset.TaskSettings[0].DeploymentMethod = "Deploy to Exchange";
                 ACalRef.DataIsToBeSentByEmail = false;
             }
             if (optDeployByEmail.Checked)
             {
-                ACalData.MMCDataset.TaskSettings[0].Method = "Deploy via email";
+                ACalData.MMCDataset.TaskSettings[0].DeploymentMethod = "Deploy via email";
                 ACalRef.DataIsToBeSentByEmail = true;
             }
             if (optDeployToOffice365.Checked)
             {
-                ACalData.MMCDataset.TaskSettings[0].Method = "Deploy to Office365";
+                ACalData.MMCDataset.TaskSettings[0].DeploymentMethod = "Deploy to Office365";
                 ACalRef.DataIsToBeSentByEmail = false;
             }
             ACalData.MMCDataset.SaveACalManagerDataset();

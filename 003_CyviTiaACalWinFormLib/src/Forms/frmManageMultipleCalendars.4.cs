@@ -13,7 +13,6 @@ using System.Text.RegularExpressions;
 using System.Windows.Forms;
 using System.Xml;
 using CyviTia.AddinUtils;
-using CyviTia.ACalLibVB;
 using CyviTia.ACalWinFormLib.Data;
 using CyviTia.ACalWinFormLib.Logic;
 using ACalData = CyviTia.ACalWinFormLib.Data.ACalData;
@@ -873,9 +872,9 @@ namespace CyviTia.ACalWinFormLib.Forms
 
             // refresh timetable
             // just in case mainteance of mappings has been performed to ctreate new entries
-            if (MMC.SelectedActionMode == MMC.ActionMode.CreateNew)
+            if (MMC.SelectedActionMode == MMC.ActionMode.Create)
             {
-                // In CreateNew mode the timetable is cleared so it is rebuilt from the file rather
+                // In Create mode the timetable is cleared so it is rebuilt from the file rather
                 // than holding entries from an earlier run.
                 ACalData.MMCDataset.ClearTimetable();
             }

@@ -253,8 +253,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             }
 
             ACalHelp.ACalWebPage webPageToUse = ACalHelp.ACalWebPage.MmcCreateAppointmentsInExchange;
-            // Only a Yes result continues, although the dialog is asked for with OKCancel buttons.
-            if (ACalUtils.ShowMessageWithHelpButton("Go ahead?", this.PreviewTotalsMessage(), MessageBoxButtons.OKCancel, webPageToUse) == DialogResult.Yes)
+            if (ACalUtils.ShowMessageWithHelpButton("Go ahead?", this.PreviewTotalsMessage(), MessageBoxButtons.OKCancel, webPageToUse) == DialogResult.OK)
             {
                 // hide buttons
                 btnNext.Visible = false;

@@ -1,4 +1,5 @@
 using CyviTia.AddinUtils;
+using CyviTia.ACalWinFormLib.Logic;
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -65,6 +66,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             txtExchangeActivitySummary.Text = String.Empty;
             string filter = string.Empty;
             int calendarsUpdated = 0;
+            Logic.EWS.AppointmentsDeletedTotal = 0;
             currentWebPage = Logic.ACalHelp.ACalWebPage.MmcDeleteFeedback;
             ShowWizardPanel(panFeedback);
             SetWizardTextAndHeight();
@@ -104,8 +106,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             Cursor = Cursors.Default;
             txtExchangeActivitySummary.Cursor = Cursors.Default;
             Data.ACalData.UsageLog.AddLogEntry(Data.ACalUsageLog.Action.ExchangeDelete,1,"Appointments deleted for " + calendarsUpdated.ToString() + " staff. Filter: " + filter);
-            // The message reports the total held by Logic.EWS, which this method adds to but never
-            // resets.
+            // The message reports the total held by Logic.EWS for this run.
             if(Logic.EWS.AppointmentsDeletedTotal == 0)
             {
                 StringBuilder sb = new StringBuilder();
@@ -214,7 +215,7 @@ namespace CyviTia.ACalWinFormLib.Forms
         {
             // Import runs only when moving forwards. Coming back to this page with Back shows the
             // existing data without importing again.
-            if (direction == NavigationDirection.Forwards)
+            if (direction == Direction.Next)
             {
                 ShowWizardPanel(panFeedback);
                 // The second timetable table is cleared first, so the new import does not mix with
@@ -302,7 +303,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             // them.
             lblDateFrom.Text = dateTimePickerUpdateFrom.Value.ToLongDateString();
             lblDateTo.Text = dateTimePickerUpdateTo.Value.ToLongDateString();
-            if (Logic.MMC.SelectedActionMode == Logic.MMC.ActionMode.CreateTT)
+            if (Logic.MMC.SelectedActionMode == Logic.MMC.ActionMode.Create)
             {
                 optStartDate.Text = "Select a date for the appointments to start.";
                 optStartTerm.Text = "Select the term for the appointments to start.";

@@ -4,13 +4,9 @@ using System.Windows.Forms;
 using System.IO;
 using System.Text;
 using CyviTia.AddinUtils;
-using CyviTia.ACalAdapterClasses;
-using CyviTia.ACalWinFormLib;
 using CyviTia.ACalWinFormLib.Logic;
 using CyviTia.ACalWinFormLib.Data;
-using CyviTia.ACalWinFormLib.Tools;
 using static CyviTia.ACalWinFormLib.Data.ACalData;
-using ACalLibVB;
 
 namespace CyviTia.ACalWinFormLib.Forms
 {

@@ -5,7 +5,6 @@ using System.Windows.Forms;
 using CyviTia.ACalWinFormLib.Data;
 using CyviTia.ACalWinFormLib.Logic;
 using System.Drawing;
-using Syncfusion.Windows.Forms.Tools;
 
 namespace CyviTia.ACalWinFormLib.Forms
 {
@@ -152,7 +151,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             if (direction != Direction.Next) { return true; }
             // The duplicate-checking prompt appears only when deploying to Exchange while creating
             // timetables for all staff.
-            if ((optExchange.Checked) && (MMC.SelectedActionMode == MMC.ActionMode.CreateTTForAll))
+            if ((optExchange.Checked) && (MMC.SelectedActionMode == MMC.ActionMode.Create))
             {
                 return CheckForNeedToAskUserToTurnOnCheckingForDuplicates();
             }
@@ -355,7 +354,7 @@ namespace CyviTia.ACalWinFormLib.Forms
         {
             // Create and UpdateTT share the create routing, and Delete has its own. Any other
             // action mode leaves the steps untouched.
-            if ((MMC.SelectedActionMode == MMC.ActionMode.CreateTTForAll) || (MMC.SelectedActionMode == MMC.ActionMode.UpdateTT))
+            if ((MMC.SelectedActionMode == MMC.ActionMode.Create) || (MMC.SelectedActionMode == MMC.ActionMode.UpdateTT))
             {
                 if (direction == Direction.Next)
                 {

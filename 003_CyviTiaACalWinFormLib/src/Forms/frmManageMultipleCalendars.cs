@@ -5,7 +5,7 @@ using System.Text;
 using System.Windows.Forms;
 using CyviTia.AddinUtils;
 using CyviTia.ACalWinFormLib.Logic;
-using CyviTia.ACalWinFormLib.Logic.ACalHelp;
+using static CyviTia.ACalWinFormLib.Logic.ACalHelp;
 using CyviTia.ACalWinFormLib.Data;
 using static CyviTia.AddinUtils.FormUtils;
 
@@ -312,6 +312,12 @@ namespace CyviTia.ACalWinFormLib.Forms
                     nextStep = WizardStep.IntroToDelete;
                     previousStep = WizardStep.Exit;
                     break;
+
+                case MMC.ActionMode.UpdateTT:
+                    currentStep = WizardStep.NotImplemented;
+                    nextStep = WizardStep.TTUpdateShowInstructions;
+                    previousStep = WizardStep.Exit;
+                    break;
             }
         }
 
@@ -383,7 +389,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                 this.Close();
             }
 
-            direction = Direction.Forward;
+            direction = Direction.Next;
             // The dataset is saved before every forward move, so the settings from each completed
             // step persist even if the wizard is abandoned later.
             ACalData.MMCDataset.SaveACalManagerDataset();

@@ -39,11 +39,7 @@ namespace CyviTia.ACalWinFormLib.Forms
 				AddTabForEachTerm();
 				AddCheckboxForEachClassCategory();
 				lblFilterDescription.Text = SetFilterDescription();
-				tabControlAdv1.SelectedIndexChanged += new EventHandler(this.tabControlAdv1_SelectedIndexChanged);
-
-				optAll.CheckedChanged += new EventHandler(this.Option_CheckedChanged);
-				optAppointments.CheckedChanged += new EventHandler(this.Option_CheckedChanged);
-				optFilter.CheckedChanged += new EventHandler(this.Option_CheckedChanged);
+				// The tab and option handlers are wired in the designer.
 				// Set before the tab is selected so that the SelectedIndexChanged handler, which
 				// returns early until this is true, applies the term filter for the chosen tab.
 				tabSetupComplete = true;

@@ -60,6 +60,13 @@ namespace CyviTia.ACalWinFormLib.Logic
             VersionHistory,
             WhatsOnTheRibbon,
             WhatsOnTheToolbar,
+            HelpHome,
+            FeatureRequest,
+            HowToCreateTemplate,
+            HowToSetUpResourceCalendar,
+            WhatIsATemplate,
+            TemplateListView,
+            ReadPdfInSumatra,
             None            
         }
 
@@ -68,6 +75,24 @@ namespace CyviTia.ACalWinFormLib.Logic
         /// handles the URL.
         /// </summary>
         public static void ShowWebPage(ACalWebPage page)
+        {
+            string strUrl = WebPageUrl(page);
+            // Starting a URL depends on the machine having a browser registered for http links, so
+            // a failure here is reported instead of being allowed to escape into the calling form.
+            try
+            {
+                System.Diagnostics.Process.Start(strUrl);
+            }
+            catch (System.Exception error)
+	        {
+                CyviTia.AddinUtils.ErrorHandler.Handle(error);
+	        }
+        }
+
+        /// <summary>
+        /// The address of the help page for the given topic.
+        /// </summary>
+        public static string WebPageUrl(ACalWebPage page)
         {
             // Stays empty for topics with no case, such as None, DeleteAppointments, Printing and
             // SetupOverview's neighbours without a mapping; Process.Start then throws and the
@@ -201,17 +226,29 @@ namespace CyviTia.ACalWinFormLib.Logic
 		        case ACalWebPage.Reschedule:
                     strUrl = "http://www.help-site.example/acal-4-2-rescheduling/";
                     break;
+                case ACalWebPage.HelpHome:
+                    strUrl = "http://www.help-site.example/acal-help/";
+                    break;
+                case ACalWebPage.FeatureRequest:
+                    strUrl = "http://www.help-site.example/acal-feature-request/";
+                    break;
+                case ACalWebPage.HowToCreateTemplate:
+                    strUrl = "http://www.help-site.example/acal-how-to-create-a-template/";
+                    break;
+                case ACalWebPage.HowToSetUpResourceCalendar:
+                    strUrl = "http://www.help-site.example/acal-how-to-set-up-a-resource-calendar/";
+                    break;
+                case ACalWebPage.WhatIsATemplate:
+                    strUrl = "http://www.help-site.example/acal-what-is-a-template/";
+                    break;
+                case ACalWebPage.TemplateListView:
+                    strUrl = "http://www.help-site.example/acal-template-list-view/";
+                    break;
+                case ACalWebPage.ReadPdfInSumatra:
+                    strUrl = "http://www.help-site.example/acal-reading-pdf-files-in-sumatra/";
+                    break;
             }
-            // Starting a URL depends on the machine having a browser registered for http links, so
-            // a failure here is reported instead of being allowed to escape into the calling form.
-            try
-            {
-                System.Diagnostics.Process.Start(strUrl);
-            }
-            catch (System.Exception error)
-	        {
-                CyviTia.AddinUtils.ErrorHandler.Handle(error);
-	        }
+            return strUrl;
         }
      
         /// <summary>

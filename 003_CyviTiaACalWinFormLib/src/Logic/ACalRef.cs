@@ -2,11 +2,6 @@ namespace CyviTia.ACalWinFormLib.Logic
 {
     using System.Text;
     using System.Windows.Forms;
-    using CyviTia.ACalWinFormLib.Classes;
-    using CyviTia.ACalWinFormLib.Forms;
-    using CyviTia.ACalWinFormLib.MmcImported;
-    using CyviTia.ACalWinFormLib.Data.ACalData;
-    using Microsoft.Office.Interop.Outlook;
     using CyviTia.AddinUtils;
   
     /// <summary>

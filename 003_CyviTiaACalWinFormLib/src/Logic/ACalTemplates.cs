@@ -7,7 +7,7 @@ namespace CyviTia.ACalWinFormLib.Logic
     using Outlook = Microsoft.Office.Interop.Outlook;
     using Word = Microsoft.Office.Interop.Word;
     using CyviTia.AddinUtils;
-    using CyviTia.ACalWinFormLib.Data.ACalData;
+    using static CyviTia.ACalWinFormLib.Data.ACalData;
 
     /// <summary>
     /// Manages appointment templates stored in the calendar subfolder named by

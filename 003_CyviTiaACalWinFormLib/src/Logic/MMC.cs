@@ -4,6 +4,7 @@ using System.Linq;
 using System.Text;
 using System.Windows.Forms;
 using Microsoft.VisualBasic;
+using CyviTia.ACalWinFormLib.Classes;
 using CyviTia.ACalWinFormLib.Data;
 using CyviTia.ACalWinFormLib.Forms;
 using CyviTia.AddinUtils;
@@ -26,7 +27,9 @@ namespace CyviTia.ACalWinFormLib.Logic
 		{
 			Create,
 			UpdateTT,
-			Delete
+			Delete,
+			SendDataToSetUpTimetable,
+			SendDataToColleague
 		}
 
 		public static ActionMode SelectedActionMode = ActionMode.Create;
@@ -612,19 +615,19 @@ namespace CyviTia.ACalWinFormLib.Logic
 		{
 			ACalMcmDataset.TimetableRow ttRow;
 			// The lookup is tried with the code as given, then in upper case, then in lower case.
-			// staffCode is rewritten even when the lookup still fails, so after a complete miss it
-			// ends up in lower case.
+			// staffCode takes the case that found the row, so that the update actions are later
+			// marked as completed for that teacher.
 			string importedTTSessionName = dvrACalSession["ImportedTTSession"].ToString();
 			ttRow = ACalData.MMCDataset.ImportedTimetableRow(staffCode, importedTTSessionName);
 			if (ttRow == null)
 			{
 				ttRow = ACalData.MMCDataset.ImportedTimetableRow(staffCode.ToUpper(), importedTTSessionName);
-				staffCode = staffCode.ToUpper();
+				if (ttRow != null) staffCode = staffCode.ToUpper();
 			}
 			if (ttRow == null)
 			{
 				ttRow = ACalData.MMCDataset.ImportedTimetableRow(staffCode.ToLower(), importedTTSessionName);
-				staffCode = staffCode.ToLower();
+				if (ttRow != null) staffCode = staffCode.ToLower();
 			}
 			return ttRow;
 		}

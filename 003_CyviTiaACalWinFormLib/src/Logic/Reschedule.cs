@@ -39,12 +39,11 @@ namespace CyviTia.ACalWinFormLib.Logic
 
             if (oAppt != null)
             {
-                // The content check uses className, which is still the previous run's value or
-                // empty at this point, because it is set only below.
-                if (UserWarnedIfSelectedappoinmtnetHasNoContent(oAppt)) return;
-
                 searchCategory = GetSingleCategory(oAppt);
                 className = ClassNameFromCategory(searchCategory);
+
+                // The content check uses className, so it runs once className is set.
+                if (UserWarnedIfSelectedappoinmtnetHasNoContent(oAppt)) return;
 
                 frm = new frmReschedule();
 

@@ -1,5 +1,6 @@
 namespace CyviTia.ACalWinFormLib.Logic {
     using CyviTia.ACalWinFormLib.Data;
+    using SelectedFileType = CyviTia.ACalWinFormLib.Data.ACalMcmDataset.FileType;
     using System;
     using System.Linq;
     using System.Windows.Forms;

@@ -1,0 +1,1025 @@
+using System.Drawing;
+using System.Windows.Forms;
+using CyviTia.ACalWinFormLib.Data;
+
+namespace CyviTia.ACalWinFormLib.Forms
+{
+    partial class frmManageMultipleCalendars
+    {
+        #region Windows Form Designer generated code
+
+        /// <summary>
+        /// The wizard's pages are panels docked to fill the space between panTop (title and
+        /// instructions) and panBottom (buttons); ShowWizardPanel brings the current one to the front.
+        /// </summary>
+        private void InitializeComponent()
+        {
+            this.components = new System.ComponentModel.Container();
+            System.ComponentModel.ComponentResourceManager resources = new System.ComponentModel.ComponentResourceManager(typeof(frmManageMultipleCalendars));
+            this.toolTip1 = new ToolTip(this.components);
+            this.openFileDialog1 = new OpenFileDialog();
+            this.aCalMcmDataset = new ACalMcmDataset();
+            this.aCalMcmDataset1 = new ACalMcmDataset();
+            this.aCalDataset = new ACalDataset();
+            this.aCalTimetable = new ACalTimetable();
+            this.staffMappingsBindingSource = new BindingSource(this.components);
+            this.settingsBindingSource = new BindingSource(this.components);
+            this.timetableMappingsBindingSource = new BindingSource(this.components);
+            this.timetableBindingSource = new BindingSource(this.components);
+            this.taskSettingsBindingSource = new BindingSource(this.components);
+            this.staffBindingSource = new BindingSource(this.components);
+            this.termsBindingSource = new BindingSource(this.components);
+            this.timetableSessionsBindingSource = new BindingSource(this.components);
+            this.timetableSessionsBindingSource1 = new BindingSource(this.components);
+            this.timetableCategoriesBindingSource = new BindingSource(this.components);
+            this.yearGroupColoursBindingSource = new BindingSource(this.components);
+
+            this.panTop = new Panel();
+            this.lblWizardStepTitle = new Label();
+            this.lblWizardInstructions = new Label();
+            this.panBottom = new Panel();
+            this.btnNext = new Button();
+            this.btnBack = new Button();
+            this.btnCancel = new Button();
+            this.btnClear = new Button();
+            this.btnHelp = new Button();
+
+            this.panTaskChoices = new Panel();
+            this.termDatesCheckBox = new CheckBox();
+            this.eventsCheckBox = new CheckBox();
+            this.daysCheckBox = new CheckBox();
+            this.individualTimetablesCheckBox = new CheckBox();
+            this.chkUseTemplateForTT = new CheckBox();
+            this.comboBoxForTimetableTemplates = new ComboBox();
+            this.grpImportOptions = new GroupBox();
+            this.panTimetableImportOptions = new Panel();
+            this.optSIMS = new RadioButton();
+            this.optTimeTablerKeithJohnson = new RadioButton();
+            this.optTabulex = new RadioButton();
+            this.optEngage = new RadioButton();
+            this.optOtherTT = new RadioButton();
+
+            this.panDeploymentMethod = new Panel();
+            this.grpDeploymentOptions = new GroupBox();
+            this.optExchange = new RadioButton();
+            this.optDeployToOffice365 = new RadioButton();
+            this.optDeployByEmail = new RadioButton();
+            this.chkCheckForDuplicates2 = new CheckBox();
+
+            this.panBlank = new Panel();
+            this.panTreeView = new Panel();
+            this.treeView1 = new TreeView();
+
+            this.panMapStaffHeadings = new Panel();
+            this.panel1 = new Panel();
+            this.label27 = new Label();
+            this.mappedToEmailComboBox = new ComboBox();
+            this.linkForEmailLabel1 = new Label();
+            this.panStaffCode = new Panel();
+            this.label28 = new Label();
+            this.mappedToStaffCodeComboBox = new ComboBox();
+            this.linkForStaffCodeLabel1 = new Label();
+            this.panStaffID = new Panel();
+            this.mappedToStaffIDComboBox = new ComboBox();
+            this.linkForStaffIDLabel1 = new Label();
+            this.panFullName = new Panel();
+            this.mappedToFullNameComboBox = new ComboBox();
+            this.linkForFullNameLabel1 = new Label();
+            this.panel3 = new Panel();
+            this.fileNameTextBox = new TextBox();
+            this.lastImportedTextBox = new TextBox();
+
+            this.panShowStaffTable = new Panel();
+            this.panStaffDataTop = new Panel();
+            this.chkSelectAll = new CheckBox();
+            this.chkShowOnlySelectedStaff = new CheckBox();
+            this.lblAddressesSelected = new Label();
+            this.staffDataGridView = new DataGridView();
+            this.emailSelectedCheckBoxColumn = new DataGridViewCheckBoxColumn();
+            this.emailTextBoxColumn = new DataGridViewTextBoxColumn();
+            this.staffIdTextBoxColumn = new DataGridViewTextBoxColumn();
+            this.staffCodeTextBoxColumn = new DataGridViewTextBoxColumn();
+            this.staffFullNameTextBoxColumn = new DataGridViewTextBoxColumn();
+            this.HasUpdatesColumn = new DataGridViewCheckBoxColumn();
+
+            this.panMapTimetableLinks = new Panel();
+            this.fieldMappedToFullSessionNameComboBox = new ComboBox();
+            this.linkForFullSessionNameLabel1 = new Label();
+            this.fieldMappedToSubjectComboBox = new ComboBox();
+            this.linkForSubjectLabel1 = new Label();
+            this.fieldMappedToLocationComboBox = new ComboBox();
+            this.linkForLocationLabel1 = new Label();
+            this.fieldMappedtoTeacherComboBox = new ComboBox();
+            this.linkForTeacherLabel1 = new Label();
+            this.panel5 = new Panel();
+            this.fileNameTextBox1 = new TextBox();
+            this.lastImportedTextBox1 = new TextBox();
+
+            this.panShowTTData = new Panel();
+            this.panTTOptions = new Panel();
+            this.optTTShowAll = new RadioButton();
+            this.optTTShowPending = new RadioButton();
+            this.optTTCompletedEntries = new RadioButton();
+            this.lblTTOptionDescription = new Label();
+            this.timetableDataGridView = new DataGridView();
+            this.dataGridViewTextBoxColumn2 = new DataGridViewTextBoxColumn();
+            this.dataGridViewTextBoxColumn3 = new DataGridViewTextBoxColumn();
+            this.Subject = new DataGridViewTextBoxColumn();
+            this.Location = new DataGridViewTextBoxColumn();
+            this.UpdateAction = new DataGridViewTextBoxColumn();
+
+            this.panConnectToExchange = new Panel();
+            this.panLogIn = new Panel();
+            this.label23 = new Label();
+            this.txtEmail = new TextBox();
+            this.label22 = new Label();
+            this.txtPassword = new TextBox();
+            this.btnConnectionOptions = new Button();
+            this.chkUseExchange2007 = new CheckBox();
+            this.panLogInExtra = new Panel();
+            this.label5 = new Label();
+            this.txtUserName = new TextBox();
+            this.label6 = new Label();
+            this.txtDomain = new TextBox();
+            this.chkUseExchangeURL = new CheckBox();
+            this.txtServiceURI = new TextBox();
+            this.chkTrace = new CheckBox();
+            this.panConnectionResponse = new Panel();
+            this.lblResponse = new Label();
+            this.chkCheckForDuplicates = new CheckBox();
+            this.lblExplanationOfCheckForDuplicates = new Label();
+
+            this.panFeedback = new Panel();
+            this.lblCalendarBeingProcessed = new Label();
+            this.txtExchangeActivitySummary = new TextBox();
+
+            this.panSpecifyWhatToDelete = new Panel();
+            this.lblSearchText = new Label();
+            this.txtSearchText = new TextBox();
+            this.lblCategory = new Label();
+            this.categoryComboBox = new ComboBox();
+            this.chkIgnoreCase = new CheckBox();
+            this.chkConfirmDeletions = new CheckBox();
+
+            this.panChooseTimetableInputLayout = new Panel();
+            this.optOneLinePerLesson = new RadioButton();
+            this.optOneLinePerStaffMember = new RadioButton();
+            this.optXML = new RadioButton();
+
+            this.panIdentifyHeadingsFromRowHeader = new Panel();
+            this.label3 = new Label();
+            this.cmbStaffCode = new ComboBox();
+            this.label4 = new Label();
+            this.cmbFirstTTSession = new ComboBox();
+
+            this.panMapSessionTimes = new Panel();
+            this.timetableSessionsDataGridView = new DataGridView();
+            this.dataGridViewTextBoxColumn9 = new DataGridViewTextBoxColumn();
+            this.dataGridViewTextBoxColumn10 = new DataGridViewTextBoxColumn();
+            this.dataGridViewTextBoxColumn11 = new DataGridViewTextBoxColumn();
+            this.importedSessionNameColumn = new DataGridViewComboBoxColumn();
+
+            this.panUpdateDates = new Panel();
+            this.label7 = new Label();
+            this.groupBox1 = new GroupBox();
+            this.optStartTerm = new RadioButton();
+            this.optStartDate = new RadioButton();
+            this.cmbUpdateFrom = new ComboBox();
+            this.dateTimePickerUpdateFrom = new DateTimePicker();
+            this.lblDateFrom = new Label();
+            this.groupBox2 = new GroupBox();
+            this.optEndTerm = new RadioButton();
+            this.optEndDate = new RadioButton();
+            this.cmbUpdateTo = new ComboBox();
+            this.dateTimePickerUpdateTo = new DateTimePicker();
+            this.lblDateTo = new Label();
+
+            this.panColourChoices = new Panel();
+            this.categoriesDataGridView = new DataGridView();
+            this.categoryNameTextBoxColumn = new DataGridViewTextBoxColumn();
+            this.categoryColourComboBoxColumn = new DataGridViewComboBoxColumn();
+            this.yearGroupColoursDataGridView = new DataGridView();
+            this.yearNameTextBoxColumn = new DataGridViewTextBoxColumn();
+            this.yearColourNameComboBoxColumn = new DataGridViewComboBoxColumn();
+
+            this.panDataBaseLogIn = new Panel();
+            this.optGetDataFromMIS = new RadioButton();
+            this.optImportMISFromFile = new RadioButton();
+            this.grpGetDataFromMIS = new GroupBox();
+            this.label2 = new Label();
+            this.txtMISServerName = new TextBox();
+            this.label8 = new Label();
+            this.txtMISdbName = new TextBox();
+            this.lblUser = new Label();
+            this.txtMISUserName = new TextBox();
+            this.lblPassword = new Label();
+            this.txtMISPassword = new TextBox();
+            this.chkShowDBPassword = new CheckBox();
+            this.chkRememberMISPassword = new CheckBox();
+
+            this.SuspendLayout();
+            //
+            // data sources
+            //
+            this.aCalMcmDataset.DataSetName = "ACalMcmDataset";
+            this.aCalMcmDataset1.DataSetName = "ACalMcmDataset";
+            this.aCalDataset.DataSetName = "ACalDataset";
+            this.aCalTimetable.DataSetName = "ACalTimetable";
+            this.taskSettingsBindingSource.DataMember = "TaskSettings";
+            this.taskSettingsBindingSource.DataSource = this.aCalMcmDataset;
+            this.staffMappingsBindingSource.DataMember = "StaffMappings";
+            this.staffMappingsBindingSource.DataSource = this.aCalMcmDataset;
+            this.staffBindingSource.DataMember = "Staff";
+            this.staffBindingSource.DataSource = this.aCalMcmDataset;
+            this.timetableMappingsBindingSource.DataMember = "TimetableMappings";
+            this.timetableMappingsBindingSource.DataSource = this.aCalMcmDataset;
+            this.timetableBindingSource.DataMember = "Timetable";
+            this.timetableBindingSource.DataSource = this.aCalMcmDataset;
+            this.timetableCategoriesBindingSource.DataSource = this.aCalMcmDataset1.CommonCategories;
+            this.yearGroupColoursBindingSource.DataSource = this.aCalMcmDataset1.YearGroupColours;
+            this.settingsBindingSource.DataMember = "Settings";
+            this.settingsBindingSource.DataSource = this.aCalDataset;
+            this.termsBindingSource.DataMember = "Terms";
+            this.termsBindingSource.DataSource = this.aCalDataset;
+            this.timetableSessionsBindingSource.DataMember = "Sessions";
+            this.timetableSessionsBindingSource.DataSource = this.aCalDataset;
+            this.timetableSessionsBindingSource1.DataMember = "TimetableSessions";
+            this.timetableSessionsBindingSource1.DataSource = this.aCalTimetable;
+            this.openFileDialog1.RestoreDirectory = true;
+            //
+            // panTop: step title and instructions
+            //
+            this.panTop.BackColor = Color.White;
+            this.panTop.Controls.Add(this.lblWizardInstructions);
+            this.panTop.Controls.Add(this.lblWizardStepTitle);
+            this.panTop.Dock = DockStyle.Top;
+            this.panTop.Name = "panTop";
+            this.panTop.Padding = new Padding(8, 4, 8, 4);
+            this.panTop.Size = new Size(760, 150);
+            this.lblWizardStepTitle.Dock = DockStyle.Top;
+            this.lblWizardStepTitle.Font = new Font("Microsoft Sans Serif", 11F, FontStyle.Bold);
+            this.lblWizardStepTitle.Name = "lblWizardStepTitle";
+            this.lblWizardStepTitle.Size = new Size(744, 26);
+            this.lblWizardInstructions.Dock = DockStyle.Fill;
+            this.lblWizardInstructions.Name = "lblWizardInstructions";
+            //
+            // panBottom: buttons
+            //
+            this.panBottom.Controls.AddRange(new Control[] { this.btnHelp, this.btnClear, this.btnCancel, this.btnBack, this.btnNext });
+            this.panBottom.Dock = DockStyle.Bottom;
+            this.panBottom.Name = "panBottom";
+            this.panBottom.Size = new Size(760, 44);
+            this.btnHelp.Location = new Point(10, 10);
+            this.btnHelp.Name = "btnHelp";
+            this.btnHelp.Size = new Size(75, 25);
+            this.btnHelp.Text = "&Help";
+            this.btnHelp.Click += new System.EventHandler(this.btnHelp_Click);
+            this.btnClear.Location = new Point(95, 10);
+            this.btnClear.Name = "btnClear";
+            this.btnClear.Size = new Size(75, 25);
+            this.btnClear.Text = "C&lear";
+            this.btnClear.Visible = false;
+            this.btnClear.Click += new System.EventHandler(this.btnClear_Click);
+            this.btnCancel.Anchor = AnchorStyles.Top | AnchorStyles.Right;
+            this.btnCancel.Location = new Point(335, 10);
+            this.btnCancel.Name = "btnCancel";
+            this.btnCancel.Size = new Size(175, 25);
+            this.btnCancel.Text = "&Cancel";
+            this.btnCancel.Visible = false;
+            this.btnCancel.Click += new System.EventHandler(this.btnCancel_Click);
+            this.btnCancel.MouseEnter += new System.EventHandler(this.btnCancel_MouseEnter);
+            this.btnCancel.MouseLeave += new System.EventHandler(this.btnCancel_MouseLeave);
+            this.btnBack.Anchor = AnchorStyles.Top | AnchorStyles.Right;
+            this.btnBack.Location = new Point(590, 10);
+            this.btnBack.Name = "btnBack";
+            this.btnBack.Size = new Size(75, 25);
+            this.btnBack.Text = "&Back";
+            this.btnBack.Click += new System.EventHandler(this.btnBack_Click);
+            this.btnNext.Anchor = AnchorStyles.Top | AnchorStyles.Right;
+            this.btnNext.Location = new Point(675, 10);
+            this.btnNext.Name = "btnNext";
+            this.btnNext.Size = new Size(75, 25);
+            this.btnNext.Text = "&Next";
+            this.btnNext.Click += new System.EventHandler(this.btnNext_Click);
+            //
+            // panTaskChoices: what to create and where the timetable comes from
+            //
+            this.panTaskChoices.Controls.AddRange(new Control[] { this.termDatesCheckBox, this.eventsCheckBox, this.daysCheckBox, this.individualTimetablesCheckBox, this.chkUseTemplateForTT, this.comboBoxForTimetableTemplates, this.grpImportOptions });
+            this.panTaskChoices.Dock = DockStyle.Fill;
+            this.panTaskChoices.Name = "panTaskChoices";
+            this.termDatesCheckBox.DataBindings.Add(new Binding("Checked", this.taskSettingsBindingSource, "TermDates", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.termDatesCheckBox.Location = new Point(20, 10);
+            this.termDatesCheckBox.Name = "termDatesCheckBox";
+            this.termDatesCheckBox.Size = new Size(300, 22);
+            this.termDatesCheckBox.Text = "Term dates";
+            this.eventsCheckBox.DataBindings.Add(new Binding("Checked", this.taskSettingsBindingSource, "Events", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.eventsCheckBox.Location = new Point(20, 34);
+            this.eventsCheckBox.Name = "eventsCheckBox";
+            this.eventsCheckBox.Size = new Size(300, 22);
+            this.eventsCheckBox.Text = "Events";
+            this.daysCheckBox.DataBindings.Add(new Binding("Checked", this.taskSettingsBindingSource, "Days", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.daysCheckBox.Location = new Point(20, 58);
+            this.daysCheckBox.Name = "daysCheckBox";
+            this.daysCheckBox.Size = new Size(300, 22);
+            this.daysCheckBox.Text = "Days of the cycle";
+            this.individualTimetablesCheckBox.DataBindings.Add(new Binding("Checked", this.taskSettingsBindingSource, "IndividualTimetables", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.individualTimetablesCheckBox.Location = new Point(20, 82);
+            this.individualTimetablesCheckBox.Name = "individualTimetablesCheckBox";
+            this.individualTimetablesCheckBox.Size = new Size(300, 22);
+            this.individualTimetablesCheckBox.Text = "Individual timetables";
+            this.individualTimetablesCheckBox.CheckedChanged += new System.EventHandler(this.individualTimetablesCheckBox_CheckedChanged);
+            this.chkUseTemplateForTT.Location = new Point(360, 10);
+            this.chkUseTemplateForTT.Name = "chkUseTemplateForTT";
+            this.chkUseTemplateForTT.Size = new Size(380, 22);
+            this.chkUseTemplateForTT.Text = "Use an Outlook template for the body of timetable appointments";
+            this.chkUseTemplateForTT.CheckedChanged += new System.EventHandler(this.chkUseTemplateForTT_CheckedChanged);
+            this.comboBoxForTimetableTemplates.DropDownStyle = ComboBoxStyle.DropDownList;
+            this.comboBoxForTimetableTemplates.Location = new Point(380, 36);
+            this.comboBoxForTimetableTemplates.Name = "comboBoxForTimetableTemplates";
+            this.comboBoxForTimetableTemplates.Size = new Size(300, 21);
+            this.comboBoxForTimetableTemplates.Visible = false;
+            this.comboBoxForTimetableTemplates.SelectedValueChanged += new System.EventHandler(this.comboBoxForTimetableTemplates_SelectedValueChanged);
+            this.grpImportOptions.Controls.Add(this.panTimetableImportOptions);
+            this.grpImportOptions.Location = new Point(20, 115);
+            this.grpImportOptions.Name = "grpImportOptions";
+            this.grpImportOptions.Size = new Size(440, 165);
+            this.grpImportOptions.Text = "Import timetable data from";
+            this.panTimetableImportOptions.Controls.AddRange(new Control[] { this.optSIMS, this.optTimeTablerKeithJohnson, this.optTabulex, this.optEngage, this.optOtherTT });
+            this.panTimetableImportOptions.Dock = DockStyle.Fill;
+            this.panTimetableImportOptions.Name = "panTimetableImportOptions";
+            this.optSIMS.Location = new Point(10, 4);
+            this.optSIMS.Name = "optSIMS";
+            this.optSIMS.Size = new Size(400, 22);
+            this.optSIMS.Text = "SIMS (XML export)";
+            this.optSIMS.CheckedChanged += new System.EventHandler(this.optTimetableImport_CheckedChanged);
+            this.optTimeTablerKeithJohnson.Location = new Point(10, 28);
+            this.optTimeTablerKeithJohnson.Name = "optTimeTablerKeithJohnson";
+            this.optTimeTablerKeithJohnson.Size = new Size(400, 22);
+            this.optTimeTablerKeithJohnson.Text = "TimeTabler (XML export)";
+            this.optTimeTablerKeithJohnson.CheckedChanged += new System.EventHandler(this.optTimetableImport_CheckedChanged);
+            this.optTabulex.Location = new Point(10, 52);
+            this.optTabulex.Name = "optTabulex";
+            this.optTabulex.Size = new Size(400, 22);
+            this.optTabulex.Text = "Tabulex (CSV export)";
+            this.optTabulex.CheckedChanged += new System.EventHandler(this.optTimetableImport_CheckedChanged);
+            this.optEngage.Location = new Point(10, 76);
+            this.optEngage.Name = "optEngage";
+            this.optEngage.Size = new Size(400, 22);
+            this.optEngage.Text = "Engage";
+            this.optEngage.CheckedChanged += new System.EventHandler(this.optTimetableImport_CheckedChanged);
+            this.optOtherTT.Location = new Point(10, 100);
+            this.optOtherTT.Name = "optOtherTT";
+            this.optOtherTT.Size = new Size(400, 22);
+            this.optOtherTT.Text = "Other systems (CSV or XML)";
+            this.optOtherTT.CheckedChanged += new System.EventHandler(this.optTimetableImport_CheckedChanged);
+            //
+            // panDeploymentMethod
+            //
+            this.panDeploymentMethod.Controls.Add(this.grpDeploymentOptions);
+            this.panDeploymentMethod.Dock = DockStyle.Fill;
+            this.panDeploymentMethod.Name = "panDeploymentMethod";
+            this.grpDeploymentOptions.Controls.AddRange(new Control[] { this.optExchange, this.optDeployToOffice365, this.optDeployByEmail, this.chkCheckForDuplicates2 });
+            this.grpDeploymentOptions.Location = new Point(20, 10);
+            this.grpDeploymentOptions.Name = "grpDeploymentOptions";
+            this.grpDeploymentOptions.Size = new Size(440, 130);
+            this.grpDeploymentOptions.Text = "Deployment method";
+            this.optExchange.Location = new Point(14, 22);
+            this.optExchange.Name = "optExchange";
+            this.optExchange.Size = new Size(400, 22);
+            this.optExchange.Text = "Deploy to Exchange";
+            this.optExchange.CheckedChanged += new System.EventHandler(this.optMethod_CheckedChanged);
+            this.optDeployToOffice365.Location = new Point(14, 46);
+            this.optDeployToOffice365.Name = "optDeployToOffice365";
+            this.optDeployToOffice365.Size = new Size(400, 22);
+            this.optDeployToOffice365.Text = "Deploy to Office365";
+            this.optDeployToOffice365.CheckedChanged += new System.EventHandler(this.optMethod_CheckedChanged);
+            this.chkCheckForDuplicates2.Location = new Point(34, 68);
+            this.chkCheckForDuplicates2.Name = "chkCheckForDuplicates2";
+            this.chkCheckForDuplicates2.Size = new Size(380, 22);
+            this.chkCheckForDuplicates2.Text = "Check for duplicates";
+            this.chkCheckForDuplicates2.Visible = false;
+            this.optDeployByEmail.Location = new Point(14, 92);
+            this.optDeployByEmail.Name = "optDeployByEmail";
+            this.optDeployByEmail.Size = new Size(400, 22);
+            this.optDeployByEmail.Text = "Deploy via email";
+            this.optDeployByEmail.CheckedChanged += new System.EventHandler(this.optMethod_CheckedChanged);
+            //
+            // panBlank, panTreeView
+            //
+            this.panBlank.Dock = DockStyle.Fill;
+            this.panBlank.Name = "panBlank";
+            this.panTreeView.Controls.Add(this.treeView1);
+            this.panTreeView.Dock = DockStyle.Fill;
+            this.panTreeView.Name = "panTreeView";
+            this.treeView1.CheckBoxes = true;
+            this.treeView1.Dock = DockStyle.Fill;
+            this.treeView1.Name = "treeView1";
+            //
+            // panMapStaffHeadings: one row per Academic Calendar field
+            //
+            this.panMapStaffHeadings.Controls.AddRange(new Control[] { this.panel3, this.panFullName, this.panStaffID, this.panStaffCode, this.panel1 });
+            this.panMapStaffHeadings.Dock = DockStyle.Fill;
+            this.panMapStaffHeadings.Name = "panMapStaffHeadings";
+            this.panel1.Controls.AddRange(new Control[] { this.label27, this.mappedToEmailComboBox, this.linkForEmailLabel1 });
+            this.panel1.Dock = DockStyle.Top;
+            this.panel1.Name = "panel1";
+            this.panel1.Size = new Size(760, 32);
+            this.label27.Location = new Point(20, 8);
+            this.label27.Name = "label27";
+            this.label27.Size = new Size(110, 18);
+            this.label27.Text = "Email address";
+            this.mappedToEmailComboBox.Location = new Point(140, 5);
+            this.mappedToEmailComboBox.Name = "mappedToEmailComboBox";
+            this.mappedToEmailComboBox.Size = new Size(250, 21);
+            this.mappedToEmailComboBox.SelectedIndexChanged += new System.EventHandler(this.mappedToEmailComboBox_SelectedIndexChanged);
+            this.linkForEmailLabel1.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LinkForEmail", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.linkForEmailLabel1.Location = new Point(400, 8);
+            this.linkForEmailLabel1.Name = "linkForEmailLabel1";
+            this.linkForEmailLabel1.Size = new Size(340, 18);
+            this.panStaffCode.Controls.AddRange(new Control[] { this.label28, this.mappedToStaffCodeComboBox, this.linkForStaffCodeLabel1 });
+            this.panStaffCode.Dock = DockStyle.Top;
+            this.panStaffCode.Name = "panStaffCode";
+            this.panStaffCode.Size = new Size(760, 32);
+            this.label28.Location = new Point(20, 8);
+            this.label28.Name = "label28";
+            this.label28.Size = new Size(110, 18);
+            this.label28.Text = "Staff code";
+            this.mappedToStaffCodeComboBox.Location = new Point(140, 5);
+            this.mappedToStaffCodeComboBox.Name = "mappedToStaffCodeComboBox";
+            this.mappedToStaffCodeComboBox.Size = new Size(250, 21);
+            this.mappedToStaffCodeComboBox.SelectedIndexChanged += new System.EventHandler(this.mappedToStaffCodeComboBox_SelectedIndexChanged);
+            this.linkForStaffCodeLabel1.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LinkForStaffCode", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.linkForStaffCodeLabel1.Location = new Point(400, 8);
+            this.linkForStaffCodeLabel1.Name = "linkForStaffCodeLabel1";
+            this.linkForStaffCodeLabel1.Size = new Size(340, 18);
+            this.panStaffID.Controls.AddRange(new Control[] { new Label { Location = new Point(20, 8), Size = new Size(110, 18), Text = "Staff ID" }, this.mappedToStaffIDComboBox, this.linkForStaffIDLabel1 });
+            this.panStaffID.Dock = DockStyle.Top;
+            this.panStaffID.Name = "panStaffID";
+            this.panStaffID.Size = new Size(760, 32);
+            this.mappedToStaffIDComboBox.Location = new Point(140, 5);
+            this.mappedToStaffIDComboBox.Name = "mappedToStaffIDComboBox";
+            this.mappedToStaffIDComboBox.Size = new Size(250, 21);
+            this.mappedToStaffIDComboBox.SelectedIndexChanged += new System.EventHandler(this.mappedToStaffIDComboBox_SelectedIndexChanged);
+            this.linkForStaffIDLabel1.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LinkForStaffID", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.linkForStaffIDLabel1.Location = new Point(400, 8);
+            this.linkForStaffIDLabel1.Name = "linkForStaffIDLabel1";
+            this.linkForStaffIDLabel1.Size = new Size(340, 18);
+            this.panFullName.Controls.AddRange(new Control[] { new Label { Location = new Point(20, 8), Size = new Size(110, 18), Text = "Full name" }, this.mappedToFullNameComboBox, this.linkForFullNameLabel1 });
+            this.panFullName.Dock = DockStyle.Top;
+            this.panFullName.Name = "panFullName";
+            this.panFullName.Size = new Size(760, 32);
+            this.mappedToFullNameComboBox.Location = new Point(140, 5);
+            this.mappedToFullNameComboBox.Name = "mappedToFullNameComboBox";
+            this.mappedToFullNameComboBox.Size = new Size(250, 21);
+            this.mappedToFullNameComboBox.SelectedIndexChanged += new System.EventHandler(this.mappedToFullNameComboBox_SelectedIndexChanged);
+            this.linkForFullNameLabel1.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LinkForFullName", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.linkForFullNameLabel1.Location = new Point(400, 8);
+            this.linkForFullNameLabel1.Name = "linkForFullNameLabel1";
+            this.linkForFullNameLabel1.Size = new Size(340, 18);
+            this.panel3.Controls.AddRange(new Control[] { this.fileNameTextBox, this.lastImportedTextBox });
+            this.panel3.Dock = DockStyle.Top;
+            this.panel3.Name = "panel3";
+            this.panel3.Size = new Size(760, 32);
+            this.fileNameTextBox.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "FileName", true));
+            this.fileNameTextBox.Location = new Point(140, 5);
+            this.fileNameTextBox.Name = "fileNameTextBox";
+            this.fileNameTextBox.ReadOnly = true;
+            this.fileNameTextBox.Size = new Size(400, 20);
+            this.lastImportedTextBox.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LastImported", true));
+            this.lastImportedTextBox.Location = new Point(550, 5);
+            this.lastImportedTextBox.Name = "lastImportedTextBox";
+            this.lastImportedTextBox.ReadOnly = true;
+            this.lastImportedTextBox.Size = new Size(190, 20);
+            //
+            // panShowStaffTable
+            //
+            this.panShowStaffTable.Controls.Add(this.staffDataGridView);
+            this.panShowStaffTable.Controls.Add(this.panStaffDataTop);
+            this.panShowStaffTable.Dock = DockStyle.Fill;
+            this.panShowStaffTable.Name = "panShowStaffTable";
+            this.panStaffDataTop.Controls.AddRange(new Control[] { this.chkSelectAll, this.chkShowOnlySelectedStaff, this.lblAddressesSelected });
+            this.panStaffDataTop.Dock = DockStyle.Top;
+            this.panStaffDataTop.Name = "panStaffDataTop";
+            this.panStaffDataTop.Size = new Size(760, 30);
+            this.chkSelectAll.Location = new Point(10, 5);
+            this.chkSelectAll.Name = "chkSelectAll";
+            this.chkSelectAll.Size = new Size(120, 22);
+            this.chkSelectAll.Text = "Select all";
+            this.chkSelectAll.CheckedChanged += new System.EventHandler(this.chkSelectAll_CheckedChanged);
+            this.chkShowOnlySelectedStaff.Location = new Point(140, 5);
+            this.chkShowOnlySelectedStaff.Name = "chkShowOnlySelectedStaff";
+            this.chkShowOnlySelectedStaff.Size = new Size(200, 22);
+            this.chkShowOnlySelectedStaff.Text = "Show only selected staff";
+            this.chkShowOnlySelectedStaff.CheckedChanged += new System.EventHandler(this.chkShowOnlySelectedStaff_CheckedChanged);
+            this.lblAddressesSelected.Location = new Point(360, 8);
+            this.lblAddressesSelected.Name = "lblAddressesSelected";
+            this.lblAddressesSelected.Size = new Size(200, 18);
+            this.staffDataGridView.AutoGenerateColumns = false;
+            this.staffDataGridView.Columns.AddRange(new DataGridViewColumn[] { this.emailSelectedCheckBoxColumn, this.emailTextBoxColumn, this.staffIdTextBoxColumn, this.staffCodeTextBoxColumn, this.staffFullNameTextBoxColumn, this.HasUpdatesColumn });
+            this.staffDataGridView.DataSource = this.staffBindingSource;
+            this.staffDataGridView.Dock = DockStyle.Fill;
+            this.staffDataGridView.Name = "staffDataGridView";
+            this.staffDataGridView.CellFormatting += new DataGridViewCellFormattingEventHandler(this.staffDataGridView_CellFormatting);
+            this.staffDataGridView.CellValidated += new DataGridViewCellEventHandler(this.staffDataGridView_CellValidated);
+            this.staffDataGridView.KeyPress += new KeyPressEventHandler(this.staffDataGridView_KeyPress);
+            this.emailSelectedCheckBoxColumn.DataPropertyName = "Selected";
+            this.emailSelectedCheckBoxColumn.HeaderText = "Selected";
+            this.emailSelectedCheckBoxColumn.Name = "emailSelectedCheckBoxColumn";
+            this.emailTextBoxColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill;
+            this.emailTextBoxColumn.DataPropertyName = "Email";
+            this.emailTextBoxColumn.HeaderText = "Email";
+            this.emailTextBoxColumn.Name = "emailTextBoxColumn";
+            this.staffIdTextBoxColumn.DataPropertyName = "StaffID";
+            this.staffIdTextBoxColumn.HeaderText = "Staff ID";
+            this.staffIdTextBoxColumn.Name = "staffIdTextBoxColumn";
+            this.staffCodeTextBoxColumn.DataPropertyName = "StaffCode";
+            this.staffCodeTextBoxColumn.HeaderText = "Staff code";
+            this.staffCodeTextBoxColumn.Name = "staffCodeTextBoxColumn";
+            this.staffFullNameTextBoxColumn.DataPropertyName = "FullName";
+            this.staffFullNameTextBoxColumn.HeaderText = "Full name";
+            this.staffFullNameTextBoxColumn.Name = "staffFullNameTextBoxColumn";
+            this.HasUpdatesColumn.DataPropertyName = "HasUpdates";
+            this.HasUpdatesColumn.HeaderText = "Has updates";
+            this.HasUpdatesColumn.Name = "HasUpdatesColumn";
+            //
+            // panMapTimetableLinks: one row per timetable field
+            //
+            this.panMapTimetableLinks.Controls.AddRange(new Control[] {
+                new Label { Location = new Point(20, 13), Size = new Size(110, 18), Text = "Session" }, this.fieldMappedToFullSessionNameComboBox, this.linkForFullSessionNameLabel1,
+                new Label { Location = new Point(20, 45), Size = new Size(110, 18), Text = "Subject / class" }, this.fieldMappedToSubjectComboBox, this.linkForSubjectLabel1,
+                new Label { Location = new Point(20, 77), Size = new Size(110, 18), Text = "Location" }, this.fieldMappedToLocationComboBox, this.linkForLocationLabel1,
+                new Label { Location = new Point(20, 109), Size = new Size(110, 18), Text = "Teacher" }, this.fieldMappedtoTeacherComboBox, this.linkForTeacherLabel1,
+                this.panel5 });
+            this.panMapTimetableLinks.Dock = DockStyle.Fill;
+            this.panMapTimetableLinks.Name = "panMapTimetableLinks";
+            this.fieldMappedToFullSessionNameComboBox.Location = new Point(140, 10);
+            this.fieldMappedToFullSessionNameComboBox.Name = "fieldMappedToFullSessionNameComboBox";
+            this.fieldMappedToFullSessionNameComboBox.Size = new Size(250, 21);
+            this.fieldMappedToFullSessionNameComboBox.SelectedIndexChanged += new System.EventHandler(this.filedMappedToFullSessionNameComboBox_SelectedIndexChanged);
+            this.linkForFullSessionNameLabel1.DataBindings.Add(new Binding("Text", this.timetableMappingsBindingSource, "LinkForFullSessionName", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.linkForFullSessionNameLabel1.Location = new Point(400, 13);
+            this.linkForFullSessionNameLabel1.Name = "linkForFullSessionNameLabel1";
+            this.linkForFullSessionNameLabel1.Size = new Size(340, 18);
+            this.fieldMappedToSubjectComboBox.Location = new Point(140, 42);
+            this.fieldMappedToSubjectComboBox.Name = "fieldMappedToSubjectComboBox";
+            this.fieldMappedToSubjectComboBox.Size = new Size(250, 21);
+            this.fieldMappedToSubjectComboBox.SelectedIndexChanged += new System.EventHandler(this.fieldMappedToSubjectComboBox_SelectedIndexChanged);
+            this.linkForSubjectLabel1.DataBindings.Add(new Binding("Text", this.timetableMappingsBindingSource, "LinkForSubject", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.linkForSubjectLabel1.Location = new Point(400, 45);
+            this.linkForSubjectLabel1.Name = "linkForSubjectLabel1";
+            this.linkForSubjectLabel1.Size = new Size(340, 18);
+            this.fieldMappedToLocationComboBox.Location = new Point(140, 74);
+            this.fieldMappedToLocationComboBox.Name = "fieldMappedToLocationComboBox";
+            this.fieldMappedToLocationComboBox.Size = new Size(250, 21);
+            this.fieldMappedToLocationComboBox.SelectedIndexChanged += new System.EventHandler(this.fieldMappedToLocationComboBox_SelectedIndexChanged);
+            this.linkForLocationLabel1.DataBindings.Add(new Binding("Text", this.timetableMappingsBindingSource, "LinkForLocation", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.linkForLocationLabel1.Location = new Point(400, 77);
+            this.linkForLocationLabel1.Name = "linkForLocationLabel1";
+            this.linkForLocationLabel1.Size = new Size(340, 18);
+            this.fieldMappedtoTeacherComboBox.Location = new Point(140, 106);
+            this.fieldMappedtoTeacherComboBox.Name = "fieldMappedtoTeacherComboBox";
+            this.fieldMappedtoTeacherComboBox.Size = new Size(250, 21);
+            this.fieldMappedtoTeacherComboBox.SelectedIndexChanged += new System.EventHandler(this.fieldMappedtoTeacherComboBox_SelectedIndexChanged);
+            this.linkForTeacherLabel1.DataBindings.Add(new Binding("Text", this.timetableMappingsBindingSource, "LinkForTeacher", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.linkForTeacherLabel1.Location = new Point(400, 109);
+            this.linkForTeacherLabel1.Name = "linkForTeacherLabel1";
+            this.linkForTeacherLabel1.Size = new Size(340, 18);
+            this.panel5.Controls.AddRange(new Control[] { this.fileNameTextBox1, this.lastImportedTextBox1 });
+            this.panel5.Location = new Point(0, 140);
+            this.panel5.Name = "panel5";
+            this.panel5.Size = new Size(760, 32);
+            this.fileNameTextBox1.DataBindings.Add(new Binding("Text", this.timetableMappingsBindingSource, "FileName", true));
+            this.fileNameTextBox1.Location = new Point(140, 5);
+            this.fileNameTextBox1.Name = "fileNameTextBox1";
+            this.fileNameTextBox1.ReadOnly = true;
+            this.fileNameTextBox1.Size = new Size(400, 20);
+            this.lastImportedTextBox1.DataBindings.Add(new Binding("Text", this.timetableMappingsBindingSource, "LastImported", true));
+            this.lastImportedTextBox1.Location = new Point(550, 5);
+            this.lastImportedTextBox1.Name = "lastImportedTextBox1";
+            this.lastImportedTextBox1.ReadOnly = true;
+            this.lastImportedTextBox1.Size = new Size(190, 20);
+            //
+            // panShowTTData
+            //
+            this.panShowTTData.Controls.Add(this.timetableDataGridView);
+            this.panShowTTData.Controls.Add(this.panTTOptions);
+            this.panShowTTData.Dock = DockStyle.Fill;
+            this.panShowTTData.Name = "panShowTTData";
+            this.panTTOptions.Controls.AddRange(new Control[] { this.optTTShowAll, this.optTTShowPending, this.optTTCompletedEntries, this.lblTTOptionDescription });
+            this.panTTOptions.Dock = DockStyle.Top;
+            this.panTTOptions.Name = "panTTOptions";
+            this.panTTOptions.Size = new Size(760, 50);
+            this.optTTShowAll.Location = new Point(10, 4);
+            this.optTTShowAll.Name = "optTTShowAll";
+            this.optTTShowAll.Size = new Size(120, 22);
+            this.optTTShowAll.Text = "Show all";
+            this.optTTShowPending.Location = new Point(140, 4);
+            this.optTTShowPending.Name = "optTTShowPending";
+            this.optTTShowPending.Size = new Size(140, 22);
+            this.optTTShowPending.Text = "Show pending";
+            this.optTTCompletedEntries.Location = new Point(290, 4);
+            this.optTTCompletedEntries.Name = "optTTCompletedEntries";
+            this.optTTCompletedEntries.Size = new Size(160, 22);
+            this.optTTCompletedEntries.Text = "Show completed";
+            this.lblTTOptionDescription.Location = new Point(10, 28);
+            this.lblTTOptionDescription.Name = "lblTTOptionDescription";
+            this.lblTTOptionDescription.Size = new Size(730, 18);
+            this.timetableDataGridView.AutoGenerateColumns = false;
+            this.timetableDataGridView.Columns.AddRange(new DataGridViewColumn[] { this.dataGridViewTextBoxColumn2, this.dataGridViewTextBoxColumn3, this.Subject, this.Location, this.UpdateAction });
+            this.timetableDataGridView.DataSource = this.timetableBindingSource;
+            this.timetableDataGridView.Dock = DockStyle.Fill;
+            this.timetableDataGridView.Name = "timetableDataGridView";
+            this.timetableDataGridView.CellFormatting += new DataGridViewCellFormattingEventHandler(this.timetableDataGridView_CellFormatting);
+            this.dataGridViewTextBoxColumn2.DataPropertyName = "Teacher";
+            this.dataGridViewTextBoxColumn2.HeaderText = "Teacher";
+            this.dataGridViewTextBoxColumn2.Name = "dataGridViewTextBoxColumn2";
+            this.dataGridViewTextBoxColumn3.DataPropertyName = "Session";
+            this.dataGridViewTextBoxColumn3.HeaderText = "Session";
+            this.dataGridViewTextBoxColumn3.Name = "dataGridViewTextBoxColumn3";
+            this.Subject.DataPropertyName = "Subject";
+            this.Subject.HeaderText = "Subject";
+            this.Subject.Name = "Subject";
+            this.Location.DataPropertyName = "Location";
+            this.Location.HeaderText = "Location";
+            this.Location.Name = "Location";
+            this.UpdateAction.DataPropertyName = "UpdateAction";
+            this.UpdateAction.HeaderText = "Status";
+            this.UpdateAction.Name = "UpdateAction";
+            //
+            // panConnectToExchange: log-in, extra options, response
+            //
+            this.panConnectToExchange.Controls.Add(this.panConnectionResponse);
+            this.panConnectToExchange.Controls.Add(this.panLogInExtra);
+            this.panConnectToExchange.Controls.Add(this.panLogIn);
+            this.panConnectToExchange.Dock = DockStyle.Fill;
+            this.panConnectToExchange.Name = "panConnectToExchange";
+            this.panLogIn.Controls.AddRange(new Control[] { this.label23, this.txtEmail, this.label22, this.txtPassword, this.btnConnectionOptions, this.chkUseExchange2007 });
+            this.panLogIn.Dock = DockStyle.Top;
+            this.panLogIn.Name = "panLogIn";
+            this.panLogIn.Size = new Size(760, 66);
+            this.label23.Location = new Point(20, 9);
+            this.label23.Name = "label23";
+            this.label23.Size = new Size(110, 18);
+            this.label23.Text = "Email address";
+            this.txtEmail.Location = new Point(140, 6);
+            this.txtEmail.Name = "txtEmail";
+            this.txtEmail.Size = new Size(300, 20);
+            this.label22.Location = new Point(20, 37);
+            this.label22.Name = "label22";
+            this.label22.Size = new Size(110, 18);
+            this.label22.Text = "Password";
+            this.txtPassword.Location = new Point(140, 34);
+            this.txtPassword.Name = "txtPassword";
+            this.txtPassword.Size = new Size(300, 20);
+            this.txtPassword.UseSystemPasswordChar = true;
+            this.btnConnectionOptions.Location = new Point(460, 5);
+            this.btnConnectionOptions.Name = "btnConnectionOptions";
+            this.btnConnectionOptions.Size = new Size(110, 23);
+            this.btnConnectionOptions.Text = "Show options";
+            this.btnConnectionOptions.Click += new System.EventHandler(this.btnConnectionOptions_Click);
+            this.chkUseExchange2007.Location = new Point(460, 35);
+            this.chkUseExchange2007.Name = "chkUseExchange2007";
+            this.chkUseExchange2007.Size = new Size(200, 22);
+            this.chkUseExchange2007.Text = "Exchange 2007";
+            this.panLogInExtra.Controls.AddRange(new Control[] { this.label5, this.txtUserName, this.label6, this.txtDomain, this.chkUseExchangeURL, this.txtServiceURI, this.chkTrace });
+            this.panLogInExtra.Dock = DockStyle.Top;
+            this.panLogInExtra.Name = "panLogInExtra";
+            this.panLogInExtra.Size = new Size(760, 90);
+            this.panLogInExtra.Visible = false;
+            this.label5.Location = new Point(20, 9);
+            this.label5.Name = "label5";
+            this.label5.Size = new Size(110, 18);
+            this.label5.Text = "User name";
+            this.txtUserName.Location = new Point(140, 6);
+            this.txtUserName.Name = "txtUserName";
+            this.txtUserName.Size = new Size(200, 20);
+            this.label6.Location = new Point(360, 9);
+            this.label6.Name = "label6";
+            this.label6.Size = new Size(60, 18);
+            this.label6.Text = "Domain";
+            this.txtDomain.Location = new Point(430, 6);
+            this.txtDomain.Name = "txtDomain";
+            this.txtDomain.Size = new Size(200, 20);
+            this.chkUseExchangeURL.Location = new Point(20, 34);
+            this.chkUseExchangeURL.Name = "chkUseExchangeURL";
+            this.chkUseExchangeURL.Size = new Size(180, 22);
+            this.chkUseExchangeURL.Text = "Use this Exchange URL";
+            this.chkUseExchangeURL.CheckedChanged += new System.EventHandler(this.chkUseExchangeURL_CheckedChanged);
+            this.txtServiceURI.Enabled = false;
+            this.txtServiceURI.Location = new Point(210, 34);
+            this.txtServiceURI.Name = "txtServiceURI";
+            this.txtServiceURI.Size = new Size(420, 20);
+            this.chkTrace.Location = new Point(20, 60);
+            this.chkTrace.Name = "chkTrace";
+            this.chkTrace.Size = new Size(180, 22);
+            this.chkTrace.Text = "Trace";
+            this.panConnectionResponse.Controls.Add(this.lblExplanationOfCheckForDuplicates);
+            this.panConnectionResponse.Controls.Add(this.chkCheckForDuplicates);
+            this.panConnectionResponse.Controls.Add(this.lblResponse);
+            this.panConnectionResponse.Dock = DockStyle.Fill;
+            this.panConnectionResponse.Name = "panConnectionResponse";
+            this.lblResponse.Dock = DockStyle.Top;
+            this.lblResponse.Name = "lblResponse";
+            this.lblResponse.Size = new Size(760, 60);
+            this.chkCheckForDuplicates.Dock = DockStyle.Top;
+            this.chkCheckForDuplicates.Name = "chkCheckForDuplicates";
+            this.chkCheckForDuplicates.Size = new Size(760, 24);
+            this.chkCheckForDuplicates.Text = "Check for duplicates";
+            this.chkCheckForDuplicates.Visible = false;
+            this.lblExplanationOfCheckForDuplicates.Dock = DockStyle.Fill;
+            this.lblExplanationOfCheckForDuplicates.Name = "lblExplanationOfCheckForDuplicates";
+            this.lblExplanationOfCheckForDuplicates.Text = resources.GetString("lblExplanationOfCheckForDuplicates.Text");
+            this.lblExplanationOfCheckForDuplicates.Visible = false;
+            //
+            // panFeedback
+            //
+            this.panFeedback.Controls.Add(this.txtExchangeActivitySummary);
+            this.panFeedback.Controls.Add(this.lblCalendarBeingProcessed);
+            this.panFeedback.Dock = DockStyle.Fill;
+            this.panFeedback.Name = "panFeedback";
+            this.lblCalendarBeingProcessed.Dock = DockStyle.Top;
+            this.lblCalendarBeingProcessed.Name = "lblCalendarBeingProcessed";
+            this.lblCalendarBeingProcessed.Size = new Size(760, 24);
+            this.txtExchangeActivitySummary.Dock = DockStyle.Fill;
+            this.txtExchangeActivitySummary.Multiline = true;
+            this.txtExchangeActivitySummary.Name = "txtExchangeActivitySummary";
+            this.txtExchangeActivitySummary.ReadOnly = true;
+            this.txtExchangeActivitySummary.ScrollBars = ScrollBars.Vertical;
+            //
+            // panSpecifyWhatToDelete
+            //
+            this.panSpecifyWhatToDelete.Controls.AddRange(new Control[] { this.lblSearchText, this.txtSearchText, this.lblCategory, this.categoryComboBox, this.chkIgnoreCase, this.chkConfirmDeletions });
+            this.panSpecifyWhatToDelete.Dock = DockStyle.Fill;
+            this.panSpecifyWhatToDelete.Name = "panSpecifyWhatToDelete";
+            this.lblSearchText.Location = new Point(20, 13);
+            this.lblSearchText.Name = "lblSearchText";
+            this.lblSearchText.Size = new Size(110, 18);
+            this.lblSearchText.Text = "Subject text";
+            this.txtSearchText.Location = new Point(140, 10);
+            this.txtSearchText.Name = "txtSearchText";
+            this.txtSearchText.Size = new Size(300, 20);
+            this.lblCategory.Location = new Point(20, 45);
+            this.lblCategory.Name = "lblCategory";
+            this.lblCategory.Size = new Size(110, 18);
+            this.lblCategory.Text = "Category";
+            this.categoryComboBox.Location = new Point(140, 42);
+            this.categoryComboBox.Name = "categoryComboBox";
+            this.categoryComboBox.Size = new Size(300, 21);
+            this.chkIgnoreCase.Location = new Point(140, 74);
+            this.chkIgnoreCase.Name = "chkIgnoreCase";
+            this.chkIgnoreCase.Size = new Size(300, 22);
+            this.chkIgnoreCase.Text = "Ignore case";
+            this.chkConfirmDeletions.Location = new Point(140, 100);
+            this.chkConfirmDeletions.Name = "chkConfirmDeletions";
+            this.chkConfirmDeletions.Size = new Size(300, 22);
+            this.chkConfirmDeletions.Text = "Confirm each deletion";
+            //
+            // panChooseTimetableInputLayout
+            //
+            this.panChooseTimetableInputLayout.Controls.AddRange(new Control[] { this.optOneLinePerLesson, this.optOneLinePerStaffMember, this.optXML });
+            this.panChooseTimetableInputLayout.Dock = DockStyle.Fill;
+            this.panChooseTimetableInputLayout.Name = "panChooseTimetableInputLayout";
+            this.optOneLinePerLesson.Location = new Point(20, 10);
+            this.optOneLinePerLesson.Name = "optOneLinePerLesson";
+            this.optOneLinePerLesson.Size = new Size(500, 22);
+            this.optOneLinePerLesson.Text = "CSV file with one line per lesson";
+            this.optOneLinePerLesson.CheckedChanged += new System.EventHandler(this.optTimetableImportLayout_CheckedChanged);
+            this.optOneLinePerStaffMember.Location = new Point(20, 36);
+            this.optOneLinePerStaffMember.Name = "optOneLinePerStaffMember";
+            this.optOneLinePerStaffMember.Size = new Size(500, 22);
+            this.optOneLinePerStaffMember.Text = "CSV file with one line per member of staff";
+            this.optOneLinePerStaffMember.CheckedChanged += new System.EventHandler(this.optTimetableImportLayout_CheckedChanged);
+            this.optXML.Location = new Point(20, 62);
+            this.optXML.Name = "optXML";
+            this.optXML.Size = new Size(500, 22);
+            this.optXML.Text = "XML file";
+            this.optXML.CheckedChanged += new System.EventHandler(this.optTimetableImportLayout_CheckedChanged);
+            //
+            // panIdentifyHeadingsFromRowHeader
+            //
+            this.panIdentifyHeadingsFromRowHeader.Controls.AddRange(new Control[] { this.label3, this.cmbStaffCode, this.label4, this.cmbFirstTTSession });
+            this.panIdentifyHeadingsFromRowHeader.Dock = DockStyle.Fill;
+            this.panIdentifyHeadingsFromRowHeader.Name = "panIdentifyHeadingsFromRowHeader";
+            this.label3.Location = new Point(20, 13);
+            this.label3.Name = "label3";
+            this.label3.Size = new Size(150, 18);
+            this.label3.Text = "Staff code column";
+            this.cmbStaffCode.DropDownStyle = ComboBoxStyle.DropDownList;
+            this.cmbStaffCode.Location = new Point(180, 10);
+            this.cmbStaffCode.Name = "cmbStaffCode";
+            this.cmbStaffCode.Size = new Size(250, 21);
+            this.cmbStaffCode.SelectedIndexChanged += new System.EventHandler(this.cmbStaffCode_SelectedIndexChanged);
+            this.label4.Location = new Point(20, 45);
+            this.label4.Name = "label4";
+            this.label4.Size = new Size(150, 18);
+            this.label4.Text = "First session column";
+            this.cmbFirstTTSession.DropDownStyle = ComboBoxStyle.DropDownList;
+            this.cmbFirstTTSession.Location = new Point(180, 42);
+            this.cmbFirstTTSession.Name = "cmbFirstTTSession";
+            this.cmbFirstTTSession.Size = new Size(250, 21);
+            this.cmbFirstTTSession.SelectedIndexChanged += new System.EventHandler(this.cmbFirstTTSession_SelectedIndexChanged);
+            //
+            // panMapSessionTimes: ACal sessions against imported session names
+            //
+            this.panMapSessionTimes.Controls.Add(this.timetableSessionsDataGridView);
+            this.panMapSessionTimes.Dock = DockStyle.Fill;
+            this.panMapSessionTimes.Name = "panMapSessionTimes";
+            this.timetableSessionsDataGridView.AllowUserToAddRows = false;
+            this.timetableSessionsDataGridView.AllowUserToDeleteRows = false;
+            this.timetableSessionsDataGridView.AutoGenerateColumns = false;
+            this.timetableSessionsDataGridView.Columns.AddRange(new DataGridViewColumn[] { this.dataGridViewTextBoxColumn9, this.dataGridViewTextBoxColumn10, this.dataGridViewTextBoxColumn11, this.importedSessionNameColumn });
+            this.timetableSessionsDataGridView.DataSource = this.timetableSessionsBindingSource1;
+            this.timetableSessionsDataGridView.Dock = DockStyle.Fill;
+            this.timetableSessionsDataGridView.Name = "timetableSessionsDataGridView";
+            this.timetableSessionsDataGridView.DataError += new DataGridViewDataErrorEventHandler(this.timetableSessionsDataGridView_DataError);
+            this.dataGridViewTextBoxColumn9.DataPropertyName = "FullSessionName";
+            this.dataGridViewTextBoxColumn9.HeaderText = "ACal session";
+            this.dataGridViewTextBoxColumn9.Name = "dataGridViewTextBoxColumn9";
+            this.dataGridViewTextBoxColumn9.ReadOnly = true;
+            this.dataGridViewTextBoxColumn10.DataPropertyName = "StartTime";
+            this.dataGridViewTextBoxColumn10.DefaultCellStyle.Format = "t";
+            this.dataGridViewTextBoxColumn10.HeaderText = "Start";
+            this.dataGridViewTextBoxColumn10.Name = "dataGridViewTextBoxColumn10";
+            this.dataGridViewTextBoxColumn10.ReadOnly = true;
+            this.dataGridViewTextBoxColumn11.DataPropertyName = "EndTime";
+            this.dataGridViewTextBoxColumn11.DefaultCellStyle.Format = "t";
+            this.dataGridViewTextBoxColumn11.HeaderText = "End";
+            this.dataGridViewTextBoxColumn11.Name = "dataGridViewTextBoxColumn11";
+            this.dataGridViewTextBoxColumn11.ReadOnly = true;
+            this.importedSessionNameColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill;
+            this.importedSessionNameColumn.DataPropertyName = "ImportedTTSession";
+            this.importedSessionNameColumn.HeaderText = "Imported TT session";
+            this.importedSessionNameColumn.Name = "importedSessionNameColumn";
+            //
+            // panUpdateDates: start and end of the period, by term or by date
+            //
+            this.panUpdateDates.Controls.AddRange(new Control[] { this.groupBox1, this.groupBox2, this.label7 });
+            this.panUpdateDates.Dock = DockStyle.Fill;
+            this.panUpdateDates.Name = "panUpdateDates";
+            this.groupBox1.Controls.AddRange(new Control[] { this.optStartTerm, this.optStartDate, this.cmbUpdateFrom, this.dateTimePickerUpdateFrom, this.lblDateFrom });
+            this.groupBox1.Location = new Point(20, 10);
+            this.groupBox1.Name = "groupBox1";
+            this.groupBox1.Size = new Size(350, 140);
+            this.groupBox1.Text = "Start";
+            this.optStartTerm.Location = new Point(10, 20);
+            this.optStartTerm.Name = "optStartTerm";
+            this.optStartTerm.Size = new Size(330, 22);
+            this.optStartTerm.Text = "Start of term";
+            this.optStartTerm.CheckedChanged += new System.EventHandler(this.optStartTerm_CheckedChanged);
+            this.optStartDate.Location = new Point(10, 44);
+            this.optStartDate.Name = "optStartDate";
+            this.optStartDate.Size = new Size(330, 22);
+            this.optStartDate.Text = "Date";
+            this.optStartDate.CheckedChanged += new System.EventHandler(this.optStartDate_CheckedChanged);
+            this.cmbUpdateFrom.DropDownStyle = ComboBoxStyle.DropDownList;
+            this.cmbUpdateFrom.Location = new Point(30, 74);
+            this.cmbUpdateFrom.Name = "cmbUpdateFrom";
+            this.cmbUpdateFrom.Size = new Size(200, 21);
+            this.cmbUpdateFrom.SelectedIndexChanged += new System.EventHandler(this.cmbUpdateFrom_SelectedIndexChanged);
+            this.dateTimePickerUpdateFrom.Location = new Point(30, 104);
+            this.dateTimePickerUpdateFrom.Name = "dateTimePickerUpdateFrom";
+            this.dateTimePickerUpdateFrom.Size = new Size(200, 20);
+            this.dateTimePickerUpdateFrom.Visible = false;
+            this.lblDateFrom.Location = new Point(30, 106);
+            this.lblDateFrom.Name = "lblDateFrom";
+            this.lblDateFrom.Size = new Size(200, 18);
+            this.groupBox2.Controls.AddRange(new Control[] { this.optEndTerm, this.optEndDate, this.cmbUpdateTo, this.dateTimePickerUpdateTo, this.lblDateTo });
+            this.groupBox2.Location = new Point(390, 10);
+            this.groupBox2.Name = "groupBox2";
+            this.groupBox2.Size = new Size(350, 140);
+            this.groupBox2.Text = "End";
+            this.optEndTerm.Location = new Point(10, 20);
+            this.optEndTerm.Name = "optEndTerm";
+            this.optEndTerm.Size = new Size(330, 22);
+            this.optEndTerm.Text = "End of term";
+            this.optEndTerm.CheckedChanged += new System.EventHandler(this.optEndTerm_CheckedChanged);
+            this.optEndDate.Location = new Point(10, 44);
+            this.optEndDate.Name = "optEndDate";
+            this.optEndDate.Size = new Size(330, 22);
+            this.optEndDate.Text = "Date";
+            this.cmbUpdateTo.DropDownStyle = ComboBoxStyle.DropDownList;
+            this.cmbUpdateTo.Location = new Point(30, 74);
+            this.cmbUpdateTo.Name = "cmbUpdateTo";
+            this.cmbUpdateTo.Size = new Size(200, 21);
+            this.cmbUpdateTo.SelectedIndexChanged += new System.EventHandler(this.cmbUpdateTo_SelectedIndexChanged);
+            this.dateTimePickerUpdateTo.Location = new Point(30, 104);
+            this.dateTimePickerUpdateTo.Name = "dateTimePickerUpdateTo";
+            this.dateTimePickerUpdateTo.Size = new Size(200, 20);
+            this.dateTimePickerUpdateTo.Visible = false;
+            this.lblDateTo.Location = new Point(30, 106);
+            this.lblDateTo.Name = "lblDateTo";
+            this.lblDateTo.Size = new Size(200, 18);
+            this.label7.Location = new Point(20, 160);
+            this.label7.Name = "label7";
+            this.label7.Size = new Size(720, 18);
+            this.label7.Text = "Appointments are made only for dates within this period.";
+            //
+            // panColourChoices: common categories and year-group colours
+            //
+            this.panColourChoices.Controls.Add(this.yearGroupColoursDataGridView);
+            this.panColourChoices.Controls.Add(this.categoriesDataGridView);
+            this.panColourChoices.Dock = DockStyle.Fill;
+            this.panColourChoices.Name = "panColourChoices";
+            this.categoriesDataGridView.AllowUserToAddRows = false;
+            this.categoriesDataGridView.AutoGenerateColumns = false;
+            this.categoriesDataGridView.Columns.AddRange(new DataGridViewColumn[] { this.categoryNameTextBoxColumn, this.categoryColourComboBoxColumn });
+            this.categoriesDataGridView.DataSource = this.timetableCategoriesBindingSource;
+            this.categoriesDataGridView.Dock = DockStyle.Left;
+            this.categoriesDataGridView.Name = "categoriesDataGridView";
+            this.categoriesDataGridView.Size = new Size(380, 200);
+            this.categoryNameTextBoxColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill;
+            this.categoryNameTextBoxColumn.DataPropertyName = "Name";
+            this.categoryNameTextBoxColumn.HeaderText = "Category";
+            this.categoryNameTextBoxColumn.Name = "categoryNameTextBoxColumn";
+            this.categoryNameTextBoxColumn.ReadOnly = true;
+            this.categoryColourComboBoxColumn.DataPropertyName = "ColourName";
+            this.categoryColourComboBoxColumn.HeaderText = "Colour";
+            this.categoryColourComboBoxColumn.Name = "categoryColourComboBoxColumn";
+            this.yearGroupColoursDataGridView.AutoGenerateColumns = false;
+            this.yearGroupColoursDataGridView.Columns.AddRange(new DataGridViewColumn[] { this.yearNameTextBoxColumn, this.yearColourNameComboBoxColumn });
+            this.yearGroupColoursDataGridView.DataSource = this.yearGroupColoursBindingSource;
+            this.yearGroupColoursDataGridView.Dock = DockStyle.Fill;
+            this.yearGroupColoursDataGridView.Name = "yearGroupColoursDataGridView";
+            this.yearNameTextBoxColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill;
+            this.yearNameTextBoxColumn.DataPropertyName = "YearName";
+            this.yearNameTextBoxColumn.HeaderText = "Subject starts with";
+            this.yearNameTextBoxColumn.Name = "yearNameTextBoxColumn";
+            this.yearColourNameComboBoxColumn.DataPropertyName = "YearColourName";
+            this.yearColourNameComboBoxColumn.HeaderText = "Colour";
+            this.yearColourNameComboBoxColumn.Name = "yearColourNameComboBoxColumn";
+            //
+            // panDataBaseLogIn: Engage database or exported files
+            //
+            this.panDataBaseLogIn.Controls.AddRange(new Control[] { this.optGetDataFromMIS, this.optImportMISFromFile, this.grpGetDataFromMIS });
+            this.panDataBaseLogIn.Dock = DockStyle.Fill;
+            this.panDataBaseLogIn.Name = "panDataBaseLogIn";
+            this.optGetDataFromMIS.Location = new Point(20, 10);
+            this.optGetDataFromMIS.Name = "optGetDataFromMIS";
+            this.optGetDataFromMIS.Size = new Size(500, 22);
+            this.optImportMISFromFile.Location = new Point(20, 36);
+            this.optImportMISFromFile.Name = "optImportMISFromFile";
+            this.optImportMISFromFile.Size = new Size(500, 22);
+            this.grpGetDataFromMIS.Controls.AddRange(new Control[] { this.label2, this.txtMISServerName, this.label8, this.txtMISdbName, this.lblUser, this.txtMISUserName, this.lblPassword, this.txtMISPassword, this.chkShowDBPassword, this.chkRememberMISPassword });
+            this.grpGetDataFromMIS.Location = new Point(20, 64);
+            this.grpGetDataFromMIS.Name = "grpGetDataFromMIS";
+            this.grpGetDataFromMIS.Size = new Size(500, 150);
+            this.grpGetDataFromMIS.Text = "Connection details";
+            this.label2.Location = new Point(10, 23);
+            this.label2.Name = "label2";
+            this.label2.Size = new Size(110, 18);
+            this.label2.Text = "Server";
+            this.txtMISServerName.Location = new Point(130, 20);
+            this.txtMISServerName.Name = "txtMISServerName";
+            this.txtMISServerName.Size = new Size(250, 20);
+            this.label8.Location = new Point(10, 51);
+            this.label8.Name = "label8";
+            this.label8.Size = new Size(110, 18);
+            this.label8.Text = "Database";
+            this.txtMISdbName.Location = new Point(130, 48);
+            this.txtMISdbName.Name = "txtMISdbName";
+            this.txtMISdbName.Size = new Size(250, 20);
+            this.lblUser.Location = new Point(10, 79);
+            this.lblUser.Name = "lblUser";
+            this.lblUser.Size = new Size(110, 18);
+            this.lblUser.Text = "User";
+            this.txtMISUserName.Location = new Point(130, 76);
+            this.txtMISUserName.Name = "txtMISUserName";
+            this.txtMISUserName.Size = new Size(250, 20);
+            this.lblPassword.Location = new Point(10, 107);
+            this.lblPassword.Name = "lblPassword";
+            this.lblPassword.Size = new Size(110, 18);
+            this.lblPassword.Text = "Password";
+            this.txtMISPassword.Location = new Point(130, 104);
+            this.txtMISPassword.Name = "txtMISPassword";
+            this.txtMISPassword.Size = new Size(250, 20);
+            this.txtMISPassword.UseSystemPasswordChar = true;
+            this.chkShowDBPassword.Location = new Point(390, 104);
+            this.chkShowDBPassword.Name = "chkShowDBPassword";
+            this.chkShowDBPassword.Size = new Size(100, 22);
+            this.chkShowDBPassword.Text = "Show";
+            this.chkRememberMISPassword.Location = new Point(130, 126);
+            this.chkRememberMISPassword.Name = "chkRememberMISPassword";
+            this.chkRememberMISPassword.Size = new Size(250, 22);
+            this.chkRememberMISPassword.Text = "Remember password";
+            //
+            // frmManageMultipleCalendars
+            //
+            this.AutoScaleDimensions = new SizeF(6F, 13F);
+            this.AutoScaleMode = AutoScaleMode.Font;
+            this.ClientSize = new Size(760, 560);
+            this.Controls.AddRange(new Control[] { this.panTaskChoices, this.panDeploymentMethod, this.panBlank, this.panTreeView, this.panMapStaffHeadings, this.panShowStaffTable, this.panMapTimetableLinks, this.panShowTTData, this.panConnectToExchange, this.panFeedback, this.panSpecifyWhatToDelete, this.panChooseTimetableInputLayout, this.panIdentifyHeadingsFromRowHeader, this.panMapSessionTimes, this.panUpdateDates, this.panColourChoices, this.panDataBaseLogIn });
+            this.Controls.Add(this.panBottom);
+            this.Controls.Add(this.panTop);
+            this.Icon = ((Icon)(resources.GetObject("$this.Icon")));
+            this.MinimumSize = new Size(640, 480);
+            this.Name = "frmManageMultipleCalendars";
+            this.StartPosition = FormStartPosition.CenterScreen;
+            this.Text = "Manage many calendars";
+            this.FormClosing += new FormClosingEventHandler(this.frmManageMultipleCalendars_FormClosing);
+            this.Load += new System.EventHandler(this.frmManageMultipleCalendars_Load);
+            this.ResumeLayout(false);
+        }
+
+        #endregion
+    }
+}
