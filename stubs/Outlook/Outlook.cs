@@ -6,7 +6,6 @@ namespace Microsoft.Office.Core
 {
     public interface IRibbonControl { string Id { get; } object Context { get; } string Tag { get; } }
     public interface IRibbonUI { void Invalidate(); void InvalidateControl(string ControlID); }
-    public enum MsoTriState { msoFalse = 0, msoTrue = -1 }
 }
 
 namespace Microsoft.Office.Interop.Outlook

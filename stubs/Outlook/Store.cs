@@ -61,7 +61,7 @@ namespace Microsoft.Office.Interop.Outlook
         }
 
         public NameSpace Session { get; }
-        public string Version => "16.0.0.0";
+        public string Version => "16.0.0.17726";
         public string Name => "Outlook";
         public Explorers Explorers { get; }
         public Inspectors Inspectors { get; }

@@ -431,7 +431,6 @@ namespace CyviTia.ACalWinFormLib.Forms {
             // 
             this.yearsBindingSource.DataMember = "Years";
             this.yearsBindingSource.DataSource = this.aCalYears;
-            this.yearsBindingSource.Sort = "StartDate";
             this.yearsBindingSource.PositionChanged += new System.EventHandler(this.yearsBindingSource_PositionChanged);
             // 
             // aCalYears
@@ -558,7 +557,6 @@ namespace CyviTia.ACalWinFormLib.Forms {
             // 
             this.yearOptionsBindingSource.DataMember = "Years";
             this.yearOptionsBindingSource.DataSource = this.aCalDataset;
-            this.yearOptionsBindingSource.Sort = "YearStartDate";
             this.yearOptionsBindingSource.PositionChanged += new System.EventHandler(this.yearOptionsBindingSource_PositionChanged);
             // 
             // aCalDataset
@@ -1145,7 +1143,6 @@ namespace CyviTia.ACalWinFormLib.Forms {
             // 
             this.termsBindingSource.DataMember = "Terms";
             this.termsBindingSource.DataSource = this.aCalDataset;
-            this.termsBindingSource.Sort = "StartDate";
             // 
             // panel2
             // 
@@ -1593,7 +1590,6 @@ namespace CyviTia.ACalWinFormLib.Forms {
             // 
             this.sessionsBindingSource.DataMember = "FK_DayTypes_Sessions";
             this.sessionsBindingSource.DataSource = this.dayTypesBindingSource;
-            this.sessionsBindingSource.Sort = "StartTime";
             // 
             // dayTypesBindingSource
             // 
@@ -2953,6 +2949,13 @@ namespace CyviTia.ACalWinFormLib.Forms {
             this.panWelcome.ResumeLayout(false);
             this.panMain.ResumeLayout(false);
             this.ResumeLayout(false);
+            // The sorts are set once the binding sources have finished initialising: Mono's
+            // BindingSource refuses a sort while it is still being initialised, and, for the
+            // sessions of a day type, while there is no day type to take them from.
+            this.yearsBindingSource.Sort = "StartDate";
+            this.yearOptionsBindingSource.Sort = "YearStartDate";
+            this.termsBindingSource.Sort = "StartDate";
+            if (this.sessionsBindingSource.SupportsSorting) this.sessionsBindingSource.Sort = "StartTime";
 
         }
     }
