@@ -1426,8 +1426,8 @@ Partial Module Module1
                         If CreateForAllTermsOrWeekIsWithinNamedTerm(term, wk.Name) Then
                             ' dtDay starts at the week's StartDate and moves on one day per pass,
                             ' so a week that starts mid-week covers only the days counted by
-                            ' DaysToConsider.
-                            Dim DaysInWeek As Integer = DaysToConsider(wk.StartDate, yr.WeekStartDoW())
+                            ' DaysToConsider, and a week cut short by the term's end stops there.
+                            Dim DaysInWeek As Integer = Math.Min(DaysToConsider(wk.StartDate, yr.WeekStartDoW()), (wk.EndDate - wk.StartDate).Days + 1)
                             For dCount As Integer = 1 To DaysInWeek
                                 ' The count goes in by value and the updated total comes back, so
                                 ' it must be assigned here.
@@ -1484,15 +1484,15 @@ Partial Module Module1
     End Sub
 
     ''' <summary>
-    ''' A week starting on the year's week-start day gets 7 days. Otherwise the count is 7 minus the
-    ''' DayOfWeek number, with Sunday as 0: a Wednesday start gives 7 − 3 = 4 days, Wednesday to
-    ''' Saturday.
+    ''' A week starting on the year's week-start day gets 7 days. Otherwise the count runs to the
+    ''' end of the year's week: with weeks starting Monday, a Wednesday start gives 5 days,
+    ''' Wednesday to Sunday.
     ''' </summary>
     Private Function DaysToConsider(ByVal startDate As Date, weekStartDow As DayOfWeek) As Integer
         If startDate.DayOfWeek = weekStartDow Then
             Return 7
         Else
-            Return 7 - startDate.DayOfWeek
+            Return 7 - (startDate.DayOfWeek - weekStartDow + 7) Mod 7
         End If
     End Function
 

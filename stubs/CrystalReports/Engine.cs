@@ -45,7 +45,7 @@ namespace CrystalDecisions.CrystalReports.Engine
 
         /// <summary>
         /// The report as text lines: the texts of the page header sections that are not suppressed, then
-        /// each table of the bound DataSet that has rows, one line per row.
+        /// each table of the bound DataSet that has rows, one line per row (its filled columns, without the row ids).
         /// </summary>
         internal List<string> ReportLines()
         {
@@ -68,7 +68,8 @@ namespace CrystalDecisions.CrystalReports.Engine
                 foreach (DataRow row in table.Rows)
                 {
                     if (row.RowState == DataRowState.Deleted) continue;
-                    lines.Add(string.Join("  ", row.ItemArray.Where(v => v != null && v != DBNull.Value)
+                    lines.Add(string.Join("  ", table.Columns.Cast<DataColumn>().Where(c => !c.AutoIncrement)
+                                                           .Select(c => row[c]).Where(v => v != DBNull.Value)
                                                            .Select(v => v.ToString()).Where(v => v.Length > 0)));
                 }
             }

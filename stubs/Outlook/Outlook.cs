@@ -37,12 +37,10 @@ namespace Microsoft.Office.Interop.Outlook
         olCategoryColorDarkOrange, olCategoryColorDarkPeach, olCategoryColorDarkYellow, olCategoryColorDarkGreen, olCategoryColorDarkTeal,
         olCategoryColorDarkOlive, olCategoryColorDarkBlue, olCategoryColorDarkPurple, olCategoryColorDarkMaroon
     }
-    public enum OlMailRecipientType { olOriginator = 0, olTo = 1, olCC = 2, olBCC = 3 }
 
     public delegate void ItemEvents_10_SendEventHandler(ref bool Cancel);
     public delegate void ItemEvents_10_WriteEventHandler(ref bool Cancel);
     public delegate void ItemEvents_10_PropertyChangeEventHandler(string Name);
-    public delegate void ApplicationEvents_11_ItemSendEventHandler(object Item, ref bool Cancel);
 
     // Members every stored item has (the common part of the item interfaces below).
     public interface _OlItem
@@ -87,7 +85,6 @@ namespace Microsoft.Office.Interop.Outlook
         DateTime ReceivedTime { get; }
         string ReceivedByName { get; }
         bool Sent { get; }
-        bool UnRead { get; set; }
         Recipients Recipients { get; }
         void Send();
     }
@@ -105,14 +102,13 @@ namespace Microsoft.Office.Interop.Outlook
         bool ReminderSet { get; set; }
         int ReminderMinutesBeforeStart { get; set; }
         OlRecurrenceState RecurrenceState { get; }
-        bool IsRecurring { get; }
         Recipients Recipients { get; }
         RecurrencePattern GetRecurrencePattern();
     }
     public interface AppointmentItem : _AppointmentItem, ItemEvents_10_Event { }
-    public interface _ContactItem : _OlItem { string FullName { get; set; } string Email1Address { get; set; } string Email2Address { get; set; } string Email3Address { get; set; } }
+    public interface _ContactItem : _OlItem { string FullName { get; set; } string Email1Address { get; set; } }
     public interface ContactItem : _ContactItem, ItemEvents_10_Event { }
-    public interface _TaskItem : _OlItem { DateTime DueDate { get; set; } bool Complete { get; set; } }
+    public interface _TaskItem : _OlItem { }
     public interface TaskItem : _TaskItem, ItemEvents_10_Event { }
     public interface MeetingItem : _OlItem { }
     // Item kinds ACal only tests for; the store never makes them.

@@ -8,6 +8,8 @@ using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Runtime.CompilerServices;
+using System.Runtime.InteropServices;
+using System.Text.RegularExpressions;
 using System.Threading;
 using System.Xml.Linq;
 
@@ -17,7 +19,6 @@ namespace Microsoft.Office.Interop.Outlook
     {
         NameSpace Session { get; }
         string Version { get; }
-        string Name { get; }
         Explorers Explorers { get; }
         Inspectors Inspectors { get; }
         NameSpace GetNamespace(string Type);
@@ -33,13 +34,12 @@ namespace Microsoft.Office.Interop.Outlook
         event Action Startup;
         event Action Quit;
         event Action<string> NewMailEx;
-        event ApplicationEvents_11_ItemSendEventHandler ItemSend;
         event Action<Search> AdvancedSearchComplete;
     }
 
     public class Application : _Application, ApplicationEvents_11_Event
     {
-        public const string UserName = "Teacher", UserAddress = "teacher@school.example";
+        internal const string UserName = "Teacher", UserAddress = "teacher@school.example";
         internal readonly string StoreDir, StoreFile;
         internal OlFolder Root, PublicRoot;
         internal readonly List<Category> CategoryList = new List<Category>();
@@ -62,7 +62,6 @@ namespace Microsoft.Office.Interop.Outlook
 
         public NameSpace Session { get; }
         public string Version => "16.0.0.17726";
-        public string Name => "Outlook";
         public Explorers Explorers { get; }
         public Inspectors Inspectors { get; }
         public NameSpace GetNamespace(string Type) => Session;
@@ -93,17 +92,15 @@ namespace Microsoft.Office.Interop.Outlook
         event Action quit;
         event Action ApplicationEvents_11_Event.Quit { add => quit += value; remove => quit -= value; }
         public event Action<string> NewMailEx;
-        public event ApplicationEvents_11_ItemSendEventHandler ItemSend;
         public event Action<Search> AdvancedSearchComplete;
 
-        // Outlook raises its events from its message loop, after the call that caused them has returned.
+        // Outlook raises these events from its message loop, after the call that caused them has returned;
+        // with no message loop running they are raised at once.
         internal static void Post(Action a)
         {
-            var ctx = SynchronizationContext.Current;
-            if (ctx != null && ctx.GetType() != typeof(SynchronizationContext)) ctx.Post(_ => a(), null); else a();
+            if (SynchronizationContext.Current is System.Windows.Forms.WindowsFormsSynchronizationContext ctx && System.Windows.Forms.Application.MessageLoop) ctx.Post(_ => a(), null); else a();
         }
 
-        internal bool RaiseItemSend(object item) { bool cancel = false; ItemSend?.Invoke(item, ref cancel); return cancel; }
         internal void RaiseNewMail(string entryId) => Post(() => NewMailEx?.Invoke(entryId));
 
         internal IEnumerable<OlFolder> AllFolders() => Root.Tree().Concat(PublicRoot.Tree());
@@ -140,29 +137,31 @@ namespace Microsoft.Office.Interop.Outlook
             finally { loading = false; }
         }
 
-        // Every change is written; writes closer than a second apart are joined and done when the
-        // message loop is next idle, when another Application opens the store, on Quit, or at process exit.
+        // Every change is written at once, unless writes would take over a tenth of the time (a big store
+        // changed in a loop): then they are joined and done when the message loop is next idle, at a later
+        // change, when another Application opens the store, on Quit, or at process exit.
         static readonly List<Application> Open = new List<Application>();
         static Application() { AppDomain.CurrentDomain.ProcessExit += (s, e) => { lock (Open) foreach (var a in Open) a.Flush(); }; }
-        DateTime lastWrite; bool dirty, posted;
+        DateTime lastWrite; TimeSpan lastCost; bool dirty, posted;
         internal void SaveStore()
         {
             if (loading) return;
             dirty = true;
-            if ((DateTime.UtcNow - lastWrite).TotalMilliseconds >= 1000) { Flush(); return; }
-            if (!posted && SynchronizationContext.Current is System.Windows.Forms.WindowsFormsSynchronizationContext ctx) { posted = true; ctx.Post(_ => { posted = false; Flush(); }, null); }
+            if (DateTime.UtcNow - lastWrite >= TimeSpan.FromTicks(lastCost.Ticks * 10)) { Flush(); return; }
+            if (!posted && System.Windows.Forms.Application.MessageLoop) { posted = true; Post(() => { posted = false; Flush(); }); }
         }
         internal void Flush()
         {
             if (!dirty) return;
             dirty = false;
+            var started = DateTime.UtcNow;
             var doc = new XDocument(new XElement("store", Root.ToXml(), PublicRoot.ToXml(),
                 CategoryList.Select(c => new XElement("category", new XAttribute("name", c.Name), new XAttribute("color", (int)c.Color)))));
             var tmp = StoreFile + ".tmp";
             doc.Save(tmp);
             File.Copy(tmp, StoreFile, true);
             File.Delete(tmp);
-            lastWrite = DateTime.UtcNow;
+            lastWrite = DateTime.UtcNow; lastCost = lastWrite - started;
         }
 
         // Reading and writing the properties marked [S] on items and views.
@@ -173,18 +172,19 @@ namespace Microsoft.Office.Interop.Outlook
             foreach (var p in ps)
             {
                 var v = p.GetValue(o);
-                if (v != null) e.Add(new XElement("p", new XAttribute("n", p.Name), v is DateTime d ? d.ToString("o") : v.ToString()));
+                if (v != null) e.Add(new XElement("p", new XAttribute("n", p.Name), Text(v)));
             }
         }
+        internal static string Text(object v) => v is DateTime d ? d.ToString("o") : Convert.ToString(v, System.Globalization.CultureInfo.InvariantCulture);
+        internal static object Parse(string s, Type t) => t == typeof(string) ? s : t.IsEnum ? Enum.Parse(t, s) : t == typeof(DateTime)
+            ? DateTime.Parse(s, null, System.Globalization.DateTimeStyles.RoundtripKind) : Convert.ChangeType(s, t, System.Globalization.CultureInfo.InvariantCulture);
         internal static void ReadProps(object o, XElement e)
         {
             foreach (var x in e.Elements("p"))
             {
                 var p = o.GetType().GetProperty((string)x.Attribute("n"));
                 if (p == null) continue;
-                var t = p.PropertyType;
-                object v = t == typeof(string) ? x.Value : t.IsEnum ? Enum.Parse(t, x.Value) : t == typeof(DateTime) ? DateTime.Parse(x.Value, null, System.Globalization.DateTimeStyles.RoundtripKind) : Convert.ChangeType(x.Value, t);
-                p.GetSetMethod(true).Invoke(o, new[] { v });
+                p.GetSetMethod(true).Invoke(o, new[] { Parse(x.Value, p.PropertyType) });
             }
         }
     }
@@ -196,34 +196,29 @@ namespace Microsoft.Office.Interop.Outlook
     {
         internal readonly Application App;
         internal NameSpace(Application app) { App = app; Categories = new Categories(app); }
-        public Application Application => App;
-        public Application Parent => App;
-        public string Type => "MAPI";
         public Categories Categories { get; }
         public Recipient CurrentUser => new Recipient(App, Application.UserAddress) { Name = Application.UserName };
         public Folders Folders => new Folders(App, new[] { App.Root, App.PublicRoot });
 
         public MAPIFolder GetDefaultFolder(OlDefaultFolders FolderType) =>
-            App.AllFolders().FirstOrDefault(f => f.Default == FolderType) ?? throw new System.Runtime.InteropServices.COMException("The attempted operation failed.  An object could not be found.");
+            App.AllFolders().FirstOrDefault(f => f.Default == FolderType) ?? throw new COMException("The attempted operation failed.  An object could not be found.");
 
         // A store's ID opens the store's top folder.
         public MAPIFolder GetFolderFromID(string EntryIDFolder, object EntryIDStore = null) =>
-            App.AllFolders().FirstOrDefault(f => (f.EntryID == EntryIDFolder || f.ParentFolder == null && f.StoreID == EntryIDFolder) && (!(EntryIDStore is string s) || s == f.StoreID)) ?? throw new System.Runtime.InteropServices.COMException("The operation failed. An object could not be found.");
+            App.AllFolders().FirstOrDefault(f => (f.EntryID == EntryIDFolder || f.ParentFolder == null && f.StoreID == EntryIDFolder) && (!(EntryIDStore is string s) || s == f.StoreID)) ?? throw new COMException("The operation failed. An object could not be found.");
 
         public dynamic GetItemFromID(string EntryIDItem, object EntryIDStore = null) =>
-            App.AllFolders().SelectMany(f => f.List).FirstOrDefault(i => i.EntryID == EntryIDItem) ?? throw new System.Runtime.InteropServices.COMException("Could not open item. The operation failed. An object could not be found.");
+            App.AllFolders().SelectMany(f => f.List).FirstOrDefault(i => i.EntryID == EntryIDItem) ?? throw new COMException("Could not open item. The operation failed. An object could not be found.");
 
         // Opens a file written by SaveAs(path, olMSG) as a new, unsaved item.
         public dynamic OpenSharedItem(string Path)
         {
             XElement e;
-            try { e = XElement.Load(Path); } catch (Exception ex) { throw new System.Runtime.InteropServices.COMException("Cannot open file: " + Path + ". " + ex.Message); }
+            try { e = XElement.Load(Path); } catch (Exception ex) { throw new COMException("Cannot open file: " + Path + ". " + ex.Message); }
             var item = OlItem.FromXml(App, (OlFolder)GetDefaultFolder(OlDefaultFolders.olFolderDrafts), e, System.IO.Path.GetDirectoryName(Path));
             item.Id = null; item.Folder = null;
             return item;
         }
-
-        public Recipient CreateRecipient(string RecipientName) => new Recipient(App, RecipientName);
     }
 
     public class OlFolder : Folder
@@ -266,13 +261,12 @@ namespace Microsoft.Office.Interop.Outlook
         public Views Views => new Views(this);
         public View CurrentView => ViewList.FirstOrDefault(v => v.Name == CurrentViewName) ?? ViewList.FirstOrDefault();
         public UserDefinedProperties UserDefinedProperties => new UserDefinedProperties(this);
-        public int UnReadItemCount => List.OfType<OlMailItem>().Count(m => m.UnRead);
         internal bool IsPublic => (ParentFolder == null ? this : Ancestors().Last()) == App.PublicRoot;
 
         public void Display() { var e = App.Explorers.Add(this); e.Display(); }
         public void Delete()
         {
-            if (Default != null || ParentFolder == null) throw new System.Runtime.InteropServices.COMException("Cannot delete this folder.");
+            if (Default != null || ParentFolder == null) throw new COMException("Cannot delete this folder.");
             var deleted = (OlFolder)App.Session.GetDefaultFolder(OlDefaultFolders.olFolderDeletedItems);
             ParentFolder.Children.Remove(this);
             if (!Ancestors().Contains(deleted)) { ParentFolder = deleted; deleted.Children.Add(this); }
@@ -304,15 +298,15 @@ namespace Microsoft.Office.Interop.Outlook
 
     public class Folders : IEnumerable
     {
-        readonly Application app; readonly IList<OlFolder> list; readonly OlFolder owner; int pos;
+        readonly Application app; readonly IList<OlFolder> list; readonly OlFolder owner;
         internal Folders(Application app, IList<OlFolder> list, OlFolder owner = null) { this.app = app; this.list = list; this.owner = owner; }
         public int Count => list.Count;
-        public MAPIFolder this[object Index] => Index is string s ? list.FirstOrDefault(f => string.Equals(f.Name, s, StringComparison.OrdinalIgnoreCase)) ?? throw new System.Runtime.InteropServices.COMException("The attempted operation failed.  An object could not be found.")
+        public MAPIFolder this[object Index] => Index is string s ? list.FirstOrDefault(f => string.Equals(f.Name, s, StringComparison.OrdinalIgnoreCase)) ?? throw new COMException("The attempted operation failed.  An object could not be found.")
             : list[Convert.ToInt32(Index) - 1];
         public MAPIFolder Add(string Name, object Type = null)
         {
-            if (owner == null) throw new System.Runtime.InteropServices.COMException("Cannot create the folder.");
-            if (list.Any(f => string.Equals(f.Name, Name, StringComparison.OrdinalIgnoreCase))) throw new System.Runtime.InteropServices.COMException("Cannot create the folder. A folder with that name already exists.");
+            if (owner == null) throw new COMException("Cannot create the folder.");
+            if (list.Any(f => string.Equals(f.Name, Name, StringComparison.OrdinalIgnoreCase))) throw new COMException("Cannot create the folder. A folder with that name already exists.");
             var type = owner.DefaultItemType;
             if (Type != null && !(Type is System.Reflection.Missing))
             {
@@ -324,9 +318,6 @@ namespace Microsoft.Office.Interop.Outlook
             app.SaveStore();
             return folder;
         }
-        public void Remove(int Index) => ((OlFolder)this[Index]).Delete();
-        public MAPIFolder GetFirst() { pos = 0; return GetNext(); }
-        public MAPIFolder GetNext() => pos < list.Count ? list[pos++] : null;
         public IEnumerator GetEnumerator() => list.ToList().GetEnumerator();
     }
 
@@ -347,16 +338,11 @@ namespace Microsoft.Office.Interop.Outlook
         [S] public string MessageClass { get => messageClass; set => Set(ref messageClass, value); }
         [S] public DateTime CreationTime { get; internal set; } = DateTime.Now;
         [S] public DateTime LastModificationTime { get; internal set; } = DateTime.Now;
-        [S] public int Importance { get; set; } = 1;
         public dynamic Parent => Folder ?? Target;
         public UserProperties UserProperties { get; }
         public Attachments Attachments { get; }
         public Recipients Recipients { get; }
         public Inspector GetInspector => App.Inspectors.For(this);
-        public Application Application => App;
-        public NameSpace Session => App.Session;
-        public bool Saved { get; internal set; }
-        public int Size => (body?.Length ?? 0) + (subject?.Length ?? 0);
 
         protected OlItem() { UserProperties = new UserProperties(this); Attachments = new Attachments(this); Recipients = new Recipients(this); }
 
@@ -364,11 +350,9 @@ namespace Microsoft.Office.Interop.Outlook
         {
             if (EqualityComparer<T>.Default.Equals(field, value)) return;
             field = value;
-            if (Loading) return;
-            Saved = false;
-            propertyChange?.Invoke(name);
+            if (!Loading) propertyChange?.Invoke(name);
         }
-        internal void Changed(string name) { Saved = false; propertyChange?.Invoke(name); }
+        internal void Changed(string name) { if (!Loading) propertyChange?.Invoke(name); }
 
         protected ItemEvents_10_SendEventHandler send;
         ItemEvents_10_WriteEventHandler write;
@@ -383,7 +367,6 @@ namespace Microsoft.Office.Interop.Outlook
             write?.Invoke(ref cancel);
             if (cancel) return;
             LastModificationTime = DateTime.Now;
-            Saved = true;
             if (Folder == null) { Id = Id ?? Application.NewId(); Folder = Target; App.SaveStore(); Folder.Added(this); }
             else { App.SaveStore(); Folder.Version++; Folder.ItemChangeH?.Invoke(this); }
         }
@@ -451,7 +434,7 @@ namespace Microsoft.Office.Interop.Outlook
         {
             var e = new XElement("item", new XAttribute("kind", GetType().Name), new XAttribute("id", Id ?? ""));
             Application.WriteProps(this, e);
-            foreach (UserProperty u in UserProperties) e.Add(new XElement("u", new XAttribute("n", u.Name), new XAttribute("t", u.Type), u.Value?.ToString() ?? ""));
+            foreach (UserProperty u in UserProperties) e.Add(new XElement("u", new XAttribute("n", u.Name), new XAttribute("t", u.Type), u.Value == null ? "" : Application.Text(u.Value)));
             foreach (Recipient r in Recipients) e.Add(new XElement("r", new XAttribute("name", r.Name ?? ""), new XAttribute("address", r.Address ?? ""), new XAttribute("type", r.Type)));
             foreach (Attachment a in Attachments) e.Add(new XElement("a", new XAttribute("file", a.FileName), new XAttribute("display", a.DisplayName ?? ""), new XAttribute("path", a.StoredPath)));
             return e;
@@ -468,7 +451,7 @@ namespace Microsoft.Office.Interop.Outlook
             foreach (var u in e.Elements("u")) i.UserProperties.AddValue(u.Attribute("n").Value, (OlUserPropertyType)Enum.Parse(typeof(OlUserPropertyType), u.Attribute("t").Value), u.Value);
             foreach (var r in e.Elements("r")) i.Recipients.List.Add(new Recipient(app, (string)r.Attribute("address")) { Name = (string)r.Attribute("name"), Type = (int)r.Attribute("type"), Owner = i });
             foreach (var a in e.Elements("a")) i.Attachments.List.Add(new Attachment(i.Attachments, (string)a.Attribute("file"), (string)a.Attribute("display"), Path.Combine(baseDir, (string)a.Attribute("path"))));
-            i.Loading = false; i.Saved = true;
+            i.Loading = false;
             return i;
         }
     }
@@ -484,8 +467,8 @@ namespace Microsoft.Office.Interop.Outlook
             {
                 Set(ref html, value);
                 if (value == null) return;
-                var text = System.Text.RegularExpressions.Regex.Replace(value, "<br\\s*/?>|</p>|</div>", "\r\n", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
-                text = System.Text.RegularExpressions.Regex.Replace(text, "<(head|style|script)[^>]*>.*?</\\1>|<[^>]*>", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase | System.Text.RegularExpressions.RegexOptions.Singleline);
+                var text = Regex.Replace(value, "<br\\s*/?>|</p>|</div>", "\r\n", RegexOptions.IgnoreCase);
+                text = Regex.Replace(text, "<(head|style|script)[^>]*>.*?</\\1>|<[^>]*>", "", RegexOptions.IgnoreCase | RegexOptions.Singleline);
                 var l = Loading; Loading = true; Body = htmlText = System.Net.WebUtility.HtmlDecode(text).Trim(); Loading = l;
                 if (!l) BodyFormat = OlBodyFormat.olFormatHTML;
             }
@@ -502,17 +485,16 @@ namespace Microsoft.Office.Interop.Outlook
         [S] public DateTime ReceivedTime { get; internal set; } = new DateTime(4501, 1, 1);
         [S] public string ReceivedByName { get; internal set; }
         [S] public bool Sent { get; internal set; }
-        [S] public bool UnRead { get; set; }
 
         // Send files the mail in Sent Items; a copy goes to the Inbox when the user is a recipient.
         public void Send()
         {
-            if (Sent) throw new System.Runtime.InteropServices.COMException("The item has been moved or deleted.");
-            if (Recipients.Count == 0) throw new System.Runtime.InteropServices.COMException("Outlook does not recognize one or more names.");
-            if (!Recipients.ResolveAll()) throw new System.Runtime.InteropServices.COMException("Outlook does not recognize one or more names.");
+            if (Sent) throw new COMException("The item has been moved or deleted.");
+            if (Recipients.Count == 0) throw new COMException("Outlook does not recognize one or more names.");
+            if (!Recipients.ResolveAll()) throw new COMException("Outlook does not recognize one or more names.");
             bool cancel = false;
             send?.Invoke(ref cancel);
-            if (cancel || App.RaiseItemSend(this)) return;
+            if (cancel) return;
             Loading = true;
             SenderName = Application.UserName; SenderEmailAddress = Application.UserAddress; SentOn = DateTime.Now; Sent = true;
             Loading = false;
@@ -527,7 +509,7 @@ namespace Microsoft.Office.Interop.Outlook
             {
                 inbox = (OlFolder)App.Session.GetDefaultFolder(OlDefaultFolders.olFolderInbox);
                 var copy = (OlMailItem)FromXml(App, inbox, ToXml(), App.StoreDir);
-                copy.Loading = true; copy.Id = newId = Application.NewId(); copy.ReceivedTime = DateTime.Now; copy.ReceivedByName = Application.UserName; copy.UnRead = true; copy.Loading = false;
+                copy.Loading = true; copy.Id = newId = Application.NewId(); copy.ReceivedTime = DateTime.Now; copy.ReceivedByName = Application.UserName; copy.Loading = false;
                 inbox.List.Add(copy);
             }
             sent.List.Add(this); sent.Version++; if (inbox != null) inbox.Version++;
@@ -566,8 +548,6 @@ namespace Microsoft.Office.Interop.Outlook
         [S] public bool ReminderSet { get => reminderSet; set => Set(ref reminderSet, value); }
         [S] public int ReminderMinutesBeforeStart { get => reminder; set => Set(ref reminder, value); }
         public OlRecurrenceState RecurrenceState => OlRecurrenceState.olApptNotRecurring;
-        public bool IsRecurring => false;
-        public string Organizer => Application.UserName;
         public RecurrencePattern GetRecurrencePattern() => new RecurrencePattern(this);
         internal override string Text() => "Start: " + start.ToString("g") + "\r\nEnd: " + end.ToString("g") + "\r\nLocation: " + location + "\r\n" + base.Text();
     }
@@ -576,15 +556,9 @@ namespace Microsoft.Office.Interop.Outlook
     {
         [S] public string FullName { get; set; }
         [S] public string Email1Address { get; set; }
-        [S] public string Email2Address { get; set; }
-        [S] public string Email3Address { get; set; }
     }
 
-    public class OlTaskItem : OlItem, TaskItem
-    {
-        [S] public DateTime DueDate { get; set; } = new DateTime(4501, 1, 1);
-        [S] public bool Complete { get; set; }
-    }
+    public class OlTaskItem : OlItem, TaskItem { }
 
     // A one-off appointment's pattern (the store keeps no recurring series).
     public class RecurrencePattern
@@ -622,7 +596,7 @@ namespace Microsoft.Office.Interop.Outlook
             get
             {
                 var l = Current();
-                if (Index is string s) return l.FirstOrDefault(i => string.Equals(i.Subject, s, StringComparison.OrdinalIgnoreCase)) ?? throw new System.Runtime.InteropServices.COMException("The attempted operation failed.  An object could not be found.");
+                if (Index is string s) return l.FirstOrDefault(i => string.Equals(i.Subject, s, StringComparison.OrdinalIgnoreCase)) ?? throw new COMException("The attempted operation failed.  An object could not be found.");
                 int n = Convert.ToInt32(Index);
                 if (n < 1 || n > l.Count) throw new IndexOutOfRangeException("Array index out of bounds.");
                 return l[n - 1];
@@ -645,11 +619,7 @@ namespace Microsoft.Office.Interop.Outlook
         }
         public Items Restrict(string Filter) { var f = Outlook.Filter.Parse(Filter); return new Items(folder, Current().Where(f).ToList()) { sortBy = sortBy, descending = descending, IncludeRecurrences = IncludeRecurrences }; }
         public void Sort(string Property, object Descending = null) { sortBy = Property.Trim('[', ']', ' '); descending = Descending is bool d && d; cache = null; }
-        public dynamic GetFirst() { cursor = 0; return GetNext(); }
-        public dynamic GetNext() { var l = Current(); return cursor < l.Count ? l[cursor++] : null; }
-        public dynamic GetLast() { var l = Current(); cursor = l.Count - 1; return l.LastOrDefault(); }
-        public dynamic GetPrevious() { var l = Current(); return --cursor >= 0 && cursor < l.Count ? l[cursor] : null; }
-        public void Remove(int Index) => ((OlItem)this[Index]).Delete();
+        public dynamic GetFirst() => Current().FirstOrDefault();
         public IEnumerator GetEnumerator() => Current().GetEnumerator();
         public event Action<object> ItemAdd { add => folder.ItemAddH += value; remove => folder.ItemAddH -= value; }
         public event Action<object> ItemChange { add => folder.ItemChangeH += value; remove => folder.ItemChangeH -= value; }
@@ -670,8 +640,6 @@ namespace Microsoft.Office.Interop.Outlook
             ["http://schemas.microsoft.com/mapi/proptag/0x5D01001F"] = "SenderEmailAddress", ["http://schemas.microsoft.com/mapi/proptag/0x0FFF0102"] = "EntryID",
             ["http://schemas.microsoft.com/mapi/proptag/0x1000001F"] = "Body", ["http://schemas.microsoft.com/mapi/proptag/0x0037001F"] = "Subject",
             ["http://schemas.microsoft.com/mapi/id/{00062004-0000-0000-C000-000000000046}/8084001f"] = "Email1Address",
-            ["http://schemas.microsoft.com/mapi/id/{00062004-0000-0000-C000-000000000046}/8094001f"] = "Email2Address",
-            ["http://schemas.microsoft.com/mapi/id/{00062004-0000-0000-C000-000000000046}/80a4001f"] = "Email3Address",
         };
 
         internal static object Value(OlItem item, string name)
@@ -687,7 +655,7 @@ namespace Microsoft.Office.Interop.Outlook
             if (filter.StartsWith("@SQL=", StringComparison.OrdinalIgnoreCase)) filter = filter.Substring(5);
             var tokens = Tokens(filter).ToList(); int pos = 0;
             var f = Or(tokens, ref pos);
-            if (pos != tokens.Count) throw new System.Runtime.InteropServices.COMException("Cannot parse condition. Error at \"" + tokens[pos].Item2 + "\".");
+            if (pos != tokens.Count) throw new COMException("Cannot parse condition. Error at \"" + tokens[pos].Item2 + "\".");
             return f;
         }
 
@@ -731,7 +699,7 @@ namespace Microsoft.Office.Interop.Outlook
         {
             if (Word(t, pos, "NOT")) { pos++; var a = Unary(t, ref pos); return i => !a(i); }
             if (pos < t.Count && t[pos].Item1 == '(') { pos++; var e = Or(t, ref pos); pos++; return e; }
-            if (pos + 3 > t.Count) throw new System.Runtime.InteropServices.COMException("Cannot parse condition.");
+            if (pos + 3 > t.Count) throw new COMException("Cannot parse condition.");
             var name = t[pos++].Item2; var op = t[pos++].Item2.ToUpperInvariant(); var lit = t[pos++].Item2;
             return i => Compare(Value(i, name), op, lit, name);
         }
@@ -741,13 +709,13 @@ namespace Microsoft.Office.Interop.Outlook
             if (v == null) return false;
             if (op == "LIKE")
             {
-                var rx = "^" + System.Text.RegularExpressions.Regex.Escape(lit).Replace("%", ".*").Replace("_", ".") + "$";
-                return System.Text.RegularExpressions.Regex.IsMatch(v.ToString(), rx, System.Text.RegularExpressions.RegexOptions.IgnoreCase | System.Text.RegularExpressions.RegexOptions.Singleline);
+                var rx = "^" + Regex.Escape(lit).Replace("%", ".*").Replace("_", ".") + "$";
+                return Regex.IsMatch(v.ToString(), rx, RegexOptions.IgnoreCase | RegexOptions.Singleline);
             }
             int c;
             if (v is DateTime d)
             {
-                if (!DateTime.TryParse(lit, out var l)) throw new System.Runtime.InteropServices.COMException("The condition \"" + lit + "\" is not valid.");
+                if (!DateTime.TryParse(lit, out var l)) throw new COMException("The condition \"" + lit + "\" is not valid.");
                 c = Truncate(d).CompareTo(Truncate(l));
             }
             else if (v is bool b) c = b.CompareTo(lit == "1" || lit == "-1" || lit.Equals("true", StringComparison.OrdinalIgnoreCase) || lit.Equals("yes", StringComparison.OrdinalIgnoreCase));
@@ -768,7 +736,7 @@ namespace Microsoft.Office.Interop.Outlook
                 case "<=": return c <= 0;
                 case ">": return c > 0;
                 case ">=": return c >= 0;
-                default: throw new System.Runtime.InteropServices.COMException("Cannot parse condition. Error at \"" + op + "\".");
+                default: throw new COMException("Cannot parse condition. Error at \"" + op + "\".");
             }
         }
         static DateTime Truncate(DateTime d) => new DateTime(d.Year, d.Month, d.Day, d.Hour, d.Minute, 0);
@@ -777,12 +745,11 @@ namespace Microsoft.Office.Interop.Outlook
     // ---- properties, recipients, attachments, categories ----
     public class UserProperty
     {
-        readonly OlItem item; object value;
-        internal UserProperty(OlItem item, string name, OlUserPropertyType type, object v) { this.item = item; Name = name; Type = type; value = v; }
+        object value;
+        internal UserProperty(string name, OlUserPropertyType type, object v) { Name = name; Type = type; value = v; }
         public string Name { get; }
         public OlUserPropertyType Type { get; }
-        public dynamic Value { get => value; set { this.value = value; item.Changed(Name); } }
-        public void Delete() => item.UserProperties.List.Remove(this);
+        public dynamic Value { get => value; set => this.value = value; }
     }
 
     public class UserProperties : IEnumerable
@@ -791,23 +758,21 @@ namespace Microsoft.Office.Interop.Outlook
         internal UserProperties(OlItem item) { this.item = item; }
         public int Count => List.Count;
         public UserProperty this[object Index] => Index is string s ? Find(s) : List[Convert.ToInt32(Index) - 1];
-        public UserProperty Find(string Name, object Custom = null) => List.FirstOrDefault(p => string.Equals(p.Name, Name, StringComparison.OrdinalIgnoreCase));
+        internal UserProperty Find(string Name) => List.FirstOrDefault(p => string.Equals(p.Name, Name, StringComparison.OrdinalIgnoreCase));
         public UserProperty Add(string Name, OlUserPropertyType Type, object AddToFolderFields = null, object DisplayFormat = null)
         {
             var p = Find(Name);
             if (p != null) return p;
             p = AddValue(Name, Type, Type == OlUserPropertyType.olText ? "" : Type == OlUserPropertyType.olYesNo ? (object)false : Type == OlUserPropertyType.olDateTime ? (object)new DateTime(4501, 1, 1) : 0);
             if (AddToFolderFields is bool b && b && item.Folder != null && item.Folder.Udps.All(u => u.Name != Name)) item.Folder.Udps.Add(new UserDefinedProperty(item.Folder, Name, Type));
-            item.Changed(Name);
             return p;
         }
         internal UserProperty AddValue(string name, OlUserPropertyType type, object value)
         {
             if (value is string s && type != OlUserPropertyType.olText)
-                value = type == OlUserPropertyType.olYesNo ? bool.Parse(s) : type == OlUserPropertyType.olDateTime ? (object)DateTime.Parse(s) : double.Parse(s);
-            var p = new UserProperty(item, name, type, value); List.Add(p); return p;
+                value = Application.Parse(s, type == OlUserPropertyType.olYesNo ? typeof(bool) : type == OlUserPropertyType.olDateTime ? typeof(DateTime) : typeof(double));
+            var p = new UserProperty(name, type, value); List.Add(p); return p;
         }
-        public void Remove(int Index) { List.RemoveAt(Index - 1); item.Changed("UserProperties"); }
         public IEnumerator GetEnumerator() => List.ToList().GetEnumerator();
     }
 
@@ -817,7 +782,6 @@ namespace Microsoft.Office.Interop.Outlook
         internal UserDefinedProperty(OlFolder f, string name, OlUserPropertyType type) { Folder = f; Name = name; Type = type; }
         public string Name { get; }
         public OlUserPropertyType Type { get; }
-        public void Delete() { Folder.Udps.Remove(this); Folder.App.SaveStore(); }
     }
 
     public class UserDefinedProperties : IEnumerable
@@ -826,13 +790,12 @@ namespace Microsoft.Office.Interop.Outlook
         internal UserDefinedProperties(OlFolder f) { folder = f; }
         public int Count => folder.Udps.Count;
         public UserDefinedProperty this[object Index] => Index is string s ? Find(s) : folder.Udps[Convert.ToInt32(Index) - 1];
-        public UserDefinedProperty Find(string Name) => folder.Udps.FirstOrDefault(u => string.Equals(u.Name, Name, StringComparison.OrdinalIgnoreCase));
+        UserDefinedProperty Find(string Name) => folder.Udps.FirstOrDefault(u => string.Equals(u.Name, Name, StringComparison.OrdinalIgnoreCase));
         public UserDefinedProperty Add(string Name, OlUserPropertyType Type, object DisplayFormat = null, object Formula = null)
         {
-            if (Find(Name) != null) throw new System.Runtime.InteropServices.COMException("A property with this name already exists.");
+            if (Find(Name) != null) throw new COMException("A property with this name already exists.");
             var u = new UserDefinedProperty(folder, Name, Type); folder.Udps.Add(u); folder.App.SaveStore(); return u;
         }
-        public void Remove(int Index) { folder.Udps.RemoveAt(Index - 1); folder.App.SaveStore(); }
         public IEnumerator GetEnumerator() => folder.Udps.ToList().GetEnumerator();
     }
 
@@ -844,7 +807,6 @@ namespace Microsoft.Office.Interop.Outlook
         public string Name { get; internal set; }
         public string Address { get; internal set; }
         public int Type { get; set; } = 1;
-        public bool Resolved { get; private set; }
         public AddressEntry AddressEntry => Resolve() ? new AddressEntry(Name, Address) : null;
 
         // The address book holds the user and the contacts in the Contacts folder; any SMTP address also resolves.
@@ -852,13 +814,12 @@ namespace Microsoft.Office.Interop.Outlook
         {
             var key = (Address ?? "").Trim();
             if (key.Equals(Application.UserName, StringComparison.OrdinalIgnoreCase) || key.Equals(Application.UserAddress, StringComparison.OrdinalIgnoreCase))
-            { Name = Application.UserName; Address = Application.UserAddress; return Resolved = true; }
+            { Name = Application.UserName; Address = Application.UserAddress; return true; }
             var contacts = app.AllFolders().Where(f => f.DefaultItemType == OlItemType.olContactItem).SelectMany(f => f.List).OfType<OlContactItem>();
             var c = contacts.FirstOrDefault(x => string.Equals(x.FullName, key, StringComparison.OrdinalIgnoreCase) || string.Equals(x.Email1Address, key, StringComparison.OrdinalIgnoreCase));
-            if (c != null && !string.IsNullOrEmpty(c.Email1Address)) { Name = c.FullName ?? c.Email1Address; Address = c.Email1Address; return Resolved = true; }
-            return Resolved = System.Text.RegularExpressions.Regex.IsMatch(key, @"^[^@\s;,]+@[^@\s;,]+\.[^@\s;,]+$");
+            if (c != null && !string.IsNullOrEmpty(c.Email1Address)) { Name = c.FullName ?? c.Email1Address; Address = c.Email1Address; return true; }
+            return Regex.IsMatch(key, @"^[^@\s;,]+@[^@\s;,]+\.[^@\s;,]+$");
         }
-        public void Delete() => Owner?.Recipients.List.Remove(this);
     }
 
     public class Recipients : IEnumerable
@@ -867,8 +828,6 @@ namespace Microsoft.Office.Interop.Outlook
         internal Recipients(OlItem item) { this.item = item; }
         public int Count => List.Count;
         public Recipient this[object Index] => List[Convert.ToInt32(Index) - 1];
-        public Recipient Add(string Name) { var r = new Recipient(item.App, Name) { Owner = item }; List.Add(r); item.Changed("Recipients"); return r; }
-        public void Remove(int Index) { List.RemoveAt(Index - 1); item.Changed("Recipients"); }
         public bool ResolveAll() { bool all = true; foreach (var r in List) all &= r.Resolve(); return all; }
         public IEnumerator GetEnumerator() => List.ToList().GetEnumerator();
         internal string Names(int type) => string.Join("; ", List.Where(r => r.Type == type).Select(r => r.Name));
@@ -886,16 +845,14 @@ namespace Microsoft.Office.Interop.Outlook
         internal AddressEntry(string name, string address) { Name = name; Address = address; }
         public string Name { get; }
         public string Address { get; }
-        public bool IsUser => string.Equals(Address, Application.UserAddress, StringComparison.OrdinalIgnoreCase);
-        public string Type => IsUser ? "EX" : "SMTP";
+        bool IsUser => string.Equals(Address, Application.UserAddress, StringComparison.OrdinalIgnoreCase);
         public OlAddressEntryUserType AddressEntryUserType => IsUser ? OlAddressEntryUserType.olExchangeUserAddressEntry : OlAddressEntryUserType.olSmtpAddressEntry;
         public ExchangeUser GetExchangeUser() => IsUser ? new ExchangeUser(Name, Address) : null;
     }
 
     public class ExchangeUser
     {
-        internal ExchangeUser(string name, string smtp) { Name = name; PrimarySmtpAddress = smtp; }
-        public string Name { get; }
+        internal ExchangeUser(string name, string smtp) { PrimarySmtpAddress = smtp; }
         public string PrimarySmtpAddress { get; }
         public string Address => "/o=School/ou=Exchange Administrative Group/cn=Recipients/cn=" + PrimarySmtpAddress.Split('@')[0];
         public OlAddressEntryUserType AddressEntryUserType => OlAddressEntryUserType.olExchangeUserAddressEntry;
@@ -905,34 +862,25 @@ namespace Microsoft.Office.Interop.Outlook
     {
         readonly Attachments owner;
         internal readonly string StoredPath;
-        internal readonly Dictionary<string, object> Props = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
         internal Attachment(Attachments owner, string fileName, string displayName, string storedPath)
         { this.owner = owner; FileName = fileName; DisplayName = string.IsNullOrEmpty(displayName) ? fileName : displayName; StoredPath = storedPath; PropertyAccessor = new PropertyAccessor(this); }
         public string FileName { get; }
         public string DisplayName { get; set; }
-        public string PathName => "";
-        public OlAttachmentType Type => OlAttachmentType.olByValue;
-        public int Index => owner.List.IndexOf(this) + 1;
-        public int Position { get; set; }
-        public int Size => File.Exists(StoredPath) ? (int)new FileInfo(StoredPath).Length : 0;
         public PropertyAccessor PropertyAccessor { get; }
         public void SaveAsFile(string Path) => File.Copy(StoredPath, Path, true);
-        public void Delete() => owner.List.Remove(this);
     }
 
     public class PropertyAccessor
     {
         readonly Attachment att;
         internal PropertyAccessor(Attachment a) { att = a; }
-        // PR_ATTACH_METHOD (0x3705) is 1 (by value) for every stored attachment; other tags only exist when set.
+        // Every stored attachment is a plain file attached by value: PR_ATTACH_METHOD (0x3705) is 1, and it has no
+        // content ID, content location or flags (embedded-image properties), so reading those fails as in Outlook.
         public dynamic GetProperty(string SchemaName)
         {
-            var tag = SchemaName.Substring(SchemaName.LastIndexOf('/') + 1).ToLowerInvariant();
-            if (tag == "0x37050003") return 1;
-            if (att.Props.TryGetValue(tag, out var v)) return v;
-            throw new System.Runtime.InteropServices.COMException("The property \"" + SchemaName + "\" is unknown or cannot be found.");
+            if (SchemaName.EndsWith("/0x37050003", StringComparison.OrdinalIgnoreCase)) return 1;
+            throw new COMException("The property \"" + SchemaName + "\" is unknown or cannot be found.");
         }
-        public void SetProperty(string SchemaName, object Value) => att.Props[SchemaName.Substring(SchemaName.LastIndexOf('/') + 1).ToLowerInvariant()] = Value;
     }
 
     public class Attachments : IEnumerable
@@ -945,29 +893,26 @@ namespace Microsoft.Office.Interop.Outlook
         public Attachment Add(object Source, object Type = null, object Position = null, object DisplayName = null)
         {
             var src = Source is OlItem it ? SaveItem(it) : Source.ToString();
-            if (!File.Exists(src)) throw new System.Runtime.InteropServices.COMException("Cannot find this file. Verify the path and file name are correct.");
+            if (!File.Exists(src)) throw new COMException("Cannot find this file. Verify the path and file name are correct.");
             var rel = Path.Combine("attachments", Guid.NewGuid().ToString("N"));
             Directory.CreateDirectory(Path.Combine(item.App.StoreDir, rel));
             var name = Source is OlItem i2 ? (i2.Subject ?? "Untitled") + ".msg" : Path.GetFileName(src);
             rel = Path.Combine(rel, name);
             File.Copy(src, Path.Combine(item.App.StoreDir, rel), true);
-            var a = new Attachment(this, name, DisplayName as string, Path.Combine(item.App.StoreDir, rel)) { Position = Position is int p ? p : 0 };
+            var a = new Attachment(this, name, DisplayName as string, Path.Combine(item.App.StoreDir, rel));
             List.Add(a);
-            item.Changed("Attachments");
             return a;
         }
         string SaveItem(OlItem it) { var p = Path.GetTempFileName(); it.SaveAs(p); return p; }
-        public void Remove(int Index) { List.RemoveAt(Index - 1); item.Changed("Attachments"); }
         public IEnumerator GetEnumerator() => List.ToList().GetEnumerator();
     }
 
     public class Category
     {
         readonly Application app; string name; OlCategoryColor color;
-        internal Category(Application app, string name, OlCategoryColor color) { this.app = app; this.name = name; this.color = color; CategoryID = "{" + Guid.NewGuid().ToString().ToUpperInvariant() + "}"; }
+        internal Category(Application app, string name, OlCategoryColor color) { this.app = app; this.name = name; this.color = color; }
         public string Name { get => name; set { name = value; app.SaveStore(); } }
         public OlCategoryColor Color { get => color; set { color = value; app.SaveStore(); } }
-        public string CategoryID { get; }
         public override string ToString() => name;
     }
 
@@ -979,7 +924,7 @@ namespace Microsoft.Office.Interop.Outlook
         public Category this[object Index] => Index is string s ? app.CategoryList.FirstOrDefault(c => string.Equals(c.Name, s, StringComparison.OrdinalIgnoreCase)) : app.CategoryList[Convert.ToInt32(Index) - 1];
         public Category Add(string Name, object Color = null, object ShortcutKey = null)
         {
-            if (this[Name] != null) throw new System.Runtime.InteropServices.COMException("A category with this name already exists.");
+            if (this[Name] != null) throw new COMException("A category with this name already exists.");
             var c = new Category(app, Name, Color == null || Color is Missing ? OlCategoryColor.olCategoryColorNone : (OlCategoryColor)Convert.ToInt32(Color));
             app.CategoryList.Add(c); app.SaveStore(); return c;
         }
@@ -992,30 +937,23 @@ namespace Microsoft.Office.Interop.Outlook
     {
         internal Search(Application app, string scope, string filter, bool subFolders, string tag)
         {
-            Scope = scope; Filter = filter; SearchSubFolders = subFolders; Tag = tag;
+            Tag = tag;
             var paths = scope.Split(',').Select(p => p.Trim().Trim('\'').Replace("''", "'")).ToList();
             var folders = app.AllFolders().Where(f => paths.Any(p => string.Equals(f.FolderPath, p, StringComparison.OrdinalIgnoreCase) || string.Equals(f.Name, p, StringComparison.OrdinalIgnoreCase)));
             if (subFolders) folders = folders.SelectMany(f => f.Tree()).Distinct();
             var f2 = Outlook.Filter.Parse(filter);
             Results = new Results(folders.SelectMany(f => f.List).Where(f2).ToList());
         }
-        public string Scope { get; }
-        public string Filter { get; }
-        public bool SearchSubFolders { get; }
         public string Tag { get; }
         public Results Results { get; }
-        public void Stop() { }
     }
 
     public class Results : IEnumerable
     {
-        readonly List<OlItem> list; int pos;
+        readonly List<OlItem> list;
         internal Results(List<OlItem> l) { list = l; }
         public int Count => list.Count;
         public dynamic this[object Index] => list[Convert.ToInt32(Index) - 1];
-        public dynamic GetFirst() { pos = 0; return GetNext(); }
-        public dynamic GetNext() => pos < list.Count ? list[pos++] : null;
-        public void Sort(string Property, object Descending = null) { list.Sort((a, b) => Comparer<object>.Default.Compare(Outlook.Filter.Value(a, Property.Trim('[', ']')), Outlook.Filter.Value(b, Property.Trim('[', ']')))); if (Descending is bool d && d) list.Reverse(); }
         public IEnumerator GetEnumerator() => list.ToList().GetEnumerator();
     }
 }

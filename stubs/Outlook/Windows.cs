@@ -4,6 +4,7 @@ using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.Linq;
+using System.Runtime.InteropServices;
 using System.Windows.Forms;
 using System.Xml.Linq;
 
@@ -25,7 +26,7 @@ namespace Microsoft.Office.Interop.Outlook
         readonly Application app; MAPIFolder folder;
         internal readonly List<object> Selected = new List<object>();
         internal Explorer(Application app, MAPIFolder f) { this.app = app; folder = f; NavigationPane = new NavigationPane(this); }
-        public Application Application => app;
+        internal Application Application => app;
         public NavigationPane NavigationPane { get; }
         public string Caption => folder?.Name + " - " + Application.UserAddress + " - Outlook";
         public bool Visible { get; private set; }
@@ -42,7 +43,6 @@ namespace Microsoft.Office.Interop.Outlook
                 folderSwitch?.Invoke(); selectionChange?.Invoke();
             }
         }
-        public void SelectFolder(MAPIFolder Folder) => CurrentFolder = Folder;
 
         // The view is the current folder's; setting it takes a view name (or a View) and applies it.
         public dynamic CurrentView
@@ -51,7 +51,7 @@ namespace Microsoft.Office.Interop.Outlook
             set
             {
                 var v = value as View ?? folder.Views[(string)value.ToString()];
-                if (v == null) throw new System.Runtime.InteropServices.COMException("The view does not exist.");
+                if (v == null) throw new COMException("The view does not exist.");
                 v.Apply();
             }
         }
@@ -64,7 +64,6 @@ namespace Microsoft.Office.Interop.Outlook
 
         // Instant search: the text is kept for the host, which shows the matching items.
         public void Search(string Query, OlSearchScope SearchScope) { SearchText = Query; }
-        public void ClearSearch() { SearchText = null; }
 
         public void Display() { Visible = true; Activate(); }
         public void Activate() { app.Active = this; activate?.Invoke(); }
@@ -112,7 +111,6 @@ namespace Microsoft.Office.Interop.Outlook
         readonly Application app; internal readonly OlItem Item;
         public Form Window { get; internal set; } // the item window, for the host to add its ribbon and panes
         internal Inspector(Application app, OlItem item) { this.app = app; Item = item; }
-        public Application Application => app;
         public dynamic CurrentItem => Item;
         public string Caption => (Item.Subject ?? "Untitled") + " - " + (Item is OlMailItem ? "Message" : Item is OlAppointmentItem ? "Appointment" : "Item");
         public bool Visible => Window != null && Window.Visible;
@@ -199,7 +197,7 @@ namespace Microsoft.Office.Interop.Outlook
             if (item is OlAppointmentItem a) { a.Start = start.Value; a.End = end.Value; a.AllDayEvent = allDay.Checked; a.Location = location.Text; }
         }
 
-        protected override void OnFormClosed(FormClosedEventArgs e) { base.OnFormClosed(e); insp.Close(); }
+        protected override void OnFormClosed(FormClosedEventArgs e) { base.OnFormClosed(e); if (insp.Window == this) insp.Window = null; insp.Close(); }
     }
 
     // ---- views ----
@@ -208,12 +206,8 @@ namespace Microsoft.Office.Interop.Outlook
         internal OlFolder Folder;
         [S] public string Name { get; set; }
         [S] public bool Standard { get; internal set; }
-        [S] public OlViewSaveOption SaveOption { get; internal set; }
         [S] public string Filter { get; set; } = "";
-        [S] public bool LockUserChanges { get; set; }
         public abstract OlViewType ViewType { get; }
-        public string Language => "";
-        public MAPIFolder Parent => Folder;
 
         // Applying makes this the folder's current view and redraws an explorer showing the folder.
         public void Apply()
@@ -223,8 +217,6 @@ namespace Microsoft.Office.Interop.Outlook
             foreach (var e in Folder.App.Explorers.List.Where(x => x.CurrentFolder == Folder)) e.RaiseViewSwitch();
         }
         public void Save() => Folder.App.SaveStore();
-        public void Delete() { if (Standard) throw new System.Runtime.InteropServices.COMException("A standard view cannot be deleted."); Folder.ViewList.Remove(this); Folder.App.SaveStore(); }
-        public View Copy(string Name, OlViewSaveOption SaveOption) { var v = FromXml(Folder, ToXml()); v.Name = Name; v.Standard = false; v.SaveOption = SaveOption; Folder.ViewList.Add(v); Folder.App.SaveStore(); return v; }
 
         internal virtual XElement ToXml() { var e = new XElement("view", new XAttribute("type", ViewType)); Application.WriteProps(this, e); return e; }
         internal virtual void Read(XElement e) => Application.ReadProps(this, e);
@@ -253,9 +245,6 @@ namespace Microsoft.Office.Interop.Outlook
     {
         public override OlViewType ViewType => OlViewType.olCalendarView;
         [S] public OlCalendarViewMode CalendarViewMode { get; set; } = OlCalendarViewMode.olCalendarViewMonth;
-        [S] public int DaysInMultiDayMode { get; set; } = 7;
-        [S] public string StartField { get; set; } = "Start";
-        [S] public string EndField { get; set; } = "End";
         // The start of the time the user has selected in the calendar (the host sets it; today until then).
         public DateTime SelectedStartTime { get; set; } = DateTime.Today;
     }
@@ -280,8 +269,8 @@ namespace Microsoft.Office.Interop.Outlook
         internal override XElement ToXml()
         {
             var e = base.ToXml();
-            foreach (ViewField f in ViewFields) e.Add(new XElement("field", new XAttribute("name", f.ViewXMLSchemaName), new XAttribute("label", f.ColumnFormat.Label), new XAttribute("width", f.ColumnFormat.Width)));
-            foreach (OrderField f in SortFields) e.Add(new XElement("sort", new XAttribute("name", f.ViewXMLSchemaName), new XAttribute("desc", f.IsDescending)));
+            foreach (ViewField f in ViewFields) e.Add(new XElement("field", new XAttribute("name", f.Name), new XAttribute("label", f.ColumnFormat.Label), new XAttribute("width", f.ColumnFormat.Width)));
+            foreach (OrderField f in SortFields) e.Add(new XElement("sort", new XAttribute("name", f.Name), new XAttribute("desc", f.IsDescending)));
             return e;
         }
         internal override void Read(XElement e)
@@ -294,39 +283,37 @@ namespace Microsoft.Office.Interop.Outlook
     }
 
     public class ColumnFormat { public string Label { get; set; } public int Width { get; set; } }
-    public class ViewField { public string ViewXMLSchemaName { get; internal set; } public ColumnFormat ColumnFormat { get; } = new ColumnFormat(); }
+    public class ViewField { internal string Name; public ColumnFormat ColumnFormat { get; } = new ColumnFormat(); }
 
     public class ViewFields : IEnumerable
     {
         internal readonly List<ViewField> List = new List<ViewField>();
         public int Count => List.Count;
         public ViewField this[object Index] => Index is string s ? Find(s) : List[Convert.ToInt32(Index) - 1];
-        ViewField Find(string n) => List.FirstOrDefault(f => string.Equals(f.ViewXMLSchemaName, n, StringComparison.OrdinalIgnoreCase) || string.Equals(f.ColumnFormat.Label, n, StringComparison.OrdinalIgnoreCase));
-        internal ViewField Add(string name, string label, int width) { var f = new ViewField { ViewXMLSchemaName = name }; f.ColumnFormat.Label = label; f.ColumnFormat.Width = width; List.Add(f); return f; }
-        public ViewField Add(string PropertyName) => Find(PropertyName) ?? Add(PropertyName, PropertyName, 20);
+        ViewField Find(string n) => List.FirstOrDefault(f => string.Equals(f.Name, n, StringComparison.OrdinalIgnoreCase) || string.Equals(f.ColumnFormat.Label, n, StringComparison.OrdinalIgnoreCase));
+        internal ViewField Add(string name, string label, int width) { var f = new ViewField { Name = name }; f.ColumnFormat.Label = label; f.ColumnFormat.Width = width; List.Add(f); return f; }
         public ViewField Insert(string PropertyName, object Index)
         {
-            if (Find(PropertyName) != null) throw new System.Runtime.InteropServices.COMException("The field is already in the view.");
-            var f = new ViewField { ViewXMLSchemaName = PropertyName }; f.ColumnFormat.Label = PropertyName; f.ColumnFormat.Width = 20;
+            if (Find(PropertyName) != null) throw new COMException("The field is already in the view.");
+            var f = new ViewField { Name = PropertyName }; f.ColumnFormat.Label = PropertyName; f.ColumnFormat.Width = 20;
             List.Insert(Math.Max(0, Math.Min(List.Count, Convert.ToInt32(Index) - 1)), f);
             return f;
         }
         public void Remove(object Index)
         {
-            var f = this[Index] ?? throw new System.Runtime.InteropServices.COMException("The field is not in the view.");
+            var f = this[Index] ?? throw new COMException("The field is not in the view.");
             List.Remove(f);
         }
         public IEnumerator GetEnumerator() => List.ToList().GetEnumerator();
     }
 
-    public class OrderField { public string ViewXMLSchemaName { get; internal set; } public bool IsDescending { get; set; } }
+    public class OrderField { internal string Name; internal bool IsDescending; }
     public class OrderFields : IEnumerable
     {
         internal readonly List<OrderField> List = new List<OrderField>();
         public int Count => List.Count;
         public OrderField this[object Index] => List[Convert.ToInt32(Index) - 1];
-        public OrderField Add(string PropertyName, object IsDescending = null) { var f = new OrderField { ViewXMLSchemaName = PropertyName, IsDescending = IsDescending is bool b && b }; List.Add(f); return f; }
-        public void Remove(object Index) => List.RemoveAt(Convert.ToInt32(Index) - 1);
+        public OrderField Add(string PropertyName, object IsDescending = null) { var f = new OrderField { Name = PropertyName, IsDescending = IsDescending is bool b && b }; List.Add(f); return f; }
         public void RemoveAll() => List.Clear();
         public IEnumerator GetEnumerator() => List.ToList().GetEnumerator();
     }
@@ -339,15 +326,14 @@ namespace Microsoft.Office.Interop.Outlook
         public View this[object Index] => Index is string s ? folder.ViewList.FirstOrDefault(v => string.Equals(v.Name, s, StringComparison.OrdinalIgnoreCase)) : folder.ViewList[Convert.ToInt32(Index) - 1];
         public View Add(string Name, OlViewType ViewType, OlViewSaveOption SaveOption = OlViewSaveOption.olViewSaveOptionThisFolderEveryone)
         {
-            if (this[Name] != null) throw new System.Runtime.InteropServices.COMException("A view with this name already exists.");
+            if (this[Name] != null) throw new COMException("A view with this name already exists.");
             var targets = SaveOption == OlViewSaveOption.olViewSaveOptionAllFoldersOfType ? folder.App.AllFolders().Where(f => f.DefaultItemType == folder.DefaultItemType && f != folder).ToList() : new List<OlFolder>();
-            foreach (var f in targets.Where(f => f.ViewList.All(v => v.Name != Name))) { var o = View.New(f, Name, ViewType); o.SaveOption = SaveOption; f.ViewList.Add(o); }
-            var view = View.New(folder, Name, ViewType); view.SaveOption = SaveOption;
+            foreach (var f in targets.Where(f => f.ViewList.All(v => v.Name != Name))) f.ViewList.Add(View.New(f, Name, ViewType));
+            var view = View.New(folder, Name, ViewType);
             folder.ViewList.Add(view);
             folder.App.SaveStore();
             return view;
         }
-        public void Remove(object Index) => this[Index]?.Delete();
         public IEnumerator GetEnumerator() => folder.ViewList.ToList().GetEnumerator();
     }
 
@@ -363,7 +349,6 @@ namespace Microsoft.Office.Interop.Outlook
                 new NavigationModule(this, OlNavigationModuleType.olModuleTasks, "Tasks", OlItemType.olTaskItem) });
         }
         public NavigationModules Modules { get; }
-        public bool IsCollapsed { get; set; }
         // The module follows the explorer's folder; choosing a module shows its default folder.
         public NavigationModule CurrentModule
         {
@@ -387,7 +372,6 @@ namespace Microsoft.Office.Interop.Outlook
         internal NavigationModule(NavigationPane p, OlNavigationModuleType t, string name, OlItemType it) { Pane = p; NavigationModuleType = t; Name = name; ItemType = it; }
         public OlNavigationModuleType NavigationModuleType { get; }
         public string Name { get; }
-        public bool Visible { get; set; } = true;
         internal MAPIFolder DefaultFolder() => Pane.Explorer.Application.Session.GetDefaultFolder(ItemType == OlItemType.olAppointmentItem ? OlDefaultFolders.olFolderCalendar
             : ItemType == OlItemType.olContactItem ? OlDefaultFolders.olFolderContacts : ItemType == OlItemType.olTaskItem ? OlDefaultFolders.olFolderTasks : OlDefaultFolders.olFolderInbox);
     }
@@ -398,7 +382,6 @@ namespace Microsoft.Office.Interop.Outlook
         internal NavigationModules(IEnumerable<NavigationModule> l) { List = l.ToList(); }
         public int Count => List.Count;
         public NavigationModule this[object Index] => List[Convert.ToInt32(Index) - 1];
-        public NavigationModule GetNavigationModule(OlNavigationModuleType ModuleType) => List.First(m => m.NavigationModuleType == ModuleType);
         public IEnumerator GetEnumerator() => List.GetEnumerator();
     }
 

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports CyviTia.AddinUtils
 Imports CyviTia.ACalWinFormLib.Data
 Imports CyviTia.ACalPrint
@@ -18,8 +17,12 @@ Public Class PrintTests
     Private ReadOnly olApp As Outlook.Application
 
     Public Sub New()
-        Directory.CreateDirectory(folder)
-        GetType(Locations).GetField("_appDataFolderPath", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, folder)
+        ' What the add-in's start sets up, with a data folder of the test's own (registry value DataFilePath).
+        Info.ProductCode = "ACal" : Info.ProductName = "ACal" : Info.CompanyName = "CyviTiaPrintTests"
+        Info.ProductVersion = New Version(4, 0) : Info.UsersSMTPAddress = "teacher@school.example"
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software").Close()
+        RegManager.Write("DataFilePath", folder)
+        Locations.Init()
         Environment.SetEnvironmentVariable("ACAL_OUTLOOK_STORE", Path.Combine(folder, "store"))
         olApp = New Outlook.Application
         Info.OutlookApplication = olApp
@@ -28,7 +31,7 @@ Public Class PrintTests
         Dim ds As New ACalDataset
         Dim y = ds.Years.NewYearsRow
         y.YearName = "2026-2027" : y.YearStartDate = New Date(2026, 9, 1) : y.WeekStartDoW = DayOfWeek.Monday
-        ' Two-week with no first week named for the term: the term fill must not stumble on it.
+        ' Two-week, so the term fill also works out each term's A/B week.
         y.TwoWeekTimeTable = True : y.WeekAname = "A" : y.WeekBname = "B"
         y.MondaysTimeTabled = True : y.TuesdaysTimeTabled = True : y.WednesdaysTimeTabled = True
         y.ThursdaysTimeTabled = True : y.FridaysTimeTabled = True

@@ -876,7 +876,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                         // A two-week timetable needs each term to say which week type it starts
                         // with. Every failed check sets e.Cancel, which keeps focus on the row
                         // until it is corrected.
-                        if (twoWeekTimeTableCheckBox.Checked && row.Cells[WeekTypeTextBoxColumn.Index].Value == null)
+                        if (twoWeekTimeTableCheckBox.Checked && string.IsNullOrEmpty(Convert.ToString(row.Cells[StartWithWeekComboBoxColumn.Index].Value)))
                         {
                             msgBld.AppendLine("Please indicate the week type to start with.");
                             error = true;

@@ -221,8 +221,7 @@ namespace CyviTia.ACalWinFormLib.Forms
 
         /// <summary>
         /// Reloads the shared calendar data from file, then walks the years binding source from the
-        /// first record until the label shows the year marked as selected. If no record ever
-        /// matches the selected name, the loop keeps moving on the last record and does not end.
+        /// first record until the label shows the year marked as selected, or the last record.
         /// </summary>
         private void LoadFileForSelectedYear(string newYearDisplayName)
         {
@@ -239,7 +238,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             this.yearsBindingSource.MoveFirst();
 
             // Move until we are on the right year
-            while (this.lblCurrentYearDisplayName.Text != ACalData.YearsDataset.SelectedYearDisplayName())
+            while (this.lblCurrentYearDisplayName.Text != ACalData.YearsDataset.SelectedYearDisplayName() && this.yearsBindingSource.Position < this.yearsBindingSource.Count - 1)
             {
                 this.yearsBindingSource.MoveNext();
             }

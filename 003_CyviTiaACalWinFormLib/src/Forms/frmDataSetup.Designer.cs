@@ -2955,7 +2955,7 @@ namespace CyviTia.ACalWinFormLib.Forms {
             this.yearsBindingSource.Sort = "StartDate";
             this.yearOptionsBindingSource.Sort = "YearStartDate";
             this.termsBindingSource.Sort = "StartDate";
-            if (this.sessionsBindingSource.SupportsSorting) this.sessionsBindingSource.Sort = "StartTime";
+            if (this.sessionsBindingSource.GetItemProperties(null)["StartTime"] != null) this.sessionsBindingSource.Sort = "StartTime";
 
         }
     }

@@ -577,7 +577,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             // Uses Years[0] of the basic data, so this assumes the basic dataset already holds a
             // year row. The load reads it from XML or creates default values before this is
             // reached.
-            aCalYears.AddYear(ACalData.BasicData.Years[0].YearStartDate, ACalData.BasicData.Years[0].YearName, true);
+            ACalData.YearsDataset.AddYear(ACalData.BasicData.Years[0].YearStartDate, ACalData.BasicData.Years[0].YearName, true);
         }
         #endregion
     }
