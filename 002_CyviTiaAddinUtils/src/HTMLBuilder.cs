@@ -98,12 +98,12 @@ namespace CyviTia.AddinUtils
                 foreach (DataRowView drvMessage in SelectedCorrespondence.dsCorrespondence.SortedMessagesDataView())
                 {
                     // Under a limited licence or output type, the loop stops once one message
-                    // header has been written. messageIndex only goes up when a header is emitted,
-                    // so unselected rows and attachment rows before that point do not use up the
-                    // single allowed message.
-                    if ((PfTOptions.SetOutputAllowedByLicenceAndOutputType == PfTOptions.OutputAllowed.Limited) && (messageIndex > 0))
+                    // header has been written, and when output is not allowed, before the first.
+                    // messageIndex only goes up when a header is emitted, so unselected rows and
+                    // attachment rows before that point do not use up the single allowed message.
+                    if (!Output.ProcessingMessageIsAllowedByLicence(messageIndex + 1))
                     {
-                        return;     // Only go through the loop once
+                        return;     // Only go through the loop once (Limited), or not at all (None)
                     }
                     // Selected is compared as trimmed, lower-cased text, so "True", " true" and a
                     // boolean true all count as selected.
@@ -208,7 +208,8 @@ namespace CyviTia.AddinUtils
 
             if (PfTOptions.ShowPageHeaderForEachPage)
             {
-                sb.Append("<H2 " + theHtml + " " + page_break + styleForPageHeading + "> " + WebUtility.HtmlEncode(message_title_text));
+                // With no page break the style attribute is opened here; styleForPageHeading closes it.
+                sb.Append("<H2 " + theHtml + " " + (page_break == string.Empty ? "style=" + Strings.Chr(34) : page_break) + styleForPageHeading + "> " + WebUtility.HtmlEncode(message_title_text));
                 sb.Append(" <A " + bookmark_name + "></A>");
                 sb.Append(" </h2>");
                 sb.Append("<BR>");

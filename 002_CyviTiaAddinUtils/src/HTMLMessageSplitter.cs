@@ -241,7 +241,7 @@ namespace CyviTia.AddinUtils
 			else
 			{
 				int intMessageStart = MessageStarts[0];
-				intAfterMessageElement = MessageStarts.Count - 1;
+				intAfterMessageElement = messageElements.Length - 1;
 				AddMessageToSubMessages(intMessageStart, intAfterMessageElement, ref messageElements, AddFormatting);
 			}
 		}

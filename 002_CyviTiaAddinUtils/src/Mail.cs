@@ -105,13 +105,12 @@ namespace CyviTia.AddinUtils
         {
             try
             {
-                // The four content ID and location reads share the outer try. If any one of them
-                // throws, the method reports the error and returns false, so the attachment is
-                // treated as a real attachment.
-                string PR_ATTACH_CONTENT_ID = oAttachment.PropertyAccessor.GetProperty(PR_SCHEMA + PR_ATTACH_CONTENT_ID_str).ToString();
-                string PR_ATTACH_CONTENT_ID_W = oAttachment.PropertyAccessor.GetProperty(PR_SCHEMA + PR_ATTACH_CONTENT_ID_W_str).ToString();
-                string PR_ATTACH_CONTENT_LOCATION = oAttachment.PropertyAccessor.GetProperty(PR_SCHEMA + PR_ATTACH_CONTENT_LOCATION_str).ToString();
-                string PR_ATTACH_CONTENT_LOCATION_W = oAttachment.PropertyAccessor.GetProperty(PR_SCHEMA + PR_ATTACH_CONTENT_LOCATION_W_str).ToString();
+                // A content ID or location the attachment does not have reads as empty, as on
+                // every ordinary attachment.
+                string PR_ATTACH_CONTENT_ID = PropertyOrEmpty(oAttachment, PR_ATTACH_CONTENT_ID_str);
+                string PR_ATTACH_CONTENT_ID_W = PropertyOrEmpty(oAttachment, PR_ATTACH_CONTENT_ID_W_str);
+                string PR_ATTACH_CONTENT_LOCATION = PropertyOrEmpty(oAttachment, PR_ATTACH_CONTENT_LOCATION_str);
+                string PR_ATTACH_CONTENT_LOCATION_W = PropertyOrEmpty(oAttachment, PR_ATTACH_CONTENT_LOCATION_W_str);
                 string PR_ATTACH_FLAGS = string.Empty;
                 // Flags and method are read in their own try blocks, so a missing property is only
                 // logged and left empty. A failure there does not end the whole check.
@@ -144,6 +143,13 @@ namespace CyviTia.AddinUtils
                 ErrorHandler.Handle(ex);
                 return false;
             }
+        }
+
+        // Outlook throws for a property that the attachment does not have.
+        internal static string PropertyOrEmpty(Attachment oAttachment, string tag)
+        {
+            try { return oAttachment.PropertyAccessor.GetProperty(PR_SCHEMA + tag).ToString(); }
+            catch (Exception) { return string.Empty; }
         }
 
         public static void CreateAndSetFilesFolder(MailItem oMail)

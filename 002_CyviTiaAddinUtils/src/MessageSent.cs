@@ -179,6 +179,9 @@ namespace CyviTia.AddinUtils
             if (line.Contains("Sent:"))
                 line = line.Substring(line.IndexOf("Sent:") + 5);
 
+            if (line.Contains("Gesendet:"))
+                line = line.Substring(line.IndexOf("Gesendet:") + 9);
+
             if (line.Contains("To:"))
                 line = line.Substring(0, line.IndexOf("To:"));
 

@@ -28,9 +28,9 @@ namespace CyviTia.AddinUtils
                     {
                         if (MessageUtils.LineIsSubjectLine(lines[count]))
                         {
-                            // Cuts after the English "Subject:" heading; for "Betreff" or "Objet:"
-                            // IndexOf gives -1, so the cut starts at character 7.
-                            strSubject = lines[count].Substring(lines[count].IndexOf("Subject:") + 8).Trim();
+                            // Cuts after the heading's colon, so "Subject:", "Betreff:" and "Objet:"
+                            // all leave only the subject.
+                            strSubject = lines[count].Substring(lines[count].IndexOf(":") + 1).Trim();
                         }
                     }
                 }

@@ -166,7 +166,7 @@ namespace CyviTia.AddinUtils
         internal static string NameLineWithToPrefixRemoved(string line)
         {
             line = SentToNameLineExtractedFromLineWithoutLineBreaks(line);
-            if (line.StartsWith("To:"))
+            if (line.StartsWith("To:") || line.StartsWith("An:"))
                 return line.Substring(line.IndexOf(":") + 1);
             // Drops three characters after "À", which covers "À: " and "À :" but not every form.
             if (line.StartsWith("À"))
@@ -325,6 +325,9 @@ namespace CyviTia.AddinUtils
         internal static string NumberWithAlphaSuffixRemoved(string str)
         {
             string strNumber = String.Empty;
+            // The German ordinal dot counts as a suffix too, so "9." in "9. September" is a day.
+            if (str.EndsWith(".") && str.Substring(0, str.Length - 1).IsNumber())
+                return str.Substring(0, str.Length - 1);
             // The alphabetic suffix is removed only when what is left is a number, so a word like
             // "north" stays as it is.
             if (str.EndsWith("st") || str.EndsWith("nd")

@@ -358,7 +358,7 @@ namespace CyviTia.AddinUtils
                 clsAttachment newAttachment = new clsAttachment
                 {
                     DisplayName = attachment.DisplayName,
-                    CID = attachment.PropertyAccessor.GetProperty("http://schemas.microsoft.com/mapi/proptag/0x3712001F"), //https://social.msdn.microsoft.com/Forums/en-US/42490e95-7e41-400b-815a-b9608f18ec0b/how-to-get-imag-content-id-with-outlook-net-api?forum=outlookdev
+                    CID = Mail.PropertyOrEmpty(attachment, "0x3712001F"), //https://social.msdn.microsoft.com/Forums/en-US/42490e95-7e41-400b-815a-b9608f18ec0b/how-to-get-imag-content-id-with-outlook-net-api?forum=outlookdev
                     FileExtension = Path.GetExtension(attachment.FileName),
                     FilePath = attachment.FileName,
                     IsNotEmbedded = !Mail.AttachmentIsEmbedded(attachment),

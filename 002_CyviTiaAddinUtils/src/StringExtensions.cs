@@ -233,7 +233,7 @@ namespace CyviTia.AddinUtils
             {
                 if (str.ToLower().Contains(imgFile))
                 {
-                    return str.IndexOf(imgFile) + imgFile.Length;
+                    return str.ToLower().IndexOf(imgFile) + imgFile.Length;
                 }
             }
             return 0;

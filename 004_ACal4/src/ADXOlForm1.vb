@@ -1,6 +1,7 @@
 Imports System.IO
 Imports CyviTia
 Imports CyviTia.AddinUtils
+Imports AddinUtils = CyviTia.AddinUtils
 Imports CyviTia.ACalWinFormLib.Logic
 Imports CyviTia.ACalWinFormLib.Data
 Imports Microsoft.Office.Interop

@@ -7,6 +7,7 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 Imports CyviTia
 Imports CyviTia.AddinUtils.Log
 Imports CyviTia.AddinUtils
+Imports AddinUtils = CyviTia.AddinUtils
 Imports CyviTia.ACalWinFormLib.Logic
 Imports CyviTia.ACalWinFormLib.Forms
 Imports CyviTia.ACalWinFormLib.Data

@@ -39,7 +39,7 @@ namespace MailPrinting
             Console.WriteLine("Licensed: " + Licence.IsLicenced + "; output allowed: " + PfTOptions.SetOutputAllowedByLicenceAndOutputType);
 
             // The correspondence arrives in the Inbox; the user selects its two newest mails.
-            Outlook.MailItem trip = Mails.Deliver(outlook, "RE: Museum trip on Friday", Mails.TripThread);
+            Outlook.MailItem trip = Mails.Deliver(outlook, "RE: Museum trip on Friday", Mails.TripThread, Mails.Files(Path.Combine(outputRoot, "attachments")));
             Outlook.MailItem evening = Mails.Deliver(outlook, "AW: Elternabend", Mails.ParentsEvening);
             Outlook.Explorer explorer = outlook.ActiveExplorer();
             explorer.ClearSelection();
@@ -52,14 +52,18 @@ namespace MailPrinting
             SelectedCorrespondence.LoadSelectedEmails = true;
             if (!SelectedCorrespondence.Process(feedback, PfTOptions.SelectedSplitMethod)) { Console.WriteLine("PfT: processing cancelled"); return 1; }
             SelectedCorrespondence.ShowSummary();
-            Console.WriteLine("PfT: " + SelectedCorrespondence.dsCorrespondence.MessageCount() + " messages in the correspondence");
-            foreach (System.Data.DataRowView row in SelectedCorrespondence.dsCorrespondence.SortedMessagesDataView())
-            {
-                Console.WriteLine("  {0} | {1:yyyy-MM-dd HH:mm} | {2} | to {3} | {4}", row["Number"], row["SentOn"], row["From"], row["To"], row["Subject"]);
-            }
+            ListMessages("PfT");
+
+            // The same with the option "process appended messages" off: each mail is kept whole as one message.
+            PfTOptions.ProcessAppendedMessages = false;
+            SelectedCorrespondence.Process(feedback, PfTOptions.SelectedSplitMethod);
+            ListMessages("PfT, appended messages not processed");
+            PfTOptions.ProcessAppendedMessages = true;
+            SelectedCorrespondence.Process(feedback, PfTOptions.SelectedSplitMethod);
 
             // PfT: the options the user chose, then the document written as each kind of file.
-            PfTOptions.SelectedTitleText = SelectedCorrespondence.SuggestedReportTitle;
+            PfTOptions.SelectedTitleOption = PfTOptions.TitleOption.UserDefined;
+            PfTOptions.SelectedTitleText = PfTOptions.UserDefinedTitle = "Class 4B - trip and parents' evening";
             PfTOptions.SelectedIntroText = "Messages between class 4B's teacher and parents.";
             PfTOptions.IncludeCoverPageInOutput = true;
             PfTOptions.IncludeMessagesInOutput = true;
@@ -82,7 +86,9 @@ namespace MailPrinting
             Console.WriteLine("PJ1: printed the newest message of \"" + trip.Subject + "\" (" + (pj1.HasBeenTrimmed ? "trimmed" : "whole") + "):");
             Console.WriteLine(Indent(pj1.JustOneMessagePlainText));
             Console.WriteLine("PJ1: mail restored afterwards: " + (trip.HTMLBody == before));
-            Console.WriteLine("Printer output (the Outlook stand-in's printout.txt): " + Path.Combine(Environment.GetEnvironmentVariable("ACAL_OUTLOOK_STORE") ?? "", "printout.txt"));
+            Console.WriteLine("Printed by the Outlook stand-in to " + Path.Combine(Environment.GetEnvironmentVariable("ACAL_OUTLOOK_STORE") ?? Path.Combine(Path.GetTempPath(), "ACalOutlookStore"), "printout.txt"));
+            // PfT's own printing (Output.Print) prints the previewed document through a WebBrowser control, i.e. Internet
+            // Explorer; Mono's WebBrowser has neither a document nor printing, so it is not run here.
 
             outlook.Quit();
             return 0;
@@ -109,6 +115,17 @@ namespace MailPrinting
             foreach (string file in Directory.GetFiles(path).OrderBy(f => f))
             {
                 Console.WriteLine("  " + Path.GetFileName(file) + " (" + new FileInfo(file).Length + " bytes)");
+            }
+        }
+
+        private static void ListMessages(string heading)
+        {
+            Console.WriteLine(heading + ": " + SelectedCorrespondence.dsCorrespondence.MessageCount() + " messages in the correspondence");
+            foreach (System.Data.DataRowView row in SelectedCorrespondence.dsCorrespondence.SortedMessagesDataView())
+            {
+                string text = row["PlainTextBody"].ToString().Trim().Replace("\r", "").Replace("\n", " / ");
+                Console.WriteLine("  {0} | {1:yyyy-MM-dd HH:mm} | {2} | to {3} | {4} | {5}", row["Number"], row["SentOn"], row["From"], row["To"], row["Subject"],
+                    text.Length > 70 ? text.Substring(0, 70) + "..." : text);
             }
         }
 

@@ -849,7 +849,7 @@ namespace CyviTia.ACalWinFormLib.Data {
             return false;
         }
 
-        private void IdentifyUpdateChanges()
+        internal void IdentifyUpdateChanges()
         {
             int total = Timetable2.Rows.Count;
             int i = 0;
@@ -986,9 +986,7 @@ namespace CyviTia.ACalWinFormLib.Data {
             newRow.Session = updateRow.Session;
             newRow.Subject = updateRow.Subject;
             newRow.Teacher = updateRow.Teacher;
-            // The "Add" action is not one of the values (Create, Change, Delete) that the staff
-            // update filter and TimetableHasUpdates look for.
-            newRow.UpdateAction = "Add";
+            newRow.UpdateAction = "Create";
             Timetable.Rows.Add(newRow);
             updateRow.Processed = true;
         }

@@ -578,7 +578,7 @@ namespace CyviTia.ACalWinFormLib.Forms {
             // 
             // dayCountCycleCheckBox
             // 
-            this.dayCountCycleCheckBox.DataBindings.Add(new System.Windows.Forms.Binding("CheckState", this.yearOptionsBindingSource, "DayCountCycle", true));
+            this.dayCountCycleCheckBox.DataBindings.Add(new System.Windows.Forms.Binding("Checked", this.yearOptionsBindingSource, "DayCountCycle", true));
             this.dayCountCycleCheckBox.Location = new System.Drawing.Point(72, 29);
             this.dayCountCycleCheckBox.Margin = new System.Windows.Forms.Padding(4, 2, 4, 2);
             this.dayCountCycleCheckBox.Name = "dayCountCycleCheckBox";
@@ -649,7 +649,7 @@ namespace CyviTia.ACalWinFormLib.Forms {
             // 
             // twoWeekTimeTableCheckBox
             // 
-            this.twoWeekTimeTableCheckBox.DataBindings.Add(new System.Windows.Forms.Binding("CheckState", this.yearOptionsBindingSource, "TwoWeekTimeTable", true));
+            this.twoWeekTimeTableCheckBox.DataBindings.Add(new System.Windows.Forms.Binding("Checked", this.yearOptionsBindingSource, "TwoWeekTimeTable", true));
             this.twoWeekTimeTableCheckBox.Location = new System.Drawing.Point(72, 29);
             this.twoWeekTimeTableCheckBox.Margin = new System.Windows.Forms.Padding(4, 2, 4, 2);
             this.twoWeekTimeTableCheckBox.Name = "twoWeekTimeTableCheckBox";
@@ -2457,6 +2457,7 @@ namespace CyviTia.ACalWinFormLib.Forms {
             // 
             // timetablesDataGridView
             // 
+            this.timetablesDataGridView.AllowUserToAddRows = false;
             this.timetablesDataGridView.AutoGenerateColumns = false;
             this.timetablesDataGridView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize;
             this.timetablesDataGridView.Columns.AddRange(new System.Windows.Forms.DataGridViewColumn[] {

@@ -484,6 +484,15 @@ namespace CyviTia.ACalWinFormLib.Forms
             string path = string.Empty;
             string tag = string.Empty;
             string fileType = ACalData.MMCDataset.TaskSettings[0].ImportFrom.Trim();
+            // In UpdateTT mode the new timetable goes into Timetable2 and is compared with the one
+            // held in Timetable. The importers of this form fill Timetable itself, so the held
+            // timetable is kept aside while they run and their rows are then moved to Timetable2.
+            System.Data.DataTable heldTimetable = null;
+            if (MMC.SelectedActionMode == MMC.ActionMode.UpdateTT && fileType != "SIMS" && fileType != "KJ" && fileType != "Tabulex" && fileType != "Engage")
+            {
+                heldTimetable = ACalData.MMCDataset.Timetable.Copy();
+                ACalData.MMCDataset.Timetable.Clear();
+            }
             switch (fileType)
             {
                 case "SIMS":
@@ -536,6 +545,25 @@ namespace CyviTia.ACalWinFormLib.Forms
 
                     ImportTimetableData(path);//for (TimetableFileLayout.XML or TimetableFileLayout.CSVOneLinePerLesson)
                     break;
+            }
+            if (heldTimetable != null)
+            {
+                foreach (ACalMcmDataset.TimetableRow row in ACalData.MMCDataset.Timetable)
+                {
+                    ACalMcmDataset.Timetable2Row updateRow = ACalData.MMCDataset.Timetable2.NewTimetable2Row();
+                    updateRow.Teacher = row.Teacher;
+                    updateRow.Session = row.Session;
+                    updateRow.Subject = row.IsSubjectNull() ? string.Empty : row.Subject;
+                    updateRow.Location = row.IsLocationNull() ? string.Empty : row.Location;
+                    ACalData.MMCDataset.Timetable2.AddTimetable2Row(updateRow);
+                }
+                ACalData.MMCDataset.Timetable.Clear();
+                ACalData.MMCDataset.Timetable.Merge(heldTimetable);
+            }
+            // The SIMS import compares the timetables itself.
+            if (MMC.SelectedActionMode == MMC.ActionMode.UpdateTT && fileType != "SIMS")
+            {
+                ACalData.MMCDataset.IdentifyUpdateChanges();
             }
             // Saved after every source type, including when an import reports its own errors.
             ACalData.MMCDataset.SaveACalManagerDataset();
@@ -735,6 +763,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                         {
                             try
                             {
+                                newTTrow.UpdateAction = "Create";
                                 ACalData.MMCDataset.Timetable.Rows.Add(newTTrow);
                                 newTTrow = ACalData.MMCDataset.Timetable.NewTimetableRow();
                             }

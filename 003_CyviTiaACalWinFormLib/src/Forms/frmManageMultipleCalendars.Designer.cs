@@ -333,7 +333,6 @@ namespace CyviTia.ACalWinFormLib.Forms
             this.chkUseTemplateForTT.Size = new Size(380, 22);
             this.chkUseTemplateForTT.Text = "Use an Outlook template for the body of timetable appointments";
             this.chkUseTemplateForTT.CheckedChanged += new System.EventHandler(this.chkUseTemplateForTT_CheckedChanged);
-            this.comboBoxForTimetableTemplates.DropDownStyle = ComboBoxStyle.DropDownList;
             this.comboBoxForTimetableTemplates.Location = new Point(380, 36);
             this.comboBoxForTimetableTemplates.Name = "comboBoxForTimetableTemplates";
             this.comboBoxForTimetableTemplates.Size = new Size(300, 21);
