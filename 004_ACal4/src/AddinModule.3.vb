@@ -273,32 +273,32 @@ Handles AdxRibbonButtonPrint5c.OnClick
     ''' </summary>
     Private Sub AdxRibbonButtonCreateExchangeAppointments_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean) _
     Handles AdxRibbonButtonMMCCreateAppointments.OnClick
-        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.CreateAppointmentsInOtherCalendars)
+        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.Create)
     End Sub
     Private Sub AdxCommandBarButtonCreateAptsInExchange_Click(sender As Object)
-        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.CreateAppointmentsInOtherCalendars)
+        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.Create)
     End Sub
 
     Private Sub AdxRibbonButtonMMCCreate5_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean) _
 Handles AdxRibbonButtonMMCCreate5.OnClick
-        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.CreateAppointmentsInOtherCalendars)
+        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.Create)
     End Sub
 
     Private Sub AdxRibbonButtonMMCCreate5c_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean) _
 Handles AdxRibbonButtonMMCCreate5c.OnClick
-        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.CreateAppointmentsInOtherCalendars)
+        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.Create)
     End Sub
 
 
     Private Sub AdxRibbonButtonMMCCreate5cl_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean)
-        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.CreateAppointmentsInOtherCalendars)
+        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.Create)
     End Sub
 
     ''' <summary>
     ''' Passes UpdateAppointments to the same multi-calendar method.
     ''' </summary>
     Private Sub AdxRibbonButtonUpdateTimetable_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean)
-        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.UpdateAppointments)
+        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.UpdateTT)
     End Sub
 
     ''' <summary>
@@ -307,25 +307,25 @@ Handles AdxRibbonButtonMMCCreate5c.OnClick
     ''' </summary>
     Private Sub AdxRibbonButtonExchangeDelete_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean) _
     Handles AdxRibbonButtonExchangeDeleteAppointments.OnClick
-        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.DeleteAppointmentsInOtherCalendars)
+        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.Delete)
     End Sub
     Private Sub AdxCommandBarButtonDeleteAptsInExchange_Click(sender As Object)
-        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.DeleteAppointmentsInOtherCalendars)
+        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.Delete)
     End Sub
     Private Sub AdxRibbonButtonMMCDelete5_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean) _
 Handles AdxRibbonButtonMMCDelete5.OnClick
-        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.DeleteAppointmentsInOtherCalendars)
+        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.Delete)
     End Sub
 
 
     Private Sub AdxRibbonButtonDelete5c_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean) _
 Handles AdxRibbonButtonDelete5c.OnClick
-        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.DeleteAppointmentsInOtherCalendars)
+        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.Delete)
     End Sub
 
 
     Private Sub AdxRibbonButtonMMCDelete5cl_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean)
-        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.DeleteAppointmentsInOtherCalendars)
+        CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.Delete)
     End Sub
 #End Region
 

@@ -2472,9 +2472,9 @@ Partial Module Module1
             CyviTia.ACalWinFormLib.Logic.MMC.SelectedActionMode = action
             CyviTia.AddinUtils.Log.Record("MMC.SelectedActionMode: " & action.ToString)
             Select Case action
-                Case CyviTia.ACalWinFormLib.Logic.MMC.ActionMode.CreateAppointments, CyviTia.ACalWinFormLib.Logic.MMC.ActionMode.ImportStaffData
+                Case CyviTia.ACalWinFormLib.Logic.MMC.ActionMode.Create, CyviTia.ACalWinFormLib.Logic.MMC.ActionMode.UpdateTT
                     CreateAppointmentsInMultipleCalendars()
-                Case CyviTia.ACalWinFormLib.Logic.MMC.ActionMode.DeleteAppointments
+                Case CyviTia.ACalWinFormLib.Logic.MMC.ActionMode.Delete
                     DeleteAppointmentsInMultipleCalendars()
             End Select
         Else

@@ -67,14 +67,13 @@ namespace WinFormLib.Tests
             {
                 timer.Tick += (s, e) =>
                 {
-                    Console.WriteLine("tick " + string.Join(",", Application.OpenForms.Cast<Form>().Select(x => x.GetType().Name + x.Visible)));
                     var boxes = Application.OpenForms.Cast<Form>().Where(f => f.Visible && f.GetType().Name.Contains("MessageBox")).ToList();
                     foreach (Form f in boxes)
                     {
-                        said.Add(f.GetType().GetField("msgbox_text", Any)?.GetValue(f) as string); Console.WriteLine(said.Last());
+                        said.Add(f.GetType().GetField("msgbox_text", Any)?.GetValue(f) as string);
                         f.Close();
                     }
-                    if (boxes.Count == 0 && frm.Visible && timer.Tag == null) { timer.Tag = frm; act(frm); }
+                    if (boxes.Count == 0 && frm.Visible && timer.Tag == null) { timer.Tag = frm; frm.BeginInvoke(act, frm); }
                 };
                 timer.Start();
                 frm.ShowDialog();
