@@ -1329,7 +1329,7 @@ Partial Module Module1
                 StrNewLocation = String.Empty
                 Dim CategoryWithoutYear As String = String.Empty
 
-                If Not String.IsNullOrEmpty(drEvent.Category) Then
+                If Not IsDBNull(drEvent.Item("Category")) AndAlso Not String.IsNullOrEmpty(drEvent.Category) Then
                     CategoryWithoutYear = CyviTia.ACalWinFormLib.Logic.ACalCategories.CategoryCheckedWithYearAdded(drEvent.Category)
                     ' The event's own category comes first and the events bundle category second,
                     ' separated by a comma. With no category, only the bundle category is used.
@@ -1341,8 +1341,8 @@ Partial Module Module1
                 ' Null times become Nothing, so a timed event with a missing time gets midnight.
                 If IsDBNull(drEvent.Item("StartTime")) Then drEvent.StartTime = Nothing
                 If IsDBNull(drEvent.Item("EndTime")) Then drEvent.EndTime = Nothing
-                If IsDBNull(drEvent.Body) Then drEvent.Body = String.Empty
-                If Not String.IsNullOrEmpty(drEvent.Location) Then StrNewLocation = drEvent.Location
+                If IsDBNull(drEvent.Item("Body")) Then drEvent.Body = String.Empty
+                If Not IsDBNull(drEvent.Item("Location")) AndAlso Not String.IsNullOrEmpty(drEvent.Location) Then StrNewLocation = drEvent.Location
                 Dim blnDelete As Boolean
                 Try
                     blnDelete = drEvent.ToBeDeleted
@@ -1529,7 +1529,7 @@ Partial Module Module1
                                              ttRow.WeekType = wk.WeekType Then
                     ' A session with no subject is a free slot. No Outlook item is made, and only
                     ' ACal5 records it in its dummy data.
-                    If String.IsNullOrEmpty(ttRow.Subject) Then
+                    If ttRow.IsSubjectNull OrElse String.IsNullOrEmpty(ttRow.Subject) Then
                         If isACal5 Then
                             CyviTia.ACalWinFormLib.Data.ACalData.DummyData.AddFreePeriodData(dtDay, ttRow.StartTime, ttRow.EndTime, ttRow.SessionName)
                             CyviTia.ACalWinFormLib.Data.ACalData.DummyData.AddAppointmentRowWithoutAppointment(dtDay, ttRow.StartTime, ttRow.SessionName)
@@ -1630,8 +1630,8 @@ Partial Module Module1
                 ' Timetable 2024-25".
                 CreateOrUpdateAppointmentWithOutlook(d.Date, d.Date, ttRow.Subject,
                                      String.Concat(ttRow.Subject, ", Timetable ", strSchoolYear),
-                                     False, ttRow.StartTime, ttRow.EndTime, ttRow.Location,
-                                     ttRow.Reminder, True, "", String.Empty, False, True)
+                                     False, ttRow.StartTime, ttRow.EndTime, If(ttRow.IsLocationNull, String.Empty, ttRow.Location),
+                                     If(ttRow.IsReminderNull, 0, ttRow.Reminder), True, "", String.Empty, False, True)
             End If
         Next
     End Sub

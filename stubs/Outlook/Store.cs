@@ -333,7 +333,8 @@ namespace Microsoft.Office.Interop.Outlook
 
         public string EntryID => Id ?? "";
         [S] public string Subject { get => subject; set => Set(ref subject, value); }
-        [S] public string Body { get => body; set => Set(ref body, value); }
+        // Outlook gives "" for an item with no body, never null.
+        [S] public string Body { get => body ?? ""; set => Set(ref body, value); }
         [S] public string Categories { get => categories; set => Set(ref categories, value); }
         [S] public string MessageClass { get => messageClass; set => Set(ref messageClass, value); }
         [S] public DateTime CreationTime { get; internal set; } = DateTime.Now;

@@ -22,6 +22,7 @@ namespace WinFormLib.Tests
 
         public RescheduleTests()
         {
+            foreach (var f in Application.OpenForms.OfType<frmReschedule>().ToList()) f.Close();
             Directory.CreateDirectory(folder);
             typeof(Locations).GetField("_appDataFolderPath", BindingFlags.NonPublic | BindingFlags.Static).SetValue(null, folder);
             Environment.SetEnvironmentVariable("ACAL_OUTLOOK_STORE", Path.Combine(folder, "store"));
@@ -108,8 +109,9 @@ namespace WinFormLib.Tests
         [Fact]
         public void LessonWithNoContentIsNotRescheduled()
         {
-            var empty = Lesson(0, "P3: Maths", "");
-            Lesson(1, "P1: Maths - Decimals", "Decimals notes");
+            // Another class than the other tests', so a class name left from an earlier run cannot pass for it.
+            var empty = Lesson(0, "P3: Physics", "", "Physics");
+            Lesson(1, "P1: Physics - Forces", "Forces notes", "Physics");
             app.ActiveExplorer().AddToSelection(empty);
 
             var said = Run(Reschedule.PrepareAndShowform);
