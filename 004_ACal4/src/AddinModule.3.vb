@@ -414,7 +414,7 @@ Handles AdxRibbonButtonDataFolder5c.OnClick
         Try
             For Each f As String In My.Computer.FileSystem.GetFiles(Locations.AppDataFolderPath)
                 If IO.Path.GetFileName(f).StartsWith("TimetableFileToImport") Then
-                    My.Computer.FileSystem.DeleteFile(f, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                    My.Computer.FileSystem.DeleteFile(f)
                 End If
             Next
         Catch ex As System.Exception
@@ -619,14 +619,14 @@ Handles AdxRibbonCheckBoxApplyTemplateToCurrentMyTimetable.OnClick
 
 #Region "Template Options"
     ''' <summary>
-    ''' Opens template options for the appointment in the current inspector. The appointment must
-    ''' already carry the "Days" and "IfSubjectIncludes" user properties, because both are read
+    ''' Opens template options for the appointment in the current inspector. A missing "Days" user
+    ''' property is added; "IfSubjectIncludes" must already be there, because both are read
     ''' through .Value.ToString before the form is shown. Changes are written back and saved only
     ''' when the form returns OK.
     ''' </summary>
     Private Sub AdxRibbonButtonTemplateOptions_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) _
 Handles AdxRibbonButtonTemplateOptions.OnClick
-        olAppointment = Templates.CurrentAppointmentInInspector()
+        Dim olAppointment As AppointmentItem = Templates.CurrentAppointmentInInspector()
         Dim ds As New ACalDataset
         ds.ReadACalDatasetFromXMLOrCreateDefaultValues()
         ' YearRow comes from the last selected year. It decides whether the week-2 days apply.
@@ -644,6 +644,7 @@ Handles AdxRibbonButtonTemplateOptions.OnClick
         ' ignored.
         frm.panWeek2.Visible = YearRow.TwoWeekTimeTable
 
+        If olAppointment.UserProperties("Days") Is Nothing Then olAppointment.UserProperties.Add("Days", OlUserPropertyType.olText)
         frm.Days = olAppointment.UserProperties("Days").Value.ToString
         frm.SubjectFilter = olAppointment.UserProperties("IfSubjectIncludes").Value.ToString
 

@@ -508,7 +508,7 @@ Partial Class AddinModule
         Me.AdxRibbonTabEditTemplate.Controls.Add(Me.AdxRibbonGroup9)
         Me.AdxRibbonTabEditTemplate.Id = "adxRibbonTab_567b8fd033c64133b4613a92091277fc"
         Me.AdxRibbonTabEditTemplate.InsertBeforeIdMso = "TabAppointment"
-        Me.AdxRibbonTabEditTemplate.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonTabEditTemplate.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonGroup5
         '
@@ -639,7 +639,7 @@ Partial Class AddinModule
         Me.AdxRibbonTabAppointmentInspector.Controls.Add(Me.AdxRibbonGroup10)
         Me.AdxRibbonTabAppointmentInspector.Id = "adxRibbonTab_b463a2e331164915a0ab260f729e915e"
         Me.AdxRibbonTabAppointmentInspector.InsertAfterIdMso = "TabAppointment"
-        Me.AdxRibbonTabAppointmentInspector.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonTabAppointmentInspector.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonGroup10
         '

@@ -20,7 +20,7 @@ Module MailChecking
             Try
                 oSyncItems = New SyncItems()
                 AddHandler oSyncItems.NewMailReceived, AddressOf NewMailAddedToSyncedList
-                If System.IO.File.Exists(oSyncItems.FileName) Then
+                If Not System.IO.File.Exists(oSyncItems.FileName) Then
                     oSyncItems.InitializeInboxSyncTimes(Now, AddinUtils.Info.OutlookApplication)
                     oSyncItems.Save()
                 Else
@@ -181,7 +181,7 @@ Module MailChecking
                 Log.Record("*** Processing data received via email ***")
                 Using frm As frmReceivingData = New frmReceivingData()
                     Dim message As String = MessageInReceivingDataDialogue(oM.Body, oM.SenderName, False)
-                    message = message.Substring(0, message.IndexOf("***"))
+                    If message.Contains("***") Then message = message.Substring(0, message.IndexOf("***"))
                     frm.Label1.Text = message
                     frm.ShowDialog()
                     Cursor.Current = Cursors.WaitCursor

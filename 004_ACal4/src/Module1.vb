@@ -816,9 +816,9 @@ Partial Module Module1
             CyviTia.AddinUtils.Log.WriteToFile()
             Select Case purpose
                 Case EmailPurpose.Feedback
-                    AddAttachment(oAttachments, CyviTia.AddinUtils.Locations.LogFolderPath, intBodyLength)
+                    AddAttachment(oAttachments, CyviTia.AddinUtils.Log.TodaysLogPath(), intBodyLength)
                 Case EmailPurpose.FeedbackWithData
-                    AddAttachment(oAttachments, CyviTia.AddinUtils.Locations.LogFolderPath, intBodyLength)
+                    AddAttachment(oAttachments, CyviTia.AddinUtils.Log.TodaysLogPath(), intBodyLength)
                     AddAllFilesInAppDataAsAttachments(oAttachments, intBodyLength)
                 Case EmailPurpose.SendSchoolDataToColleague
                     AddAttachment(oAttachments, CyviTia.ACalWinFormLib.Data.ACalData.YearsDataset.SelectedYearFileName(), intBodyLength)
@@ -829,8 +829,8 @@ Partial Module Module1
     End Sub
 
     ''' <summary>
-    ''' Attaches fileName only if the file exists; missing files are skipped silently. A name whose
-    ''' second character is ":", such as "C:\...", is used as a full path. Any other name is taken
+    ''' Attaches fileName only if the file exists; missing files are skipped silently. A rooted name,
+    ''' such as "C:\...", is used as a full path. Any other name is taken
     ''' as relative to the AppData folder, so "Year.xml" becomes the AppData path plus "\Year.xml".
     ''' The attachment goes after the body text, at body length + 1, and keeps fileName as its
     ''' display name.
@@ -838,7 +838,7 @@ Partial Module Module1
     Friend Sub AddAttachment(ByRef oAttachments As Outlook.Attachments, ByVal fileName As String, ByVal intBodyLength As Integer)
         If String.IsNullOrEmpty(fileName) Then Return
         Dim attachmentPath As String
-        If fileName.Substring(1, 1) = ":" Then
+        If IO.Path.IsPathRooted(fileName) Then
             attachmentPath = fileName
         Else
             attachmentPath = String.Format("{0}\{1}", CyviTia.AddinUtils.Locations.AppDataFolderPath, fileName)
@@ -2574,12 +2574,9 @@ Partial Module Module1
         'to receive data
 
         Dim acTimetable As New CyviTia.ACalWinFormLib.Data.ACalTimetable
-        ' One MMC timetable is loaded once and refilled for each staff member from their imported
-        ' rows.
-        acTimetable.ReadTimetableFromXMLOrPopulateEmptyTimetable(CyviTia.ACalWinFormLib.Data.ACalTimetable.TimetableType.MMC)
-        ' Starts at 1 and stops rising at the staff count, so it reads as "n of total" in the
-        ' progress text.
-        Dim loopCounter As Integer = 1  'Used for counting the number emailed so far
+        ' The MMC timetable is read afresh for each staff member and filled from their imported rows.
+        ' Counts the emails sent; the progress text shows the next one as "n of total".
+        Dim loopCounter As Integer = 0  'Used for counting the number emailed so far
         Dim individualTimetablesIncluded As Boolean
 
         'ACalRef.CurrentMyTimetableTempFile will contain the path of the file currently being worked on
@@ -2602,19 +2599,20 @@ Partial Module Module1
                 'Add specific data if appropriate
                 If CyviTia.ACalWinFormLib.Data.ACalData.MMCDataset.TaskSettings(0).IndividualTimetables Then
                     'A Timetable will be created now and saved as an XML temp file so it can be imported by other staff members' data
+                    acTimetable.ReadTimetableFromXMLOrPopulateEmptyTimetable(CyviTia.ACalWinFormLib.Data.ACalTimetable.TimetableType.MMC)
                     individualTimetablesIncluded = TimetableFileForCurrentStaffMemberSaved(acTimetable, staff, CyviTia.ACalWinFormLib.Data.ACalData.MMCDataset)
 
                 End If
                 If individualTimetablesIncluded Then
                     frm.Label1.Text = "Collating and sending timetable data for " &
-                    loopCounter.ToString & " of " & intStaffToEmailCount
+                    (loopCounter + 1).ToString & " of " & intStaffToEmailCount
                     Dim tempTT As String = CyviTia.ACalWinFormLib.Logic.ACalRef.CurrentMyTimetableTempFile
                     If CyviTia.ACalWinFormLib.Data.ACalData.MMCDataset.TaskSettings(0).IndividualTimetables And individualTimetablesIncluded Then
                         oAttachments.Add(tempTT, , 1, "MyTimetable")
                     End If
                 Else
                     frm.Label1.Text = "Sending Academic Calendar data to " &
-                    loopCounter.ToString & " of " & intStaffToEmailCount
+                    (loopCounter + 1).ToString & " of " & intStaffToEmailCount
                 End If
 
                 'Send the email
@@ -2623,17 +2621,17 @@ Partial Module Module1
                     ' recognises data mails by that prefix.
                     oMail.Subject = CyviTia.ACalWinFormLib.Logic.ACalStrings.EmailSubjectForSendingData & " " & CyviTia.ACalWinFormLib.Data.ACalData.MMCDataset.SelectedItmesAsString()
                     oMail.Body = strSendingDataMessageDynamic
-                    If loopCounter = 1 Then
+                    If loopCounter = 0 Then
                         CyviTia.AddinUtils.Log.Record("Sending data to " & intStaffToEmailCount & " staff")
                         CyviTia.AddinUtils.Log.Record("Attachments: " & CyviTia.AddinUtils.OLUtils.ListOfAttachments(oMail))
                     End If
                     oMail.Send()
+                    loopCounter += 1
                     ' Update actions are marked done per person right after each send, keyed by
                     ' the identifier for the import source.
                     CyviTia.ACalWinFormLib.Data.ACalData.MMCDataset.MarkUpdateActionsAsCompleted(StaffIdentifierFromMIS(staff))
 
                 End If
-                If loopCounter < intStaffToEmailCount Then loopCounter += 1 'increment for the next readout text
                 ' Lets the progress form repaint between sends.
                 Application.DoEvents()
             End If

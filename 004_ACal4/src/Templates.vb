@@ -160,6 +160,8 @@ Friend Module Templates
             CreateSampleTemplate("Meeting Agenda", p_TemplateFolder)
             CreateSampleTemplate("Simple Meeting Agenda", p_TemplateFolder)
         End If
+        My.Settings.SampleTemplatesHaveBeenCopied = True
+        My.Settings.Save()
     End Sub
 
     ''' <summary>
@@ -1082,7 +1084,7 @@ Friend Module Templates
         Else
             ' Need to insert Word text for < v12
             Log.Record("OL < 12: copying template body to appointment body")
-            olAppointment.Body = olTemplate.Body
+            olReceivingItem.Body = olTemplate.Body
         End If
         blnTemplateHasBeenCopied = True
     End Sub
@@ -1107,7 +1109,7 @@ Friend Module Templates
         Catch ex As Exception
             Log.Record("Copying formatted text failed: copying body instead")
             ' formatting failed. Copy the body of the template into the body of the new item.
-            olAppointment.Body = olTemplate.Body
+            olApt.Body = olTemplate.Body
         Finally
             blnGettingWordTextFromInspector = False
         End Try
@@ -1179,7 +1181,7 @@ Friend Module Templates
         Using fm As New frmChooseTemplate
             With fm
                 ' The form uses this to tell the user whether the appointment already has a body.
-                If String.IsNullOrEmpty(olAppointment.Body) Then
+                If String.IsNullOrEmpty(CurrentAppointmentInInspector.Body) Then
                     .BodyAlreadyExists = False
                 Else
                     .BodyAlreadyExists = True

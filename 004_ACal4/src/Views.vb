@@ -90,6 +90,7 @@ Friend Module Views
         Try
             Templates.GetUsersCalendarTemplatesFolder(True)
             If Templates.olUserTemplateFolder Is Nothing Then Exit Sub
+            CreateTemplateListViewIfMissing(Templates.olUserTemplateFolder)
             explorer = Info.OutlookApplication.ActiveExplorer
             explorer.CurrentFolder = Templates.olUserTemplateFolder
             explorer.CurrentView = ACalStrings.TemplateListViewName
@@ -97,6 +98,22 @@ Friend Module Views
             ErrorHandler.Handle(ex, "Views.ShowTemplateTableView", "")
         Finally
             If explorer IsNot Nothing Then ComObjects.ReleaseComObject(explorer)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The template list is a plain table view, made on first use like the category view and saved
+    ''' for all calendar folders, so the user and public template folders both have it.
+    ''' </summary>
+    Private Sub CreateTemplateListViewIfMissing(ByVal folder As Outlook.MAPIFolder)
+        Dim folderViews As Outlook.Views = folder.Views
+        Try
+            If folderViews(ACalStrings.TemplateListViewName) Is Nothing Then
+                Dim tableView As Outlook.TableView = folderViews.Add(ACalStrings.TemplateListViewName, Outlook.OlViewType.olTableView, Outlook.OlViewSaveOption.olViewSaveOptionAllFoldersOfType)
+                tableView.Save()
+            End If
+        Finally
+            ComObjects.ReleaseComObject(folderViews)
         End Try
     End Sub
 

@@ -45,7 +45,11 @@ namespace ACalHost
             explorer.FolderSwitch += () => ShowFolder();
             explorer.ViewSwitch += () => ShowFolder();
             Activated += (s, e) => { ShowFolder(); if (module != null) explorer.Activate(); };
-            app.Inspectors.NewInspector += i => ((Outlook.InspectorEvents_10_Event)i).Activate += () => GiveRibbon(i);
+            app.Inspectors.NewInspector += i =>
+            {
+                ((Outlook.InspectorEvents_10_Event)i).Activate += () => GiveRibbon(i);
+                ((Outlook.InspectorEvents_10_Event)i).Close += () => BeginInvoke((Action)ShowFolder);
+            };
             ADXOlFormsManager.Host = this;
             ShowFolder();
         }
@@ -56,6 +60,7 @@ namespace ACalHost
             base.OnShown(e);
             module = AddinStart.Start(app);
             var ribbon = new RibbonBar(module, r => (r & ADXRibbons.msrOutlookExplorer) != 0, explorer);
+            ribbon.Clicked += ShowFolder;
             Controls.Add(ribbon);
             ribbon.SendToBack();
             ShowFolder();

@@ -15,10 +15,13 @@ namespace ACalHost
         private readonly object context;
         private bool pending;
 
+        /// <summary>Raised after a control's OnClick has run, for the window to show what the add-in changed.</summary>
+        public event Action Clicked;
+
         public RibbonBar(ADXAddinModule module, Func<ADXRibbons, bool> forWindow, object context)
         {
             this.module = module; this.forWindow = forWindow; this.context = context;
-            Dock = DockStyle.Top; Height = 118;
+            Dock = DockStyle.Top; Height = 162;
             module.RibbonChanged += OnRibbonChanged;
             Rebuild();
         }
@@ -44,7 +47,7 @@ namespace ACalHost
                 foreach (var group in tab.Controls.Where(g => g.Visible))
                 {
                     var box = new GroupBox { Text = group.Caption, AutoSize = true, AutoSizeMode = AutoSizeMode.GrowAndShrink };
-                    var flow = new FlowLayoutPanel { Dock = DockStyle.Fill, AutoSize = true, FlowDirection = FlowDirection.TopDown, MaximumSize = new Size(0, 78) };
+                    var flow = new FlowLayoutPanel { Dock = DockStyle.Fill, AutoSize = true, FlowDirection = FlowDirection.TopDown, MaximumSize = new Size(0, 90) };
                     foreach (var c in group.Controls.Where(c => c.Visible)) flow.Controls.Add(ControlFor(c));
                     box.Controls.Add(flow);
                     groups.Controls.Add(box);
@@ -63,13 +66,16 @@ namespace ACalHost
             {
                 case ADXRibbonCheckBox box:
                     var check = new CheckBox { Text = box.Caption, Checked = box.Pressed, Enabled = box.Enabled, AutoSize = true, AutoCheck = false };
-                    check.Click += (s, e) => box.PerformClick(context);
+                    check.Click += (s, e) => { box.PerformClick(context); Clicked?.Invoke(); };
                     return check;
                 case ADXRibbonClickable button:
-                    var b = new Button { Text = button.ShowCaption ? button.Caption : "", Image = button.GetImage(), Enabled = button.Enabled, AutoSize = true,
+                    var image = button.GetImage();
+                    var text = button.ShowCaption || image == null ? button.Caption : "";
+                    if (text == "" && image == null) text = button.ImageMso; // a built-in Office icon the host has not got: its name
+                    var b = new Button { Text = text, Image = image, Enabled = button.Enabled, AutoSize = true,
                                          TextImageRelation = TextImageRelation.ImageAboveText, Tag = button };
                     if (button.ToggleButton && button.Pressed) b.BackColor = SystemColors.Highlight;
-                    b.Click += (s, e) => button.PerformClick(context);
+                    b.Click += (s, e) => { button.PerformClick(context); Clicked?.Invoke(); };
                     return b;
                 case ADXRibbonMenu menu:
                     var m = new Button { Text = menu.Caption + " \u25BE", AutoSize = true };
@@ -77,7 +83,7 @@ namespace ACalHost
                     foreach (var item in menu.Controls.Where(x => x.Visible))
                     {
                         if (item is ADXRibbonMenuSeparator) strip.Items.Add(new ToolStripSeparator());
-                        else if (item is ADXRibbonClickable click) strip.Items.Add(item.Caption, item.GetImage(), (s, e) => click.PerformClick(context));
+                        else if (item is ADXRibbonClickable click) strip.Items.Add(item.Caption, item.GetImage(), (s, e) => { click.PerformClick(context); Clicked?.Invoke(); });
                     }
                     m.Click += (s, e) => strip.Show(m, new Point(0, m.Height));
                     return m;

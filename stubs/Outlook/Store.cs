@@ -101,7 +101,15 @@ namespace Microsoft.Office.Interop.Outlook
             if (SynchronizationContext.Current is System.Windows.Forms.WindowsFormsSynchronizationContext ctx && System.Windows.Forms.Application.MessageLoop) ctx.Post(_ => a(), null); else a();
         }
 
-        internal void RaiseNewMail(string entryId) => Post(() => NewMailEx?.Invoke(entryId));
+        // Delivery takes a moment, as through a mail server: with a message loop running, the new-mail event comes
+        // a little later, once the window the mail was sent from has closed.
+        internal void RaiseNewMail(string entryId)
+        {
+            if (!System.Windows.Forms.Application.MessageLoop) { NewMailEx?.Invoke(entryId); return; }
+            var t = new System.Windows.Forms.Timer { Interval = 200 };
+            t.Tick += (s, e) => { t.Dispose(); NewMailEx?.Invoke(entryId); };
+            t.Start();
+        }
 
         internal IEnumerable<OlFolder> AllFolders() => Root.Tree().Concat(PublicRoot.Tree());
 
@@ -497,7 +505,8 @@ namespace Microsoft.Office.Interop.Outlook
             send?.Invoke(ref cancel);
             if (cancel) return;
             Loading = true;
-            SenderName = Application.UserName; SenderEmailAddress = Application.UserAddress; SentOn = DateTime.Now; Sent = true;
+            // The user is an Exchange mailbox, so the sender address is its Exchange (X.500) address, not the SMTP one.
+            SenderName = Application.UserName; SenderEmailAddress = new ExchangeUser(Application.UserName, Application.UserAddress).Address; SentOn = DateTime.Now; Sent = true;
             Loading = false;
             var sent = (OlFolder)App.Session.GetDefaultFolder(OlDefaultFolders.olFolderSentMail);
             var from = Folder;

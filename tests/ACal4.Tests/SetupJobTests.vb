@@ -8,8 +8,9 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 
 ''' <summary>
 ''' The job "set up the year's data and create its appointments in Outlook; update timetables":
-''' Module1.ShowSetupForm, frmDataSetup, frmCreateAppointments / frmTimetableUpdateDates, and the
-''' items written into the stand-in's calendar. A timer answers the dialogs as the user would.
+''' the Setup ribbon button or Module1's routines, frmDataSetup, frmCreateAppointments /
+''' frmTimetableUpdateDates, and the items written into the stand-in's calendar. A timer answers
+''' the dialogs as the user would. The user is unlicensed, so at most 11 items are made per test.
 ''' </summary>
 Public Class SetupJobTests
     Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.Static
@@ -33,6 +34,7 @@ Public Class SetupJobTests
         ACalData.YearsDataset.Clear()
         Settings.EvalCounter = 0
         Settings.CreateFreePeriods = False
+        Settings.Save()
     End Sub
 
     Private ReadOnly Property Settings As Object
@@ -42,17 +44,17 @@ Public Class SetupJobTests
     End Property
 
     ''' <summary>
-    ''' Saves year 2026-2027 (weeks start Monday, Mon-Fri, sessions P1 9-10 and P2 11-12) with its
+    ''' Saves year 2026-2027 (weeks start Monday, Mon-Fri or all week, sessions P1 9-10 and P2 11-12) with its
     ''' terms (name, start, end, week A/B or cycle day to start with), one all-day event on 24 Sep,
     ''' the years list and a timetable whose subjects come from lesson(session row).
     ''' </summary>
     Private Function SaveYear(terms As (String, Date, Date, Object)(), lesson As Func(Of ACalTimetable.TimetableSessionsRow, String),
-                              Optional twoWeek As Boolean = False, Optional cycle As Integer = 0) As ACalTimetable
+                              Optional twoWeek As Boolean = False, Optional cycle As Integer = 0, Optional sevenDays As Boolean = False) As ACalTimetable
         Dim ds As New ACalDataset()
         Dim y = ds.Years.NewYearsRow()
         y.YearName = "2026-2027" : y.YearStartDate = New Date(2026, 9, 1) : y.WeekStartDoW = DayOfWeek.Monday
         y.TwoWeekTimeTable = twoWeek : y.WeekAname = "A" : y.WeekBname = "B" : y.DayCountCycle = cycle > 0 : y.DaysInCycle = cycle
-        y.MondaysTimeTabled = True : y.TuesdaysTimeTabled = True : y.WednesdaysTimeTabled = True : y.ThursdaysTimeTabled = True : y.FridaysTimeTabled = True
+        y.SaturdaysTimeTabled = sevenDays : y.SundaysTimeTabled = sevenDays : y.MondaysTimeTabled = True : y.TuesdaysTimeTabled = True : y.WednesdaysTimeTabled = True : y.ThursdaysTimeTabled = True : y.FridaysTimeTabled = True
         ds.Years.AddYearsRow(y)
         Dim s = ds.Settings.NewSettingsRow()
         s.DayTerm = "Day" : s.WeekTerm = "Week" : s.TermTerm = "Term" : s.LastSelectedYearName = y.YearName
@@ -65,7 +67,7 @@ Public Class SetupJobTests
         Next
         Dim ev = ds.Events.NewEventsRow()
         ev.Subject = "Open evening" : ev.Start = New Date(2026, 9, 24) : ev.End = ev.Start : ev.AllDay = True : ev.Include = True : ev.ToBeDeleted = False
-        ev.Category = "Parents" : ev.Location = "Hall" : ev.Body = ""
+        ev.Category = "Parents"
         ds.Events.AddEventsRow(ev)
         ds.CreateDayTypeRowForNormalDay()
         For Each p In {("P1", 9), ("P2", 11)}
@@ -96,8 +98,12 @@ Public Class SetupJobTests
         GetType(Button).GetMethod("OnClick", Any).Invoke(f.GetType().GetField(button, Any).GetValue(f), {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Runs a Module1 routine while a timer answers each dialog once: message boxes are read and closed.</summary>
     Private Sub Run(routine As String, Optional updateTimetables As Boolean = False)
+        Run(Sub() addin.GetType("ACal4.Module1").GetMethod(routine, Any).Invoke(Nothing, Nothing), updateTimetables)
+    End Sub
+
+    ''' <summary>Runs job while a timer answers each dialog once: message boxes are read and closed.</summary>
+    Private Sub Run(job As Action, Optional updateTimetables As Boolean = False)
         Dim answered As New HashSet(Of Form)
         Using timer As New Timer With {.Interval = 150}
             AddHandler timer.Tick,
@@ -114,7 +120,7 @@ Public Class SetupJobTests
                     Next
                 End Sub
             timer.Start()
-            addin.GetType("ACal4.Module1").GetMethod(routine, Any).Invoke(Nothing, Nothing)
+            job()
         End Using
     End Sub
 
@@ -142,9 +148,15 @@ Public Class SetupJobTests
 
     <Fact>
     Public Sub SetupThenCreateWritesTermWeeksEventAndTimetableIntoTheCalendar()
-        SaveYear(Terms, Function(r) If(r.DayOfWeekName = "Monday" AndAlso r.SessionName = "P1", "Maths", Nothing))
+        Dim app = CType(Info.OutlookApplication, Outlook.Application)
+        Dim addinModule = AddinOnStandIn.Start(app)
+        Dim tt = SaveYear(Terms, Function(r) If(r.DayOfWeekName = "Monday" AndAlso r.SessionName = "P1", "Maths", Nothing))
 
-        Run("ShowSetupForm")
+        Run(Sub() ACalHost.AddinStart.Click(addinModule, "AdxRibbonButtonSetup"))
+        AddinOnStandIn.Stop(addinModule, app)
+
+        ' The timetable current in setup (Module1.currentTtID) is the one whose lessons were made.
+        Assert.Equal(tt.Timetables(0).TimetableID, addin.GetType("ACal4.Module1").GetField("currentTtID", Any).GetValue(Nothing))
 
         Dim maths = " P1: Maths [Maths 2026-2027, My Timetable 2026-2027]"
         Assert.Equal({"02/09 00:00-05/09 00:00 T1 Week 1 [Term dates 2026-2027]",
@@ -154,7 +166,7 @@ Public Class SetupJobTests
                       "28/09 00:00-03/10 00:00 T2 Week 4 [Term dates 2026-2027]", "28/09 09:00-28/09 10:00" & maths,
                       "05/10 00:00-10/10 00:00 T2 Week 5 [Term dates 2026-2027]", "05/10 09:00-05/10 10:00" & maths}, Shown())
         Assert.Contains("10 new items were entered.", said.Last())
-        Assert.DoesNotContain(said, Function(m) m.Contains("click Yes"))
+        Assert.DoesNotContain(said, Function(m) m.Contains("DBNull"))
         Assert.Equal(10, Settings.EvalCounter)
     End Sub
 
@@ -231,5 +243,15 @@ Public Class SetupJobTests
         Assert.Equal({"T1 Week 1", "T1 Week 2", "T1 Week 3"}, Shown().Select(Function(a) a.Substring(24, 9)))
         Assert.Equal(11, Settings.EvalCounter)
         Assert.Contains(said, Function(m) m.Contains("you can only make 10 appointments without a licence"))
+    End Sub
+    <Fact>
+    Public Sub LessonsOfWeeksCutShortFollowTheYearsWeekStartAndTheTermEnd()
+        SaveYear({("T1", New Date(2026, 9, 2), New Date(2026, 9, 16), "")},
+                 Function(r) If(r.SessionName = "P1" AndAlso (r.DayOfWeekName = "Sunday" OrElse r.DayOfWeekName = "Thursday"), r.DayOfWeekName, Nothing), sevenDays:=True)
+        tickTermDates = False : tickEvents = False
+
+        Run("CreateOutlookAppointmentsWithDialog")
+
+        Assert.Equal({"03/09 Thursday", "06/09 Sunday", "10/09 Thursday", "13/09 Sunday"}, Shown().Select(Function(a) a.Substring(0, 6) & a.Split(" "c)(4)))
     End Sub
 End Class

@@ -13,11 +13,13 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 ''' </summary>
 Friend Module AddinOnStandIn
     Friend ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "ACal4Tests-" & Guid.NewGuid().ToString("N"))
-    Friend ReadOnly DataFolder As String = Path.Combine(Root, "Data")
+    ''' <summary>The data folder of the add-in last started: each start has a new one.</summary>
+    Friend DataFolder As String
 
-    ''' <summary>Unlicensed user, no licence in the registry, data folder of the tests' own.</summary>
+    ''' <summary>Unlicensed user, no licence in the registry, an empty data folder.</summary>
     Friend Sub PrepareMachine()
         Environment.SetEnvironmentVariable("ACAL_OUTLOOK_STORE", Path.Combine(Root, "Store"))
+        DataFolder = Path.Combine(Root, "Data" & Guid.NewGuid().ToString("N").Substring(0, 6))
         Directory.CreateDirectory(DataFolder)
         Using k = Registry.LocalMachine.CreateSubKey("Hardware\Description\System\CentralProcessor\0")
             k.SetValue("Identifier", "Intel64 Family 6 Model 158")
@@ -28,23 +30,36 @@ Friend Module AddinOnStandIn
         End Using
         Licence.IsLicenced = False
         Licence.IsSiteLicenced = False
+        Info.StartupComplete = False
     End Sub
 
-    ''' <summary>The add-in's own settings (My.Settings), reached as Outlook's add-in would keep them.</summary>
+    ''' <summary>The add-in's own settings (My.Settings).</summary>
     Friend Function AddinSettings() As Object
         Return GetType(ACal4.AddinModule).Assembly.GetType("ACal4.My.MySettings").GetProperty("Default", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
     End Function
 
+    ''' <summary>Starts the add-in; a problem report it offers is declined.</summary>
     Friend Function Start(app As Outlook.Application) As ACal4.AddinModule
         PrepareMachine()
+        ' Outlook runs add-ins on its UI thread, where replies to web calls come back through the message loop.
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim m As ACal4.AddinModule = Nothing
-        RunAnswering(Sub() m = ACalHost.AddinStart.Start(app), Function(f) DialogResult.No)
+        RunAnswering(Sub() m = ACalHost.AddinStart.Start(app), Function(s) DialogResult.No)
+        ' Test runs at the same time share this machine's registry: keep to this start's data folder.
+        GetType(Locations).GetField("_appDataFolderPath", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, DataFolder)
+        ' As in a new Outlook session, the shared data in memory is this data folder's only.
+        CyviTia.ACalWinFormLib.Data.ACalData.YearsDataset.ReadYearsFromXML()
+        CyviTia.ACalWinFormLib.Data.ACalData.UsageLog.ReadLogFromXML()
         Return m
     End Function
 
+    Friend Sub [Stop](m As ACal4.AddinModule, app As Outlook.Application)
+        RunAnswering(Sub() ACalHost.AddinStart.Stop(m, app), Function(s) DialogResult.No)
+    End Sub
+
     ''' <summary>
     ''' Runs act while a timer answers each message box (answer gets its caption and text) and hands
-    ''' any other new window to other. Returns what the message boxes said, caption and text.
+    ''' every other window shown to other at each tick. Returns what the message boxes said.
     ''' </summary>
     Friend Function RunAnswering(act As Action, answer As Func(Of String, DialogResult), Optional other As Action(Of Form) = Nothing) As List(Of String)
         Dim said As New List(Of String)
@@ -59,7 +74,6 @@ Friend Module AddinOnStandIn
                                            seen.Add(f)
                                            f.DialogResult = answer(text)
                                        ElseIf other IsNot Nothing Then
-                                           seen.Add(f)
                                            other(f)
                                        End If
                                    Next
@@ -71,10 +85,9 @@ Friend Module AddinOnStandIn
         Return said
     End Function
 
-    ''' <summary>Clicks the named button of a form (as the user would) once the form has shown.</summary>
-    Friend Sub ClickButton(f As Form, name As String)
-        CType(f.Controls.Find(name, True)(0), Button).PerformClick()
-    End Sub
+    Friend Function ControlText(f As Form, name As String) As String
+        Return f.Controls.Find(name, True)(0).Text
+    End Function
 End Module
 
 Public Class StartTests
@@ -83,7 +96,7 @@ Public Class StartTests
         Dim app As New Outlook.Application()
         Dim m = AddinOnStandIn.Start(app)
         Try
-            Assert.True(CyviTia.AddinUtils.Info.StartupComplete)
+            Assert.True(Info.StartupComplete)
             Assert.True(m.FindRibbonControl("AdxRibbonButtonRegisterUser").Visible)
             Assert.True(m.FindRibbonControl("AdxRibbonButtonRegister5").Visible)
             Dim said = RunAnswering(Sub() ACalHost.AddinStart.Click(m, "AdxRibbonButtonAbout5"), Function(s) DialogResult.OK)
@@ -91,7 +104,7 @@ Public Class StartTests
             Assert.Contains("teacher@school.example", about)
             Assert.Contains("No licence message found", about)
         Finally
-            RunAnswering(Sub() ACalHost.AddinStart.Stop(m, app), Function(s) DialogResult.No)
+            AddinOnStandIn.Stop(m, app)
         End Try
     End Sub
 End Class

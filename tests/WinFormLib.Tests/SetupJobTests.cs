@@ -11,7 +11,7 @@ using Xunit;
 
 namespace WinFormLib.Tests
 {
-    /// <summary>Setup form (frmDataSetup) of the job "set up the year's data and create its appointments".</summary>
+    /// <summary>Rules of the setup form (frmDataSetup) of the job "set up the year's data and create its appointments"; the job itself is run in ACal4.Tests.</summary>
     public class SetupJobTests
     {
         const BindingFlags Any = BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance;
@@ -26,7 +26,7 @@ namespace WinFormLib.Tests
             ACalData.YearsDataset.Clear();
         }
 
-        /// <summary>Year 2026-2027 (Monday weeks, two terms, one event, two sessions) saved with its years list and a timetable with one lesson.</summary>
+        /// <summary>Year 2026-2027 (Monday weeks, two terms, one session) saved, listed in the years file when listYear.</summary>
         static void SaveYear(bool twoWeek, bool listYear = true)
         {
             var ds = new ACalDataset();
@@ -52,10 +52,6 @@ namespace WinFormLib.Tests
             ds.SaveACalDataset();
             if (listYear) ACalData.YearsDataset.AddYear(y.YearStartDate, y.YearName, true);
             ACalData.YearsDataset.SaveYears();
-            var tt = new ACalTimetable();
-            tt.ReadTimetableFromXMLOrPopulateEmptyTimetable(ACalTimetable.TimetableType.MyTimetables);
-            tt.TimetableSessions.First(r => r.DayOfWeekName == "Monday").Subject = "Maths";
-            tt.SaveTimetables(ACalTimetable.TimetableType.MyTimetables);
         }
 
         /// <summary>Shows the setup form; once it is up, act runs on it. Message boxes are closed and their texts returned.</summary>
@@ -83,25 +79,7 @@ namespace WinFormLib.Tests
 
         static T Field<T>(Form f, string name) => (T)f.GetType().GetField(name, Any).GetValue(f);
         static object Call(Form f, string method, params object[] args) => f.GetType().GetMethod(method, Any).Invoke(f, args);
-        static void Click(Form f, string button) => typeof(Button).GetMethod("OnClick", Any).Invoke(Field<Button>(f, button), new object[] { EventArgs.Empty });
 
-        [Fact]
-        public void CreateAppointmentsLeavesWithTheExitModeAndTimetableTheAddinActsOn()
-        {
-            SaveYear(false);
-            int id = 0;
-            frmDataSetup.ExitModes mode = frmDataSetup.ExitModes.NotSet;
-            Setup(f => { Click(f, "btnCreateOutlookApointments"); mode = f.ExitMode; id = f.CurrentTimetableID; });
-
-            var tt = new ACalTimetable();
-            tt.ReadTimetableFromXMLOrPopulateEmptyTimetable(ACalTimetable.TimetableType.MyTimetable);
-            Assert.Equal(frmDataSetup.ExitModes.CreateOutlookAppointments, mode);
-            Assert.Equal(tt.Timetables[0].TimetableID, id);
-            Assert.Equal("Maths", tt.TimetableSessions.Single(r => !r.IsSubjectNull()).Subject);
-
-            Setup(f => { Field<CheckBox>(f, "chkShowUpdateActionColumn").Checked = true; Click(f, "btnCreateOutlookApointments"); mode = f.ExitMode; });
-            Assert.Equal(frmDataSetup.ExitModes.UpdateTimetables, mode);
-        }
         [Fact]
         public void TermOfTwoWeekTimetableNeedsTheWeekToStartWith()
         {

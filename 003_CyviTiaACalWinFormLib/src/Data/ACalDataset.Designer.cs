@@ -73,7 +73,7 @@ namespace CyviTia.ACalWinFormLib.Data {
         /// Ensures that the Years table contains at least one row
         /// </summary>
         private void AddYearsRowIfItDoesNotExist() {
-            if (ACalData.YearsDataset.Years.Rows.Count == 0) {
+            if (Years.Rows.Count == 0) {
                 YearsRow yr = Years.NewYearsRow();
                 if (ACalData.YearsDataset.Years.Count > 0) {
                     yr.YearStartDate = ACalData.YearsDataset.SelectedYearStartDate();

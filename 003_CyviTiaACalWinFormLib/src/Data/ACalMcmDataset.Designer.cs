@@ -966,7 +966,7 @@ namespace CyviTia.ACalWinFormLib.Data {
 
             foreach (StaffRow rw in Staff.Rows) {
 
-                if ((rw.StaffCode.ToLower() == staffCode.ToLower()) || (rw.FullName.ToLower().Trim() == fullName.ToLower().Trim())) {
+                if ((!rw.IsStaffCodeNull() && rw.StaffCode.ToLower() == staffCode.ToLower()) || (!rw.IsFullNameNull() && rw.FullName.ToLower().Trim() == fullName.ToLower().Trim())) {
                     return rw;
                 }
             }

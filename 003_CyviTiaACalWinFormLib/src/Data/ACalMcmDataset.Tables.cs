@@ -971,6 +971,11 @@ namespace CyviTia.ACalWinFormLib.Data {
                 base.Columns.Add(this.columnLocation);
                 this.columnUpdateAction = new global::System.Data.DataColumn("UpdateAction", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnUpdateAction);
+                this.columnTeacher.DefaultValue = "";
+                this.columnSession.DefaultValue = "";
+                this.columnSubject.DefaultValue = "";
+                this.columnLocation.DefaultValue = "";
+                this.columnUpdateAction.DefaultValue = "";
             }
 
             protected override global::System.Data.DataRow NewRowFromBuilder(global::System.Data.DataRowBuilder builder) { return new TimetableRow(builder); }

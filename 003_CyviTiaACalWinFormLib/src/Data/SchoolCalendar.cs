@@ -247,12 +247,8 @@ namespace CyviTia.ACalWinFormLib.Data.Old_data {
 
             public string StartWithWeek {
                 get {
-                    try {
-                        return ((string)(this[this.tableTermDates.StartWithWeekColumn]));
-                    }
-                    catch (global::System.InvalidCastException e) {
-                        throw new global::System.Data.StrongTypingException("The value for column \'StartWithWeek\' in table \'TermDates\' is DBNull.", e);
-                    }
+                    if (this.IsNull(this.tableTermDates.StartWithWeekColumn)) return null;
+                    return ((string)(this[this.tableTermDates.StartWithWeekColumn]));
                 }
                 set { this[this.tableTermDates.StartWithWeekColumn] = value; }
             }
@@ -397,12 +393,8 @@ namespace CyviTia.ACalWinFormLib.Data.Old_data {
 
             public string Category {
                 get {
-                    try {
-                        return ((string)(this[this.tableEvents.CategoryColumn]));
-                    }
-                    catch (global::System.InvalidCastException e) {
-                        throw new global::System.Data.StrongTypingException("The value for column \'Category\' in table \'Events\' is DBNull.", e);
-                    }
+                    if (this.IsNull(this.tableEvents.CategoryColumn)) return null;
+                    return ((string)(this[this.tableEvents.CategoryColumn]));
                 }
                 set { this[this.tableEvents.CategoryColumn] = value; }
             }

@@ -699,13 +699,8 @@ namespace CyviTia.ACalWinFormLib.Forms
                 /////////////////////////////////////////////////////////////////////////////////
                 // Get the item for column Timetables that will be unique to each member of staff
                 /////////////////////////////////////////////////////////////////////////////////
-                string calendarItemForCategory = staffRow.StaffCode;
-
                 // use fullname if SIMS import selected and use the second column otherwise
-                if (ACalData.MMCDataset.TaskSettings[0].ImportFrom == "SIMS")
-                {
-                    calendarItemForCategory = staffRow.FullName;
-                }
+                string calendarItemForCategory = ACalData.MMCDataset.TaskSettings[0].ImportFrom == "SIMS" ? staffRow.FullName : staffRow.StaffCode;
 
                 /////////////////////////////////////////////////////////////////////////////////
                 // Check on the mailbox for this email address

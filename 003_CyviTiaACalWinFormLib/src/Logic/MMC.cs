@@ -521,7 +521,7 @@ namespace CyviTia.ACalWinFormLib.Logic
 											return;
 										}
 
-										message = EWS.CreateOrUpdateAppointmentWithExchangeOrAddToBatch(appointmentObject);
+										message = EWS.CreateOrUpdateAppointmentWithExchangeOrAddToBatch(appointmentObject); Log.Record("DBG " + ttRow.UpdateAction + " " + appointmentObject.Subject + " => " + message);
 										// The category is recorded only when the appointment was
 										// not refused by the evaluation limit.
 										if (message != ACalStrings.MmcEvalLimitReached)
@@ -596,9 +596,9 @@ namespace CyviTia.ACalWinFormLib.Logic
 
 		private static clsACalAppointment CreateAppointmentObject(string strCurrentYearName, bool firstPass, DateTime dtDay, DataRowView dvrACalSession, ACalMcmDataset.TimetableRow ttRow)
 		{
-			// The session row must hold DateTime values for the start and end times and an int for
-			// the reminder, or the casts throw and the handler at the catch reports it.
-			return new clsACalAppointment {AllDay = false, AppointmentType = ACalRef.AppointmentType.Timetable, Body = templateBody, Category = TimetableCategory(ttRow.Subject, strCurrentYearName), EndDate = dtDay, EndTime = ((DateTime)(dvrACalSession["EndTime"])), Location = ttRow.Location, ReminderMinutes = ((int)(dvrACalSession["Reminder"])), StartDate = dtDay, StartTime = ((DateTime)(dvrACalSession["startTime"])), Subject = dvrACalSession["SessionName"] + ": " + ttRow.Subject, UpdateAction = ttRow.UpdateAction};
+			// The session row must hold DateTime values for the start and end times, or the casts
+			// throw and the handler at the catch reports it; a session with no reminder gets none.
+			return new clsACalAppointment {AllDay = false, AppointmentType = ACalRef.AppointmentType.Timetable, Body = templateBody, Category = TimetableCategory(ttRow.Subject, strCurrentYearName), EndDate = dtDay, EndTime = ((DateTime)(dvrACalSession["EndTime"])), Location = ttRow.Location, ReminderMinutes = dvrACalSession["Reminder"] is int reminder ? reminder : 0, StartDate = dtDay, StartTime = ((DateTime)(dvrACalSession["startTime"])), Subject = dvrACalSession["SessionName"] + ": " + ttRow.Subject, UpdateAction = ttRow.UpdateAction};
 		}
 
 		private static void ShowMessageForCancelationOfTimetableAppointments(string feedback, DateTime dtStartDay, string subject, DateTime dtStarttime)
@@ -822,6 +822,7 @@ namespace CyviTia.ACalWinFormLib.Logic
 				if (acMMC.TaskSettings[0].UseTemplatesForTT)
 				{
 					ACalTemplates.SetCurrentTemplateFromDataset();
+					templateBody = ACalTemplates.CurrentTemplateHtmlBody;
 				}
 			}
 			catch (Exception e)
