@@ -101,7 +101,6 @@ namespace WinFormLib.Tests
                     foreach (Form box in Application.OpenForms.Cast<Form>().Where(b => b.Visible && b != frm).ToList())
                     {
                         said.Add(box.GetType().GetField("msgbox_text", Any)?.GetValue(box) as string ?? box.GetType().Name + ":" + box.Text);
-                        File.WriteAllText("/tmp/mmc-said.txt", string.Join("\n----\n", said));
                         var buttons = box.Controls.OfType<Button>().ToList();
                         var b = buttons.FirstOrDefault(x => x.Text.Replace("&", "") == (said.Last().Contains("email will") ? "No" : "Yes"))
                             ?? buttons.FirstOrDefault(x => x.Text.Replace("&", "") == "OK");
@@ -289,25 +288,6 @@ namespace WinFormLib.Tests
                 }
             });
             Assert.Equal(left, string.Join(";", Calendar("ann").Select(a => a.Substring(0, a.IndexOf('@') + 11).Replace("@2026-", "@"))));
-        }
-
-        [Fact]
-        public void ScratchUpdateToExchange()
-        {
-            RunCreateRoute();
-            string file = Write("sims2.xml", SimsAllStaff.Replace("10A/Ma M1", "10A/Ma M7").Replace("<CellRow> </CellRow>", "<CellRow>9C/En E2</CellRow>").Replace("11B/Ma M2", " "));
-            MMC.SelectedActionMode = MMC.ActionMode.UpdateTT;
-            var steps = new List<string>();
-            Wizard(f =>
-            {
-                steps.Add(Step(f));
-                ((OpenFileDialog)Get(f, "openFileDialog1")).FileName = file;
-                Set(f, "currentStep", Enum.Parse(Get(f, "currentStep").GetType(), "TTUpdateLocateFile"));
-                ACalData.MMCDataset.TaskSettings[0].IndividualTimetables = true;
-                Set(f, "timetableFileHasBeenLocated", true); Call(f, "CopyTimetableDataFileToDataFolderAndRememberDetails");
-                for (int i = 0; i < 9; i++) { ((TextBox)Get(f, "txtEmail")).Text = "admin@school.example"; ((TextBox)Get(f, "txtPassword")).Text = "pw"; Next(f); steps.Add(Step(f)); }
-            });
-            File.WriteAllText("/tmp/mmc-steps.txt", string.Join("\n", steps) + "\n----\n" + string.Join("\n", Calendar("ann")) + "\n" + string.Join("\n", Calendar("bob")) + "\n----\n" + string.Join("\n", ACalData.MMCDataset.Timetable.Select(r => r.Teacher + "|" + r.Session + "|" + r.Subject + "|" + r.UpdateAction)) + "\n" + ACalData.MMCDataset.TaskSettings[0].UpdateFrom + " " + ACalData.MMCDataset.TaskSettings[0].UpdateTo);
         }
     }
 }

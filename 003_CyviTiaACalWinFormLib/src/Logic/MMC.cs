@@ -521,7 +521,7 @@ namespace CyviTia.ACalWinFormLib.Logic
 											return;
 										}
 
-										message = EWS.CreateOrUpdateAppointmentWithExchangeOrAddToBatch(appointmentObject); Log.Record("DBG " + ttRow.UpdateAction + " " + appointmentObject.Subject + " => " + message);
+										message = EWS.CreateOrUpdateAppointmentWithExchangeOrAddToBatch(appointmentObject);
 										// The category is recorded only when the appointment was
 										// not refused by the evaluation limit.
 										if (message != ACalStrings.MmcEvalLimitReached)
