@@ -198,14 +198,14 @@ Public Class ADXOlForm1
         Try
             ' Check start
             For Each drSession As DataRowView In dvSessions
-                ' Compares the whole date and time, not just the time of day.
-                If Apt.Start = drSession("StartTime") Then
+                ' Compares the time of day only: session times carry the date they were entered on.
+                If Apt.Start.TimeOfDay = CDate(drSession("StartTime")).TimeOfDay Then
                     blnStartsAtPeriodStart = True
                     Exit For
                 End If
             Next
             For Each drSession As DataRowView In dvSessions
-                If Apt.End = drSession("EndTime") Then
+                If Apt.End.TimeOfDay = CDate(drSession("EndTime")).TimeOfDay Then
                     blnEndsAtPeriodEnd = True
                     Exit For
                 End If

@@ -2838,6 +2838,8 @@ Partial Module Module1
     Friend Sub ShowOptionsForm()
         Using fld As New frmOptions
             fld.ShowDialog()
+            ' Monitoring turned on in the form starts now, not only at the next start-up.
+            If My.Settings.MonitorAllIncomingEmail AndAlso oSyncItems Is Nothing Then MailChecking.StartMailChecking()
             If fld.DeleteLicence Then
                 CyviTia.AddinUtils.Licence.DeleteLicenceIfUserConfirms()
             End If

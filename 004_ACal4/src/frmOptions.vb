@@ -170,10 +170,12 @@ Public Class frmOptions
     ''' stored exactly as typed, including empty text.
     ''' </summary>
     Private Sub SaveSettings()
-
+        ' A changed word is saved with the selected year's data; unchanged words write no data file.
+        Dim wordsChanged As Boolean = txtDay.Text <> ACalData.BasicData.Settings(0).DayTerm OrElse txtTerm.Text <> ACalData.BasicData.Settings(0).TermTerm OrElse txtWeek.Text <> ACalData.BasicData.Settings(0).WeekTerm
         ACalData.BasicData.Settings(0).DayTerm = txtDay.Text
         ACalData.BasicData.Settings(0).TermTerm = txtTerm.Text
         ACalData.BasicData.Settings(0).WeekTerm = txtWeek.Text
+        If wordsChanged Then ACalData.BasicData.SaveACalDataset()
         My.Settings.ShowExchangeControls = chkShowMultipleCalendarManager.Checked
         My.Settings.ShowMmcWizardAsDialog = chkShowMmcFormNonModel.Checked
         My.Settings.Save()

@@ -241,7 +241,9 @@ namespace AddinExpress.OL
                 form.Visible = true;
             }
             form.RaiseBeforeFormShow();
-            form.RaiseAfterFormShow();
+            // After the form shows: a form placed into a window not shown yet loads when that window shows.
+            if (Host == null || form.Created) form.RaiseAfterFormShow();
+            else { EventHandler shown = null; shown = (s, e) => { form.Load -= shown; form.RaiseAfterFormShow(); }; form.Load += shown; }
         }
 
         private void CloseForms(object window)

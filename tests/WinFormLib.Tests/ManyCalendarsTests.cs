@@ -116,26 +116,27 @@ namespace WinFormLib.Tests
         }
 
         /// <summary>Walks the create route as a user does: tasks, staff CSV, SIMS timetable, sessions, staff, dates, colours, Exchange.</summary>
-        List<string> RunCreateRoute()
+        string RunCreateRoute()
         {
             string staffCsv = Write("staff.csv", "Email,Full Name\nann@school.example,Mrs Ann Lee\nbob@school.example,Mr Bob Hart\n");
             string simsXml = Write("sims.xml", SimsAllStaff);
             MMC.SelectedActionMode = MMC.ActionMode.Create;
-            var steps = new List<string>();
+            string last = null;
             Wizard(f =>
             {
                 Check(f, "individualTimetablesCheckBox"); Check(f, "optSIMS");
                 Next(f); Next(f);
                 Located(f, staffCsv, false);
-                for (int i = 0; i < 4; i++) { Next(f); steps.Add(Step(f)); }
+                for (int i = 0; i < 4; i++) Next(f);
                 Located(f, simsXml, true);
                 Next(f); Next(f);
                 foreach (var st in ACalData.MMCDataset.Staff) st.Selected = true;
-                for (int i = 0; i < 5; i++) { Next(f); steps.Add(Step(f)); }
+                for (int i = 0; i < 5; i++) Next(f);
                 ((TextBox)Get(f, "txtEmail")).Text = "admin@school.example"; ((TextBox)Get(f, "txtPassword")).Text = "pw";
-                for (int i = 0; i < 3; i++) { Next(f); steps.Add(Step(f)); }
+                for (int i = 0; i < 3; i++) Next(f);
+                last = Step(f);
             });
-            return steps;
+            return last;
         }
 
         List<string> Calendar(string who)
@@ -148,8 +149,7 @@ namespace WinFormLib.Tests
         [Fact]
         public void CreateRoute_StaffCsvAndSimsTimetable_MakesLessonsInEachSelectedMailbox()
         {
-            var steps = RunCreateRoute();
-            Assert.Equal("MakeAppointments", steps.Last());
+            Assert.Equal("MakeAppointments", RunCreateRoute());
             var ann = Calendar("ann");
             Assert.Equal(4, ann.Count);
             Assert.Equal("P1: 10A/Ma@2026-09-07T09:00|10A/Ma 2026-2027, My Timetable 2026-2027", ann[0]);
