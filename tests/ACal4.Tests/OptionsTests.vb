@@ -18,6 +18,9 @@ Public Class OptionsTests
     Private ReadOnly module1 As Type = GetType(ACal4.AddinModule).Assembly.GetType("ACal4.Module1")
     Private ReadOnly app As Outlook.Application
     Private ReadOnly m As ACal4.AddinModule
+    ' What the tests change and put back: monitoring, the many-calendars buttons, version checking.
+    Private ReadOnly before As Boolean() = {AddinSettings().MonitorAllIncomingEmail, AddinSettings().ShowExchangeControls}
+    Private ReadOnly versionChecking As String
 
     Public Sub New()
         Dim setup As New SetupJobTests()
@@ -27,12 +30,17 @@ Public Class OptionsTests
         AddinSettings().MonitorAllIncomingEmail = False
         AddinSettings().Save()
         m = AddinOnStandIn.Start(app)
+        versionChecking = RegManager.Read(RegManager.RegKeyDisableVersionChecking)
         GetType(SetupJobTests).GetMethod("SaveYear", Any).Invoke(setup, {GetType(SetupJobTests).GetField("Terms", Any).GetValue(Nothing),
             New Func(Of ACalTimetable.TimetableSessionsRow, String)(Function(r) Nothing), False, 0, False})
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         AddinOnStandIn.Stop(m, app)
+        AddinSettings().MonitorAllIncomingEmail = before(0)
+        AddinSettings().ShowExchangeControls = before(1)
+        RegManager.Write(RegManager.RegKeyDisableVersionChecking, versionChecking)
+        AddinSettings().Save()
     End Sub
 
     Private Shared Function Ctl(f As Form, name As String) As Control

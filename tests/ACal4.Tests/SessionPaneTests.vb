@@ -15,7 +15,7 @@ Public Class SessionPaneTests
 
     Private ReadOnly app As New Outlook.Application()
     Private ReadOnly addin As ACal4.AddinModule
-    Private said As New List(Of String)
+    Private ReadOnly said As New List(Of String)
 
     Public Sub New()
         addin = AddinOnStandIn.Start(app)
@@ -61,9 +61,9 @@ Public Class SessionPaneTests
         ACalData.YearsDataset.SaveYears()
     End Sub
 
-    ''' <summary>Opens an inspector by act, answering the pane's message boxes; returns the pane placed in it.</summary>
+    ''' <summary>Opens an inspector by act, reading the pane's evaluation message (a problem report is declined); returns the pane placed in it.</summary>
     Private Function OpenPane(act As Action) As ACal4.ADXOlForm1
-        said.AddRange(RunAnswering(act, Function(s) DialogResult.OK))
+        said.AddRange(RunAnswering(act, Function(s) If(s.StartsWith("Evaluation:"), DialogResult.OK, DialogResult.No)))
         Return CType(app.ActiveInspector().Window, Form).Controls.OfType(Of ACal4.ADXOlForm1)().Single()
     End Function
 
@@ -97,7 +97,6 @@ Public Class SessionPaneTests
         Dim pane = OpenPane(Sub() lesson.Display())
 
         Assert.Equal({"P2"}, Sessions(pane).Where(Function(r) r.Checked).Select(Function(r) r.Text))
-        Console.WriteLine("DBG " & String.Join(" / ", said))
         Assert.Equal("P2: Maths", lesson.Subject)
         Assert.Equal(New Date(2026, 9, 8, 12, 0, 0), lesson.End)
 

@@ -220,13 +220,13 @@ namespace WinFormLib.Tests
         /// <summary>Update route: the new timetable is compared with the held one (rows "Created"), per format.</summary>
         [Theory]
         [InlineData("SIMS", "", "new.xml", "sims", "Mrs Ann Lee|Mon:1|10A/Ma|M1;Mrs Ann Lee|Mon:2|11B/Ma|M2",
-            "Mr Bob Hart|Mon:1|Create;Mr Bob Hart|Mon:2|Create;Mrs Ann Lee|Mon:1|Change;Mrs Ann Lee|Mon:2|Delete")]
+            "Mr Bob Hart|Mon:1|Create;Mrs Ann Lee|Mon:1|Change;Mrs Ann Lee|Mon:2|Delete")]
         [InlineData("KJ", "", "new.xml", Kj, "ABC|1(Day 1):Period 1|7B|Room01", "ABC|1(Day 1):Period 1|Change")]
         [InlineData("Other", "CSVOneLinePerLesson", "new.csv", "CHK,Period,Class,Room,Teacher\nx,Mon:1,7A,M9,AL\nx,Mon:2,9C,M2,AL\nx,Mon:3,7A,M1,AL",
             "AL|Mon:1|7A|M1;AL|Mon:2|8B|M2", "AL|Mon:1|Change;AL|Mon:2|Change;AL|Mon:3|Create")]
         public void UpdateRoute_ComparesNewTimetableWithHeldOne(string from, string layout, string name, string content, string held, string expected)
         {
-            if (content == "sims") content = SimsAllStaff.Replace("10A/Ma M1", "10A/Ma M7").Replace("<CellRow> </CellRow>", "<CellRow>9C/En E2</CellRow>").Replace("11B/Ma M2", " ");
+            if (content == "sims") content = SimsAllStaff.Replace("10A/Ma M1", "10A/Ma M7").Replace("11B/Ma M2", " ");
             string file = Write(name, content);
             MMC.SelectedActionMode = MMC.ActionMode.UpdateTT;
             string got = null;

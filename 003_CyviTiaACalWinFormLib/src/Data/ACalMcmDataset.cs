@@ -1002,7 +1002,8 @@ namespace CyviTia.ACalWinFormLib.Data {
             newRow.Session = updateRow.Session;
             newRow.Subject = updateRow.Subject;
             newRow.Teacher = updateRow.Teacher;
-            newRow.UpdateAction = "Create";
+            // A free period of a new row needs no appointment, as in AddRowToTimetable.
+            if (!string.IsNullOrEmpty(updateRow.Subject)) newRow.UpdateAction = "Create";
             Timetable.Rows.Add(newRow);
             updateRow.Processed = true;
         }
