@@ -262,7 +262,8 @@ namespace Microsoft.Office.Interop.Outlook
 
         internal void DefaultFields(OlItemType t)
         {
-            var names = t == OlItemType.olAppointmentItem ? new[] { "Subject", "Location", "Start", "End", "Categories" }
+            // A new calendar table shows the recurrence pattern column too, as Outlook's own calendar tables do.
+            var names = t == OlItemType.olAppointmentItem ? new[] { "Subject", "Location", "Start", "End", "Recurrence", "Categories" }
                 : t == OlItemType.olMailItem ? new[] { "From", "Subject", "Received", "Size", "Categories" } : new[] { "Subject", "Categories" };
             foreach (var n in names) ViewFields.Add(n, n, 20);
         }

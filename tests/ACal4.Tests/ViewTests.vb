@@ -5,9 +5,9 @@ Imports Xunit
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
 ''' <summary>
-''' The job "calendar views and the term view": the ribbon's view buttons on the running add-in (ACal5's
-''' calendar tab), the explorer's folder and view they leave, and the term view over a year set up as
-''' SetupJobTests does (terms T1, T2; Maths on Monday P1; an event).
+''' The job "calendar views and the term view": the ribbon's view buttons of the running add-in (ACal5's
+''' calendar tab), the explorer's folder and view they leave, and the term view over a year set up with
+''' SetupJobTests' year (terms T1 and T2, Maths on Monday P1) through the Setup button.
 ''' </summary>
 Public Class ViewTests
     Implements IDisposable
@@ -16,6 +16,7 @@ Public Class ViewTests
     Private ReadOnly setup As New SetupJobTests()
     Private ReadOnly app As Outlook.Application = CType(CyviTia.AddinUtils.Info.OutlookApplication, Outlook.Application)
     Private ReadOnly m As ACal4.AddinModule
+    Private ReadOnly said As New List(Of String)
 
     Public Sub New()
         module1.GetField("isACal5", Any).SetValue(Nothing, True)
@@ -31,18 +32,27 @@ Public Class ViewTests
         module1.GetField("isACal5", Any).SetValue(Nothing, False)
     End Sub
 
+    ''' <summary>Clicks a ribbon button; message boxes are read and answered OK.</summary>
+    Private Sub Click(button As String)
+        said.AddRange(AddinOnStandIn.RunAnswering(Sub() ACalHost.AddinStart.Click(m, button), Function(s) DialogResult.OK))
+    End Sub
+
     Private Function TermView() As Form
         Return CType(module1.GetField("frmTermList", Any).GetValue(Nothing), Form)
     End Function
 
-    Private Function Field(Of T)(f As Form, name As String) As T
-        Return CType(f.GetType().GetField(name, Any).GetValue(f), T)
+    Private Function Field(Of T)(name As String) As T
+        Return CType(TermView().GetType().GetField(name, Any).GetValue(TermView()), T)
     End Function
 
-    ''' <summary>The term view's grid rows as "dd/MM HH:mm subject [main category]".</summary>
+    ''' <summary>The term view's grid rows as "term dd/MM HH:mm subject [main category]".</summary>
     Private Function Rows() As List(Of String)
-        Return Field(Of DataGridView)(TermView(), "appointmentsDataGridView").Rows.Cast(Of DataGridViewRow)().
-            Select(Function(r) $"{CDate(r.Cells("dateAndTimeTextBoxColumn").Value):dd/MM HH:mm} {r.Cells("subjectTextBoxColumn").Value} [{r.Cells("mainCategoryTextBoxColumn").Value}]").ToList()
+        Return Field(Of DataGridView)("appointmentsDataGridView").Rows.Cast(Of DataGridViewRow)().
+            Select(Function(r) $"{r.Cells("termTextBoxColumn").Value} {CDate(r.Cells("dateAndTimeTextBoxColumn").Value):dd/MM HH:mm} {r.Cells("subjectTextBoxColumn").Value} [{r.Cells("mainCategoryTextBoxColumn").Value}]").ToList()
+    End Function
+
+    Private Function EntryIDs() As IEnumerable(Of String)
+        Return Field(Of DataGridView)("appointmentsDataGridView").Rows.Cast(Of DataGridViewRow)().Select(Function(r) Convert.ToString(r.Cells("entryIDTextBoxColumn").Value))
     End Function
 
     <Fact>
@@ -51,24 +61,63 @@ Public Class ViewTests
         Dim calendar = app.Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderCalendar)
         explorer.CurrentFolder = app.Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderInbox)
 
-        ACalHost.AddinStart.Click(m, "AdxRibbonButtonMonthlyView")
+        Click("AdxRibbonButtonMonthlyView")
         Assert.Same(calendar, explorer.CurrentFolder)
         Assert.Equal(Outlook.OlCalendarViewMode.olCalendarViewMonth, CType(explorer.CurrentView, Outlook.CalendarView).CalendarViewMode)
         Assert.True(m.FindRibbonControl("AdxRibbonButtonMonthlyView").Pressed)
 
-        ACalHost.AddinStart.Click(m, "AdxRibbonButtonByCategory2")
+        Click("AdxRibbonButtonByCategory2")
         Assert.Equal("CategoryListView", explorer.CurrentView.Name)
         Assert.Equal(Outlook.OlViewType.olTableView, explorer.CurrentView.ViewType)
         Assert.True(m.FindRibbonControl("AdxRibbonButtonByCategory2").Pressed And Not m.FindRibbonControl("AdxRibbonButtonMonthlyView").Pressed)
 
-        ACalHost.AddinStart.Click(m, "AdxRibbonButtonTimetable2")
-        Dim f = TermView()
-        Assert.True(f.Visible)
+        Click("AdxRibbonButtonTimetable2")
+        Assert.True(TermView().Visible)
         Assert.True(m.FindRibbonControl("AdxRibbonButtonTimetable2").Pressed)
-        Dim tabs = Field(Of TabControl)(f, "tabControlAdv1")
+        Dim tabs = Field(Of TabControl)("tabControlAdv1")
         Assert.Equal({"T1", "T2"}, tabs.TabPages.Cast(Of TabPage)().Select(Function(p) p.Text))
-        tabs.SelectedIndex = 1
-        Assert.Equal({"28/09 00:00 T2 Week 4 [Term dates 2026-2027]", "28/09 09:00 P1: Maths [Maths 2026-2027]",
-                      "05/10 00:00 T2 Week 5 [Term dates 2026-2027]", "05/10 09:00 P1: Maths [Maths 2026-2027]"}, Rows())
+        ' The tab of today's term (by the year's term dates, the last begun) is chosen, its rows shown: one per session of its days.
+        Assert.Equal(1, tabs.SelectedIndex)
+        Assert.All(Rows(), Sub(r) Assert.StartsWith("T2 ", r))
+        Assert.Equal({"T2 28/09 09:00 P1: Maths [Maths 2026-2027]", "T2 28/09 11:00 P2:  []", "T2 29/09 09:00 P1:  []"}, Rows().Where(Function(r) r.Contains(" P")).Take(3))
+        Assert.Equal("T2 05/10 09:00 P1: Maths [Maths 2026-2027]", Rows().Where(Function(r) r.Contains("Maths")).Last())
+        Assert.Contains("T2 28/09 00:00 T2 Week 4 [Term dates 2026-2027]", Rows())
+
+        tabs.SelectedIndex = 0
+        Assert.Equal({"T1 07/09 09:00 P1: Maths [Maths 2026-2027]", "T1 14/09 09:00 P1: Maths [Maths 2026-2027]"}, Rows().Where(Function(r) r.Contains("Maths")))
+        Assert.All(Rows(), Sub(r) Assert.StartsWith("T1 ", r))
+        Dim lessons = calendar.Items.Cast(Of Outlook.AppointmentItem)().Where(Function(a) a.Subject.Contains("Maths") AndAlso a.Start < New Date(2026, 9, 20)).ToList()
+        Assert.Equal(2, lessons.Count)
+        Assert.All(lessons, Sub(a) Assert.Contains(a.EntryID, EntryIDs()))
+    End Sub
+
+    <Fact>
+    Public Sub OpenedInTheFirstTermItShowsOnlyThatTermsRows()
+        ' The second term now starts after today, so today is in the first term, whose tab is selected from the start.
+        ACalData.BasicData.Terms(1).StartDate = Date.Today.AddDays(30) : ACalData.BasicData.Terms(1).EndDate = Date.Today.AddDays(60)
+        ACalData.BasicData.SaveACalDataset()
+
+        Click("AdxRibbonButtonTimetable2")
+
+        Assert.Equal(0, Field(Of TabControl)("tabControlAdv1").SelectedIndex)
+        Assert.All(Rows(), Sub(r) Assert.StartsWith("T1 ", r))
+    End Sub
+
+    <Fact>
+    Public Sub TickedCategoriesShowOnlyTheirRowsOfTheTerm()
+        Click("AdxRibbonButtonTimetable2")
+        Dim all = Rows()
+        Dim boxes = Field(Of FlowLayoutPanel)("flowLayoutPanel1")
+
+        Field(Of RadioButton)("optFilter").Checked = True
+        Assert.True(boxes.Visible)
+        Assert.Equal(all, Rows())
+        boxes.Controls.Cast(Of CheckBox)().Single(Function(c) c.Text = "Maths 2026-2027").Checked = True
+        Assert.Equal({"T2 28/09 09:00 P1: Maths [Maths 2026-2027]", "T2 05/10 09:00 P1: Maths [Maths 2026-2027]"}, Rows())
+        Assert.Equal("Viewing appointments for Maths 2026-2027,  in the T2 Term", Field(Of Label)("lblFilterDescription").Text)
+
+        Field(Of RadioButton)("optAll").Checked = True
+        Assert.False(boxes.Visible)
+        Assert.Equal(all, Rows())
     End Sub
 End Class

@@ -81,10 +81,10 @@ namespace WinFormLib.Tests
         static void Check(frmManageMultipleCalendars f, string name) => ((dynamic)Get(f, name)).Checked = true;
 
         /// <summary>What the Locate steps do once the file dialog gives OK (the dialog itself is modal).</summary>
-        static void Located(frmManageMultipleCalendars f, string file, bool timetable)
+        static void Located(frmManageMultipleCalendars f, string file, bool timetable, string step = "LocateTimetableDataFile")
         {
             ((OpenFileDialog)Get(f, "openFileDialog1")).FileName = file;
-            Set(f, "currentStep", Enum.Parse(Get(f, "currentStep").GetType(), timetable ? "LocateTimetableDataFile" : "Staff_LocateStaffDataFile"));
+            Set(f, "currentStep", Enum.Parse(Get(f, "currentStep").GetType(), timetable ? step : "Staff_LocateStaffDataFile"));
             Set(f, timetable ? "timetableFileHasBeenLocated" : "staffFileHasBeenLocated", true);
             if (timetable) Call(f, "CopyTimetableDataFileToDataFolderAndRememberDetails");
             else { ACalData.MMCDataset.Staff.Clear(); ((TreeView)Get(f, "treeView1")).Nodes.Clear(); Call(f, "RememberDetailsOfStaffFileBeingImported"); }
@@ -248,6 +248,27 @@ namespace WinFormLib.Tests
                     .Select(r => r.Teacher + "|" + r.Session + "|" + r.UpdateAction).OrderBy(x => x, StringComparer.Ordinal));
             });
             Assert.Equal(expected, got);
+        }
+
+        /// <summary>Update route after the create route (next session): the changes found are applied in each mailbox and marked done.</summary>
+        [Fact]
+        public void UpdateRoute_AppliesChangesInEachSelectedMailbox()
+        {
+            RunCreateRoute();
+            string newXml = Write("new.xml", SimsAllStaff.Replace("<CellRow> </CellRow>", "<CellRow>9C/Sc S1</CellRow>").Replace("10A/Ma M1", "10A/Fr M7").Replace("11B/Ma M2", " "));
+            ACalData.MMCDataset = new ACalMcmDataset();
+            MMC.SelectedActionMode = MMC.ActionMode.UpdateTT;
+            Wizard(f =>
+            {
+                Next(f); Check(f, "optSIMS"); Next(f); Next(f);
+                Located(f, newXml, true, "TTUpdateLocateFile");
+                Next(f); Next(f);
+                foreach (var st in ACalData.MMCDataset.Staff) st.Selected = true;
+                for (int i = 0; i < 5; i++) Next(f);
+            });
+            Assert.Equal(new[] { "P1: 10A/Fr@2026-09-07T09:00", "P1: 10A/Fr@2026-09-14T09:00" }, Calendar("ann").Select(a => a.Split('|')[0]));
+            Assert.Equal(new[] { "P1: 9C/En@2026-09-07T09:00", "P1: 9C/En@2026-09-14T09:00", "P2: 9C/Sc@2026-09-07T10:00", "P2: 9C/Sc@2026-09-14T10:00" }, Calendar("bob").Select(a => a.Split('|')[0]));
+            Assert.Equal("Changed,Deleted,Created,Created", string.Join(",", ACalData.MMCDataset.Timetable.Select(r => r.UpdateAction)));
         }
 
         /// <summary>Delete route: category and/or subject text, case, and the date range pick what goes from the selected mailbox.</summary>

@@ -114,7 +114,9 @@ namespace CyviTia.ACalWinFormLib.Data {
             r.EntryID = appt.EntryID;
             r.AllDay = appt.AllDayEvent;
             r.TTSlot = ttSlot;
-            r.MainCategory = ACalCategories.MainCategory(appt);
+            // The term view filters and colours rows by the class category ticked on its check
+            // boxes, the appointment's first one ("Maths 2026-2027" of a My Timetable lesson).
+            r.MainCategory = string.IsNullOrEmpty(appt.Categories) ? string.Empty : appt.Categories.Split(',')[0].Trim();
             r.Colour = ColourOfCategory(r.MainCategory);
             Appointments.AddAppointmentsRow(r);
         }

@@ -66,6 +66,7 @@ namespace CyviTia.ACalWinFormLib.Data {
                 TaskSettingsRow task = TaskSettings.NewTaskSettingsRow();                
                 TaskSettings.AddTaskSettingsRow(task);
             }
+            if (DateSettings.Count == 0) { DateSettings.AddDateSettingsRow(DateSettings.NewDateSettingsRow()); }
         }
 
         private void AddDefaultEntriesToYearGroupColoursIfEmpty() {

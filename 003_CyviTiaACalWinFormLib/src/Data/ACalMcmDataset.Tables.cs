@@ -2239,6 +2239,8 @@ namespace CyviTia.ACalWinFormLib.Data {
                 base.Columns.Add(this.columnNewEnd);
                 this.columnOldEnd = new global::System.Data.DataColumn("OldEnd", typeof(global::System.DateTime), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnOldEnd);
+                // All four start equal, so no new date range means New == Old.
+                this.columnNewStart.DefaultValue = this.columnOldStart.DefaultValue = this.columnNewEnd.DefaultValue = this.columnOldEnd.DefaultValue = global::System.DateTime.MinValue;
             }
 
             protected override global::System.Data.DataRow NewRowFromBuilder(global::System.Data.DataRowBuilder builder) { return new DateSettingsRow(builder); }

@@ -257,6 +257,7 @@ namespace CyviTia.ACalWinFormLib.Data {
         /// <summary>
         /// Rebuilds the session rows of the current timetable (or of all) from the year's
         /// sessions when it has no entries yet, so changed session times show in the grid.
+        /// Sessions matched to an imported timetable count as entries, so the match is kept.
         /// </summary>
         public void PopulateUsertimeTableSessionsTableIfNoEntiries(bool allTimetables) {
             CreateTimetableAndSessionsRowIfNone();
@@ -265,7 +266,7 @@ namespace CyviTia.ACalWinFormLib.Data {
                     continue;
                 }
 
-                if (!SessionsOf(t.TimetableID).Exists(HasEntry)) {
+                if (!SessionsOf(t.TimetableID).Exists(s => HasEntry(s) || !s.IsImportedTTSessionNull())) {
                     PopulateSessionsFor(t.TimetableID, false);
                 }
             }

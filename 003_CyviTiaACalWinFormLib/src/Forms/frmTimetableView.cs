@@ -46,6 +46,9 @@ namespace CyviTia.ACalWinFormLib.Forms
 				// The tab must be selected and filtered before today's row is searched for,
 				// because the grid only holds rows of the filtered term.
 				SelectTabFromTodaysDate();
+				// The first tab is selected already when today is in the first term or in none,
+				// so no tab change filters the grid: the filter is applied here.
+				SetFilter();
 				SelectRowForTodaysDate();
 			}
 			catch (Exception ex)
