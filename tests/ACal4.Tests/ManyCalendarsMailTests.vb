@@ -61,16 +61,16 @@ Public Class ManyCalendarsMailTests
     ''' <summary>The user's way through the wizard: timetables from SIMS, both staff, e-mail.</summary>
     Private Sub Drive(f As Form)
         Try
-        Tick(f, "individualTimetablesCheckBox") : Tick(f, "optSIMS")
-        Go(f, 2)
-        Located(f, staffCsv, "Staff_LocateStaffDataFile", "staffFileHasBeenLocated", "RememberDetailsOfStaffFileBeingImported")
-        Go(f, 4)
-        Located(f, simsXml, "LocateTimetableDataFile", "timetableFileHasBeenLocated", "CopyTimetableDataFileToDataFolderAndRememberDetails")
-        Go(f, 2)
-        For Each st In ACalData.MMCDataset.Staff : st.Selected = True : Next
-        Go(f, 4)
-        Tick(f, "optDeployByEmail")
-        Go(f, 2)
+            Tick(f, "individualTimetablesCheckBox") : Tick(f, "optSIMS")
+            Go(f, 2)
+            Located(f, staffCsv, "Staff_LocateStaffDataFile", "staffFileHasBeenLocated", "RememberDetailsOfStaffFileBeingImported")
+            Go(f, 4)
+            Located(f, simsXml, "LocateTimetableDataFile", "timetableFileHasBeenLocated", "CopyTimetableDataFileToDataFolderAndRememberDetails")
+            Go(f, 2)
+            For Each st In ACalData.MMCDataset.Staff : st.Selected = True : Next
+            Go(f, 4)
+            Tick(f, "optDeployByEmail")
+            Go(f, 2)
         Finally
             ' Never left waiting: the wizard closes itself at "Prepare emails".
             If f.Visible Then f.Close()

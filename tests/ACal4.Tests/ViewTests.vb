@@ -16,7 +16,6 @@ Public Class ViewTests
     Private ReadOnly setup As New SetupJobTests()
     Private ReadOnly app As Outlook.Application = CType(CyviTia.AddinUtils.Info.OutlookApplication, Outlook.Application)
     Private ReadOnly m As ACal4.AddinModule
-    Private ReadOnly said As New List(Of String)
 
     Public Sub New()
         module1.GetField("isACal5", Any).SetValue(Nothing, True)
@@ -34,7 +33,7 @@ Public Class ViewTests
 
     ''' <summary>Clicks a ribbon button; message boxes are read and answered OK.</summary>
     Private Sub Click(button As String)
-        said.AddRange(AddinOnStandIn.RunAnswering(Sub() ACalHost.AddinStart.Click(m, button), Function(s) DialogResult.OK))
+        AddinOnStandIn.RunAnswering(Sub() ACalHost.AddinStart.Click(m, button), Function(s) DialogResult.OK)
     End Sub
 
     Private Function TermView() As Form
