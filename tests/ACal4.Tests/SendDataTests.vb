@@ -25,14 +25,18 @@ Public Class SendDataTests
         ' A store of this test's own, so the Inbox and calendar start empty.
         Environment.SetEnvironmentVariable("ACAL_OUTLOOK_STORE", Path.Combine(Path.GetTempPath(), "acal-senddata-" & Guid.NewGuid().ToString("N")))
         app = New Outlook.Application()
+        ' Saved, as from an earlier session: the add-in reloads its settings from disk when it starts.
         AddinSettings().MonitorAllIncomingEmail = True
         AddinSettings().EvalCounter = 0
+        AddinSettings().Save()
         [module] = AddinOnStandIn.Start(app)
         SaveYear()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         AddinOnStandIn.Stop([module], app)
+        AddinSettings().MonitorAllIncomingEmail = False
+        AddinSettings().Save()
     End Sub
 
     ''' <summary>Year 2026-2027 with one term of two weeks and one all-day event, saved as the selected year.</summary>
