@@ -244,12 +244,13 @@ Public Class frmPrint
 
             dsAcalDataInForm.ReadACalDatasetFromXMLOrCreateDefaultValues()
             selectedYear = dsAcalDataInForm.SpecifiedYear(m_SelectedDate)
-            ShowDatesInFormTitle()
 
             GetSessionNames()
             dsCalendarPrintData = New dsPrintData
 
             FillPrintDataForSelectedTimeSpan()
+            ' After the fill, which parses the selected terms' dates that the title shows.
+            ShowDatesInFormTitle()
             crptAcademicCalendar1 = New crptAcademicCalendar
             PrepareReportAndViewer()
             ' Puts the progress panel's left edge at half the viewer width.

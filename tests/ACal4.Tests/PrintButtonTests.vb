@@ -25,9 +25,9 @@ Public Class PrintButtonTests
             y.TwoWeekTimeTable = False : y.DayCountCycle = False : y.SaturdaysTimeTabled = False : y.SundaysTimeTabled = False
             y.MondaysTimeTabled = True : y.TuesdaysTimeTabled = True : y.WednesdaysTimeTabled = True : y.ThursdaysTimeTabled = True : y.FridaysTimeTabled = True
             ds.Years.AddYearsRow(y)
-            Dim s = ds.Settings.NewSettingsRow()
-            s.DayTerm = "Day" : s.WeekTerm = "Week" : s.TermTerm = "Term" : s.LastSelectedYearName = y.YearName
-            ds.Settings.AddSettingsRow(s)
+            Dim st = ds.Settings.NewSettingsRow()
+            st.DayTerm = "Day" : st.WeekTerm = "Week" : st.TermTerm = "Term" : st.LastSelectedYearName = y.YearName
+            ds.Settings.AddSettingsRow(st)
             Dim t = ds.Terms.NewTermsRow()
             t.Name = "T1" : t.StartDate = New Date(2026, 9, 2) : t.EndDate = New Date(2026, 9, 18) : t.Timetabled = True : t.WeekNumbering = True : t.RestartNumbering = False
             ds.Terms.AddTermsRow(t)
@@ -38,7 +38,8 @@ Public Class PrintButtonTests
             ds.SaveACalDataset()
             CType(app.ActiveExplorer().CurrentView, Outlook.CalendarView).SelectedStartTime = New Date(2026, 9, 10, 9, 0, 0)
 
-            Dim saidDbg = RunAnswering(Sub() ACalHost.AddinStart.Click(m, button), Function(s) DialogResult.OK,
+            ' A no also declines the problem report of the start's version check, whose refusal arrives while the dialog is up.
+            RunAnswering(Sub() ACalHost.AddinStart.Click(m, button), Function(s) DialogResult.No,
                          Sub(f)
                              Dim choose = TryCast(f, ACal4.frmSelectPrintTimeSpan)
                              If choose Is Nothing OrElse choose.DialogResult <> DialogResult.None Then Return
@@ -46,7 +47,6 @@ Public Class PrintButtonTests
                              CType(choose.Controls.Find("btnOK", True)(0), Button).PerformClick()
                          End Sub)
 
-            Console.WriteLine(String.Join("|", saidDbg))
             Dim preview = Application.OpenForms.OfType(Of frmPrint)().Single()
             Assert.Equal(mode, preview.selectedPrintoutType)
             Dim data As New dsPrintData()

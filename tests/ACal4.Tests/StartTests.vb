@@ -31,6 +31,8 @@ Friend Module AddinOnStandIn
         Licence.IsLicenced = False
         Licence.IsSiteLicenced = False
         Info.StartupComplete = False
+        ' A restart asked for in an earlier session (a settings file found broken) has been done.
+        GetType(ACal4.AddinModule).Assembly.GetType("ACal4.Settings").GetField("RestartRequired", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, False)
     End Sub
 
     ''' <summary>The add-in's own settings (My.Settings).</summary>
@@ -43,6 +45,8 @@ Friend Module AddinOnStandIn
         PrepareMachine()
         ' Outlook runs add-ins on its UI thread, where replies to web calls come back through the message loop.
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        ' A new Outlook session has no many-calendars task choices from an earlier one (they name what a data mail holds).
+        CyviTia.ACalWinFormLib.Data.ACalData.MMCDataset = New CyviTia.ACalWinFormLib.Data.ACalMcmDataset()
         Dim m As ACal4.AddinModule = Nothing
         RunAnswering(Sub() m = ACalHost.AddinStart.Start(app), Function(s) DialogResult.No)
         ' Test runs at the same time share this machine's registry: keep to this start's data folder.
