@@ -39,7 +39,7 @@ Public Class SetupJobTests
 
     Private ReadOnly Property Settings As Object
         Get
-            Return addin.GetType("ACal4.My.MySettings").GetProperty("Default", Any).GetValue(Nothing)
+            Return AddinSettings()
         End Get
     End Property
 

@@ -18,6 +18,7 @@ Friend Module AddinOnStandIn
 
     ''' <summary>Unlicensed user, no licence in the registry, an empty data folder.</summary>
     Friend Sub PrepareMachine()
+        AddinSettings()
         Environment.SetEnvironmentVariable("ACAL_OUTLOOK_STORE", Path.Combine(Root, "Store"))
         DataFolder = Path.Combine(Root, "Data" & Guid.NewGuid().ToString("N").Substring(0, 6))
         Directory.CreateDirectory(DataFolder)
@@ -35,9 +36,24 @@ Friend Module AddinOnStandIn
         GetType(ACal4.AddinModule).Assembly.GetType("ACal4.Settings").GetField("RestartRequired", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, False)
     End Sub
 
-    ''' <summary>The add-in's own settings (My.Settings).</summary>
+    Private settingsFileChecked As Boolean
+
+    ''' <summary>
+    ''' The add-in's own settings (My.Settings). A settings file left unreadable by an earlier run (stopped
+    ''' while saving) is deleted before they are first read, as the add-in does at start-up.
+    ''' </summary>
     Friend Function AddinSettings() As Object
-        Return GetType(ACal4.AddinModule).Assembly.GetType("ACal4.My.MySettings").GetProperty("Default", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim settings = GetType(ACal4.AddinModule).Assembly.GetType("ACal4.My.MySettings").GetProperty("Default", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        If Not settingsFileChecked Then
+            settingsFileChecked = True
+            Try
+                Dim read = settings.IsNewVersionOfOutlook
+            Catch ex As System.Configuration.ConfigurationErrorsException
+                If File.Exists(ex.Filename) Then File.Delete(ex.Filename)
+                settings.Reload()
+            End Try
+        End If
+        Return settings
     End Function
 
     ''' <summary>Starts the add-in; a problem report it offers is declined.</summary>
