@@ -11,7 +11,7 @@ for proj in tests/*/*.*proj; do
   name=$(basename "$proj" | sed 's/\.[a-z]*proj$//')
   dll="$(dirname "$proj")/bin/Release/$name.dll"
   xml=$(mktemp)
-  timeout 1200 xvfb-run -a mono "$runner" "$dll" -parallel none -noappdomain -xml "$xml" || rc=1
+  timeout 600 xvfb-run -a mono "$runner" "$dll" -parallel none -noappdomain -xml "$xml" || rc=1
   read -r p f < <(python3 -c "import sys,xml.etree.ElementTree as E;a=E.parse(sys.argv[1]).getroot().find('assembly');print(a.get('passed'),a.get('failed'))" "$xml" 2>/dev/null || echo "0 1")
   passed=$((passed + p)); failed=$((failed + f))
 done
