@@ -268,7 +268,7 @@ Handles AdxRibbonButtonPrint5c.OnClick
 
 #Region "Create appointments in Exchange"
     ''' <summary>
-    ''' Every create button routes to the same method with CreateAppointmentsInOtherCalendars. Only
+    ''' Every create button routes to the same method with ActionMode.Create. Only
     ''' the ActionMode value separates create, update and delete.
     ''' </summary>
     Private Sub AdxRibbonButtonCreateExchangeAppointments_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean) _
@@ -295,14 +295,14 @@ Handles AdxRibbonButtonMMCCreate5c.OnClick
     End Sub
 
     ''' <summary>
-    ''' Passes UpdateAppointments to the same multi-calendar method.
+    ''' Passes UpdateTT to the same multi-calendar method.
     ''' </summary>
     Private Sub AdxRibbonButtonUpdateTimetable_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean)
         CreateOrDeleteAppointmentsInMultipleCalendarsIfAppropriate(ActionMode.UpdateTT)
     End Sub
 
     ''' <summary>
-    ''' Every delete button passes DeleteAppointmentsInOtherCalendars to the same method used for
+    ''' Every delete button passes Delete to the same method used for
     ''' creating.
     ''' </summary>
     Private Sub AdxRibbonButtonExchangeDelete_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean) _

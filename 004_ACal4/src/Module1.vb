@@ -2184,7 +2184,7 @@ Partial Module Module1
         'Used for sending email to school account
         Dim olMail As Outlook.MailItem
         Try
-            ' This local olMail hides the module's WithEvents field, so olMail_Send never sees it.
+            ' This local olMail hides the module's field and never reaches olMailEvents, so olMail_Send never sees it.
             olMail = CyviTia.AddinUtils.Info.OutlookApplication.CreateItem(Outlook.OlItemType.olMailItem)
             olMail.To = exchangeAddress
             olMail.Recipients.ResolveAll()

@@ -12,6 +12,7 @@ using Microsoft.VisualBasic;
 using CyviTia.AddinUtils;
 using CyviTia.ACalWinFormLib.Data;
 using CyviTia.ACalWinFormLib.Logic;
+using CyviTia.ACalLibVB;
 
 using static CyviTia.ACalWinFormLib.Data.ACalData;
 

@@ -2,11 +2,13 @@
 using System;
 using System.Text;
 using CyviTia.AddinUtils;
+using System.Globalization;
 using System.Windows.Forms;
 using System.Drawing;
 using CyviTia.ACalWinFormLib.Data;
 using CyviTia.ACalWinFormLib.Logic;
 using System.Data;
+using System.Data.Common;
 #endregion
 namespace CyviTia.ACalWinFormLib.Forms
 {

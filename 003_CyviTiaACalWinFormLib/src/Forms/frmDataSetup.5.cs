@@ -1,6 +1,7 @@
 using CyviTia.AddinUtils;
 using CyviTia.ACalWinFormLib.Data;
 using CyviTia.ACalWinFormLib.Logic;
+using Syncfusion.Windows.Forms.Tools;
 using System;
 using System.Collections.Generic;
 using System.Data;

@@ -13,6 +13,7 @@ using System.Text.RegularExpressions;
 using System.Windows.Forms;
 using System.Xml;
 using CyviTia.AddinUtils;
+using CyviTia.ACalLibVB;
 using CyviTia.ACalWinFormLib.Data;
 using CyviTia.ACalWinFormLib.Logic;
 using ACalData = CyviTia.ACalWinFormLib.Data.ACalData;

@@ -3,12 +3,16 @@ using System.Drawing;
 using System.IO;
 using System.Linq;
 using System.Text;
+using System.Web;
+using System.Web.Services;
 using System.Windows.Forms;
 using System.Xml;
+using System.Xml.Linq;
 using CyviTia.AddinUtils;
 using CyviTia.ACalWinFormLib.Data;
 using CyviTia.ACalWinFormLib.Logic;
 using static CyviTia.ACalWinFormLib.Logic.ACalHelp;
+using Syncfusion.Windows.Forms.Tools;
 
 namespace CyviTia.ACalWinFormLib.Forms
 {

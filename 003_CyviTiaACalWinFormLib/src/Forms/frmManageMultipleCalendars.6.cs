@@ -2,19 +2,24 @@
 
 using System;
 using System.Collections;
+using System.Configuration;
 using System.Data;
 using System.Diagnostics.CodeAnalysis;
 using System.Drawing;
 using System.IO;
 using System.Windows.Forms;
 using System.Xml;
+using Microsoft.Exchange.WebServices.Data;
+using Syncfusion.Windows.Forms.Tools;
 
 using CyviTia.ACalWinFormLib.Data;
 using CyviTia.ACalWinFormLib.Forms;
 using CyviTia.ACalWinFormLib.Logic;
 using System.Text;
+using static System.Net.WebRequestMethods;
 using static CyviTia.ACalWinFormLib.Data.ACalData;
 using CyviTia.AddinUtils;
+using Microsoft.Win32;
 using System.Linq;
 
 #endregion

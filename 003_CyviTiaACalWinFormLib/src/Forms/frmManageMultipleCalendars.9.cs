@@ -4,6 +4,7 @@ using System.Windows.Forms;
 using System.IO;
 using System.Text;
 using CyviTia.AddinUtils;
+using CyviTia.ACalWinFormLib;
 using CyviTia.ACalWinFormLib.Logic;
 using CyviTia.ACalWinFormLib.Data;
 using static CyviTia.ACalWinFormLib.Data.ACalData;

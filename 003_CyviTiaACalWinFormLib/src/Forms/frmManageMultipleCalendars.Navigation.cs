@@ -5,6 +5,7 @@ using System.Windows.Forms;
 using CyviTia.ACalWinFormLib.Data;
 using CyviTia.ACalWinFormLib.Logic;
 using System.Drawing;
+using Syncfusion.Windows.Forms.Tools;
 
 namespace CyviTia.ACalWinFormLib.Forms
 {

@@ -66,7 +66,6 @@ namespace CyviTia.ACalWinFormLib.Logic
             HowToSetUpResourceCalendar,
             WhatIsATemplate,
             TemplateListView,
-            ReadPdfInSumatra,
             None            
         }
 
@@ -95,8 +94,8 @@ namespace CyviTia.ACalWinFormLib.Logic
         public static string WebPageUrl(ACalWebPage page)
         {
             // Stays empty for topics with no case, such as None, DeleteAppointments, Printing and
-            // SetupOverview's neighbours without a mapping; Process.Start then throws and the
-            // error goes to the handler rather than opening anything.
+            // SetupOverview's neighbours without a mapping; Process.Start in ShowWebPage then throws
+            // and the error goes to the handler rather than opening anything.
             string strUrl = string.Empty;
             // Several topics share a page: ManagingMultipleCalendars and MmcOverview both open the
             // multiple-calendars overview, and WhatsOnTheRibbon and WhatsOnTheToolbar both open
@@ -243,9 +242,6 @@ namespace CyviTia.ACalWinFormLib.Logic
                     break;
                 case ACalWebPage.TemplateListView:
                     strUrl = "http://www.help-site.example/acal-template-list-view/";
-                    break;
-                case ACalWebPage.ReadPdfInSumatra:
-                    strUrl = "http://www.help-site.example/acal-reading-pdf-files-in-sumatra/";
                     break;
             }
             return strUrl;

@@ -2,6 +2,9 @@ namespace CyviTia.ACalWinFormLib.Logic
 {
     using System.Text;
     using System.Windows.Forms;
+    using CyviTia.ACalWinFormLib.Classes;
+    using CyviTia.ACalWinFormLib.Forms;
+    using Microsoft.Office.Interop.Outlook;
     using CyviTia.AddinUtils;
   
     /// <summary>
