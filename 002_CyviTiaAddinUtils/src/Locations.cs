@@ -153,9 +153,10 @@ namespace CyviTia.AddinUtils
 
       string returnString = path.ToString();
       // A second character other than ':' means the path has no drive letter. It is treated as a
-      // network path and given a leading "//" or "/", which is then turned into backslashes.
+      // network path and given a leading "//" or "/", which is then turned into backslashes;
+      // a path rooted at "/" on a system whose folders are separated by "/" is kept as it is.
       // Substring throws if the rebuilt path is shorter than two characters.
-      if (returnString.ToString().Substring(1, 1) != ":")
+      if (returnString.ToString().Substring(1, 1) != ":" && !(returnString.StartsWith("/") && Path.DirectorySeparatorChar == '/'))
       {
         if (returnString.StartsWith(@"//"))
         {

@@ -60,13 +60,20 @@ namespace ACalHost
             ResumeLayout();
         }
 
+        // Outlook's windows come back once the add-in's call returns, also after a dialog that ended with Hide().
+        private void Done()
+        {
+            foreach (Form f in Application.OpenForms) if (!f.Enabled) f.Enabled = true;
+            Clicked?.Invoke();
+        }
+
         private Control ControlFor(ADXRibbonComponent c)
         {
             switch (c)
             {
                 case ADXRibbonCheckBox box:
                     var check = new CheckBox { Text = box.Caption, Checked = box.Pressed, Enabled = box.Enabled, AutoSize = true, AutoCheck = false };
-                    check.Click += (s, e) => { box.PerformClick(context); Clicked?.Invoke(); };
+                    check.Click += (s, e) => { box.PerformClick(context); Done(); };
                     return check;
                 case ADXRibbonClickable button:
                     var image = button.GetImage();
@@ -75,7 +82,7 @@ namespace ACalHost
                     var b = new Button { Text = text, Image = image, Enabled = button.Enabled, AutoSize = true,
                                          TextImageRelation = TextImageRelation.ImageAboveText, Tag = button };
                     if (button.ToggleButton && button.Pressed) b.BackColor = SystemColors.Highlight;
-                    b.Click += (s, e) => { button.PerformClick(context); Clicked?.Invoke(); };
+                    b.Click += (s, e) => { button.PerformClick(context); Done(); };
                     return b;
                 case ADXRibbonMenu menu:
                     var m = new Button { Text = menu.Caption + " \u25BE", AutoSize = true };
@@ -83,7 +90,7 @@ namespace ACalHost
                     foreach (var item in menu.Controls.Where(x => x.Visible))
                     {
                         if (item is ADXRibbonMenuSeparator) strip.Items.Add(new ToolStripSeparator());
-                        else if (item is ADXRibbonClickable click) strip.Items.Add(item.Caption, item.GetImage(), (s, e) => { click.PerformClick(context); Clicked?.Invoke(); });
+                        else if (item is ADXRibbonClickable click) strip.Items.Add(item.Caption, item.GetImage(), (s, e) => { click.PerformClick(context); Done(); });
                     }
                     m.Click += (s, e) => strip.Show(m, new Point(0, m.Height));
                     return m;

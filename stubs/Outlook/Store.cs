@@ -145,31 +145,26 @@ namespace Microsoft.Office.Interop.Outlook
             finally { loading = false; }
         }
 
-        // Every change is written at once, unless writes would take over a tenth of the time (a big store
-        // changed in a loop): then they are joined and done when the message loop is next idle, at a later
-        // change, when another Application opens the store, on Quit, or at process exit.
+        // Every change is written at once, as Outlook's store keeps it.
         static readonly List<Application> Open = new List<Application>();
         static Application() { AppDomain.CurrentDomain.ProcessExit += (s, e) => { lock (Open) foreach (var a in Open) a.Flush(); }; }
-        DateTime lastWrite; TimeSpan lastCost; bool dirty, posted;
+        bool dirty;
         internal void SaveStore()
         {
             if (loading) return;
             dirty = true;
-            if (DateTime.UtcNow - lastWrite >= TimeSpan.FromTicks(lastCost.Ticks * 10)) { Flush(); return; }
-            if (!posted && System.Windows.Forms.Application.MessageLoop) { posted = true; Post(() => { posted = false; Flush(); }); }
+            Flush();
         }
         internal void Flush()
         {
             if (!dirty) return;
             dirty = false;
-            var started = DateTime.UtcNow;
             var doc = new XDocument(new XElement("store", Root.ToXml(), PublicRoot.ToXml(),
                 CategoryList.Select(c => new XElement("category", new XAttribute("name", c.Name), new XAttribute("color", (int)c.Color)))));
             var tmp = StoreFile + ".tmp";
             doc.Save(tmp);
             File.Copy(tmp, StoreFile, true);
             File.Delete(tmp);
-            lastWrite = DateTime.UtcNow; lastCost = lastWrite - started;
         }
 
         // Reading and writing the properties marked [S] on items and views.
@@ -376,7 +371,7 @@ namespace Microsoft.Office.Interop.Outlook
             write?.Invoke(ref cancel);
             if (cancel) return;
             LastModificationTime = DateTime.Now;
-            if (Folder == null) { Id = Id ?? Application.NewId(); Folder = Target; App.SaveStore(); Folder.Added(this); }
+            if (Folder == null) { Id = Id ?? Application.NewId(); Folder = Target; Folder.Added(this); App.SaveStore(); }
             else { App.SaveStore(); Folder.Version++; Folder.ItemChangeH?.Invoke(this); }
         }
 
