@@ -174,10 +174,10 @@ namespace WinFormLib.Tests
         }
 
         const string Kj = "<TimetableData><Structures><StandardPeriodList><StandardPeriod><PeriodIndex>1</PeriodIndex><ShortName>Period 1</ShortName></StandardPeriod></StandardPeriodList>"
-            + "<TTDayList><TTDay><TTDayId>1</TTDayId><ShortName>Day 1</ShortName></TTDay></TTDayList><TeachingGroupList><TeachingGroup><RefId>Year07A</RefId><ShortName>7A</ShortName></TeachingGroup></TeachingGroupList>"
-            + "<TTTeacherList><TTTeacher><RefId>Staff001</RefId><Code>ABC</Code></TTTeacher><TTTeacher><RefId>Staff002</RefId><Code>DEF</Code></TTTeacher></TTTeacherList>"
-            + "<TTRoomList><TTRoom><Code>Room01</Code></TTRoom><TTRoom><Code>Room02</Code></TTRoom></TTRoomList></Structures><LessonList><Lesson><RefId>General001</RefId><TTDayId>1</TTDayId>"
-            + "<PeriodIndex>1</PeriodIndex><TeachingGroupRefId>Year07A</TeachingGroupRefId><TTTeacherRefId>Staff001</TTTeacherRefId><TTRoomRefId>Room01</TTRoomRefId></Lesson></LessonList></TimetableData>";
+            + "<TTDayList><TTDay><TTDayId>1</TTDayId><ShortName>Day 1</ShortName></TTDay></TTDayList><TeachingGroupList><TeachingGroup RefId=\"Year07A\"><ShortName>7A</ShortName></TeachingGroup></TeachingGroupList>"
+            + "<TTTeacherList><TTTeacher RefId=\"Staff001\"><Code>ABC</Code></TTTeacher><TTTeacher RefId=\"Staff002\"><Code>DEF</Code></TTTeacher></TTTeacherList>"
+            + "<TTRoomList><TTRoom RefId=\"R1\"><Code>Room01</Code></TTRoom><TTRoom RefId=\"R2\"><Code>Room02</Code></TTRoom></TTRoomList></Structures><LessonList><Lesson><RefId>General001</RefId><TTDayId>1</TTDayId>"
+            + "<PeriodIndex>1</PeriodIndex><TeachingGroupRefId>Year07A</TeachingGroupRefId><TTTeacherRefId>Staff001</TTTeacherRefId><TTRoomRefId>R1</TTRoomRefId></Lesson></LessonList></TimetableData>";
         const string SimsOne = "<Timetables><TimetableData><Comment><ResourceName>Timetable - Ann Lee</ResourceName></Comment><TableHeader><ColumnHeader>{0}</ColumnHeader></TableHeader>"
             + "<TableRow><CellData>{1}</CellData><CellData><CellRow>10A/Ma</CellRow><CellRow>M1</CellRow></CellData>{2}</TableRow></TimetableData></Timetables>";
 
@@ -189,7 +189,7 @@ namespace WinFormLib.Tests
         [InlineData("KJ", "", "kj.xml", Kj, "", "1:ABC|1(Day 1):Period 1|7A|Room01")]
         [InlineData("Tabulex", "", "tab.csv", "Teacher;GroupType;Group;Weeknr;Day;Lesson;Starthour;startminute;EndHour;EndMinute;Length;Subject;Room\nLee, Mrs;Class;AL;12;1;2;8;30;9;15;45;Ma;M1", "", "1:AL|8:30|12-1|2")]
         [InlineData("Engage", "", "eng.csv", "engage", "", "1:AL|Day3: Session 04|7A Ma|Lab")]
-        [InlineData("Other", "CSVOneLinePerLesson", "les.csv", "CHK,Period,Class,Room,Teacher\nx,Mon:1,7A,M1,AL", "Period,Class,Room,Teacher", "1:AL|Mon:1|7A|M1")]
+        [InlineData("Other", "CSVOneLinePerLesson", "les.csv", "Teacher,Period,Class,Room\nAL,Mon:1,7A,M1", "Period,Class,Room,Teacher", "1:AL|Mon:1|7A|M1")]
         [InlineData("Other", "CSVOneLinePerMemberOfStaff", "per.csv", "Code,Name,Mon:1,Mon:2\nAL,Ann,7A Ma M1,", "0,2", "2:AL|Mon:1|7A|M1")]
         [InlineData("Other", "XML", "gen.xml", "<L><Lesson><P>Mon:1</P><C>7A</C><R>M1</R><T>AL</T></Lesson></L>", "L\\Lesson\\P,L\\Lesson\\C,L\\Lesson\\R,L\\Lesson\\T", "1:AL|Mon:1|7A|M1")]
         [InlineData("Other", "XML", "TBTR1.xml", "<TBTR><LESSON PERIOD=\"Mon:1\" CLASS=\"7A\" ROOM=\"M1\" TCHR=\"AL\"/></TBTR>", "PERIOD,CLASS,ROOM,TCHR", "1:AL|Mon:1|7A|M1")]
@@ -222,7 +222,7 @@ namespace WinFormLib.Tests
         [InlineData("SIMS", "", "new.xml", "sims", "Mrs Ann Lee|Mon:1|10A/Ma|M1;Mrs Ann Lee|Mon:2|11B/Ma|M2",
             "Mr Bob Hart|Mon:1|Create;Mrs Ann Lee|Mon:1|Change;Mrs Ann Lee|Mon:2|Delete")]
         [InlineData("KJ", "", "new.xml", Kj, "ABC|1(Day 1):Period 1|7B|Room01", "ABC|1(Day 1):Period 1|Change")]
-        [InlineData("Other", "CSVOneLinePerLesson", "new.csv", "CHK,Period,Class,Room,Teacher\nx,Mon:1,7A,M9,AL\nx,Mon:2,9C,M2,AL\nx,Mon:3,7A,M1,AL",
+        [InlineData("Other", "CSVOneLinePerLesson", "new.csv", "Teacher,Period,Class,Room\nAL,Mon:1,7A,M9\nAL,Mon:2,9C,M2\nAL,Mon:3,7A,M1",
             "AL|Mon:1|7A|M1;AL|Mon:2|8B|M2", "AL|Mon:1|Change;AL|Mon:2|Change;AL|Mon:3|Create")]
         public void UpdateRoute_ComparesNewTimetableWithHeldOne(string from, string layout, string name, string content, string held, string expected)
         {

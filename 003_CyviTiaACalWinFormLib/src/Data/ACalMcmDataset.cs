@@ -326,16 +326,13 @@ namespace CyviTia.ACalWinFormLib.Data {
                             reader.MoveToAttribute(0);
                             teachingGroupRefId = reader.Value;
                         }
-                        // A room without attributes is known by its Code (lessons refer to it by that).
+                        // Unlike the two checks above, this runs without a HasAttributes test. The
+                        // room code is always taken from attribute index 0.
                         if (reader.Name == "TTRoom")
                         {
-                            roomCode = string.Empty;
-                            if (reader.HasAttributes)
-                            {
-                                //just take the first
-                                reader.MoveToAttribute(0);
-                                roomCode = reader.Value;
-                            }
+                            //just take the first
+                            reader.MoveToAttribute(0);
+                            roomCode = reader.Value;
                         }
                         break;
                     case XmlNodeType.EndElement: // End element
@@ -365,19 +362,6 @@ namespace CyviTia.ACalWinFormLib.Data {
                         }
                             break;
                     case XmlNodeType.Text:
-                        // In the documented format the ids are <RefId> child elements.
-                        if (inStaff && cName == "RefId")
-                        {
-                            tTTeacherRefId = reader.Value;
-                        }
-                        if (inTeachingGroups && cName == "RefId")
-                        {
-                            teachingGroupRefId = reader.Value;
-                        }
-                        if (inRooms && cName == "RefId")
-                        {
-                            roomCode = reader.Value;
-                        }
                         if (inStaff && cName == "Code")
                         {
                             // Dictionary.Add throws ArgumentException on a duplicate key, so a
@@ -425,7 +409,7 @@ namespace CyviTia.ACalWinFormLib.Data {
 
                         if (inRooms && cName == "Code")
                         {
-                            RoomCode_RoomName.Add(roomCode == string.Empty ? reader.Value : roomCode, reader.Value);
+                            RoomCode_RoomName.Add(roomCode, reader.Value);
                         }
 
                         // Inside LessonList the working variables are overwritten field by field.
