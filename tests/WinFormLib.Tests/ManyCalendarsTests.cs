@@ -233,9 +233,10 @@ namespace WinFormLib.Tests
             Wizard(f =>
             {
                 ACalData.MMCDataset.TaskSettings[0].ImportFrom = from;
-                ACalData.MMCDataset.SaveTimetableMappings(file, Path.GetExtension(file).TrimStart('.'));
+                ACalData.MMCDataset.SaveTimetableMappings("held" + Path.GetExtension(file), Path.GetExtension(file).TrimStart('.'));
                 var m = ACalData.MMCDataset.TimetableMappings[0];
                 m.FiledMappedToFullSessionName = "Period"; m.FieldMappedToSubject = "Class"; m.FieldMappedToLocation = "Room"; m.FieldMappedtoTeacher = "Teacher";
+                Located(f, file, true, "TTUpdateLocateFile");
                 if (layout != "") Set(f, "timetableImportLayout", Enum.Parse(Get(f, "timetableImportLayout").GetType(), layout));
                 foreach (string[] h in held.Split(';').Select(r => r.Split('|')))
                 {
@@ -278,7 +279,8 @@ namespace WinFormLib.Tests
         [InlineData("", "MEETING", false, "P1: 10A/Ma@09-07;P1: 10A/Ma@10-05;P2: 11B/Ma@09-07;Staff meeting@09-08")]
         [InlineData("", "MEETING", true, "P1: 10A/Ma@09-07;P1: 10A/Ma@10-05;P2: 11B/Ma@09-07")]
         [InlineData("My Timetable 2026-2027", "11B", false, "P1: 10A/Ma@09-07;P1: 10A/Ma@10-05;Staff meeting@09-08")]
-        public void DeleteRoute_FiltersWhatIsDeleted(string category, string text, bool ignoreCase, string left)
+        [InlineData("My Timetable 2026-2027", "", false, "P1: 10A/Ma@10-05;Staff meeting@09-08", "Deploy via email")]
+        public void DeleteRoute_FiltersWhatIsDeleted(string category, string text, bool ignoreCase, string left, string deployedBy = "Deploy to Exchange")
         {
             var svc = new Microsoft.Exchange.WebServices.Data.ExchangeService { Url = new Uri("https://localhost/EWS/Exchange.asmx"),
                 ImpersonatedUserId = new Microsoft.Exchange.WebServices.Data.ImpersonatedUserId(Microsoft.Exchange.WebServices.Data.ConnectingIdType.SmtpAddress, "ann@school.example") };
@@ -291,7 +293,7 @@ namespace WinFormLib.Tests
             var st = ACalData.MMCDataset.Staff.NewStaffRow(); st.Email = "ann@school.example"; st.StaffCode = "AL"; st.Selected = true;
             ACalData.MMCDataset.Staff.AddStaffRow(st);
             ACalData.MMCDataset.StaffMappings.AddStaffMappingsRow(ACalData.MMCDataset.StaffMappings.NewStaffMappingsRow());
-            ACalData.MMCDataset.TaskSettings[0].DeploymentMethod = "Deploy to Exchange";
+            ACalData.MMCDataset.TaskSettings[0].DeploymentMethod = deployedBy;
             ACalData.MMCDataset.SaveACalManagerDataset();
             MMC.SelectedActionMode = MMC.ActionMode.Delete;
             Wizard(f =>

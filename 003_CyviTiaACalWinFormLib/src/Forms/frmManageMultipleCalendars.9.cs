@@ -25,8 +25,18 @@ namespace CyviTia.ACalWinFormLib.Forms
         private void CopyTimetableDataFileToDataFolderAndRememberDetails()
         {
             string newFileName = FileMovedToACalDataFolder(openFileDialog1.FileName, true);
-            // The extension passed here is empty for anything other than csv or xml.
-            MMCDataset.SaveTimetableMappings(newFileName, FileExtentionFromfileName(newFileName));
+            // The update route shows no mapping page, so there the mappings of the held timetable
+            // are kept and only the file is changed.
+            if (MMC.SelectedActionMode == MMC.ActionMode.UpdateTT && MMCDataset.TimetableMappings.Count > 0)
+            {
+                MMCDataset.TimetableMappings[0].FileName = newFileName;
+                MMCDataset.TimetableMappings[0].Format = FileExtentionFromfileName(newFileName);
+            }
+            else
+            {
+                // The extension passed here is empty for anything other than csv or xml.
+                MMCDataset.SaveTimetableMappings(newFileName, FileExtentionFromfileName(newFileName));
+            }
             timetableMappingsBindingSource.DataSource = MMCDataset.TimetableMappings;
         }
 

@@ -603,6 +603,8 @@ namespace CyviTia.ACalWinFormLib.Forms
                     break;
                 case WizardStep.ConfirmDeletion:
                     nextStep = NextStepInSelectingDeploymentMethod();
+                    // E-mail cannot delete: after an e-mail deployment deleting connects to Exchange.
+                    if (nextStep == WizardStep.DeployByEmail) { nextStep = NextStepInSequenceForConnectingToExchange(); }
                     break;
                 case WizardStep.ConnectToOffice365:
                     nextStep = WizardStep.DeleteFromExchange;
