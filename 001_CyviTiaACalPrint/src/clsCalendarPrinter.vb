@@ -12,8 +12,14 @@ Public Class clsCalendarPrinter
         ShowPreview(frmPrint.DateRangeType.Day, frmPrint.PrintoutType.DayWithSessions)
     End Sub
 
+    ''' <summary>
+    ''' The week opens with its sessions, titled with the week's start: a List mode is titled with term dates,
+    ''' which a week has none of. ListWeek is set first for the week's usage action, which WeekWithSessions keeps.
+    ''' </summary>
     Public Sub ShowPrintWeekPreview()
-        ShowPreview(frmPrint.DateRangeType.Week, frmPrint.PrintoutType.ListWeek)
+        Dim frm As frmPrint = NewPrintForm(frmPrint.DateRangeType.Week, frmPrint.PrintoutType.ListWeek, SelectedDateInCalendar())
+        frm.PrintMode = frmPrint.PrintoutType.WeekWithSessions
+        frm.Show()
     End Sub
 
     ''' <summary>

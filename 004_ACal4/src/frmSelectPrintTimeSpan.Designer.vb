@@ -152,7 +152,7 @@ Partial Class frmSelectPrintTimeSpan
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoSize = True
-        Me.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowOnly
         Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(415, 349)
         Me.Controls.Add(Me.Panel1)

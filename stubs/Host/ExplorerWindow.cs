@@ -20,6 +20,8 @@ namespace ACalHost
         private readonly Panel content = new Panel { Dock = DockStyle.Fill };
         private readonly ListView list = new ListView { Dock = DockStyle.Fill, View = View.Details, FullRowSelect = true };
         private readonly ComboBox views = new ComboBox { DropDownStyle = ComboBoxStyle.DropDownList, Width = 200 };
+        private readonly Label dayLabel = new Label { Text = "Day:", AutoSize = true, Padding = new Padding(0, 6, 0, 0) };
+        private readonly DateTimePicker day = new DateTimePicker { Width = 220 };
         private readonly ContextMenuStrip itemMenu = new ContextMenuStrip();
         private ACal4.AddinModule module;
         private string treeShape = "";
@@ -33,6 +35,7 @@ namespace ACalHost
             var bar = new FlowLayoutPanel { Dock = DockStyle.Top, Height = 30 };
             bar.Controls.Add(new Label { Text = "View:", AutoSize = true, Padding = new Padding(0, 6, 0, 0) });
             bar.Controls.Add(views);
+            bar.Controls.Add(dayLabel); bar.Controls.Add(day);
             content.Controls.Add(list);
             Controls.Add(content); Controls.Add(new Splitter { Dock = DockStyle.Left }); Controls.Add(tree); Controls.Add(bar);
             list.ContextMenuStrip = itemMenu;
@@ -40,6 +43,8 @@ namespace ACalHost
             tree.AfterSelect += (s, e) => { if (!filling && e.Node.Tag is Outlook.MAPIFolder f && f != explorer.CurrentFolder) explorer.CurrentFolder = f; };
             views.SelectedIndexChanged += (s, e) => { if (!filling && views.SelectedItem is string v) explorer.CurrentView = v; };
             list.SelectedIndexChanged += (s, e) => { if (!filling) Select(); };
+            // Picking a day selects it in the calendar view, as clicking a day's time slot does in Outlook.
+            day.ValueChanged += (s, e) => { if (!filling && explorer.CurrentView is Outlook.CalendarView v) v.SelectedStartTime = day.Value.Date; };
             list.DoubleClick += (s, e) => { foreach (ListViewItem i in list.SelectedItems) ((dynamic)i.Tag).Display(); };
             itemMenu.Opening += (s, e) => e.Cancel = !FillItemMenu();
             explorer.FolderSwitch += () => ShowFolder();
@@ -89,6 +94,9 @@ namespace ACalHost
                 if (current == null) return;
                 foreach (Outlook.View v in current.Views) views.Items.Add(v.Name);
                 views.SelectedItem = ((Outlook.View)current.CurrentView)?.Name;
+                var calendarView = current.CurrentView as Outlook.CalendarView;
+                dayLabel.Visible = day.Visible = calendarView != null;
+                if (calendarView != null) day.Value = calendarView.SelectedStartTime.Date;
                 FillItems(current);
             }
             finally { filling = false; }
@@ -154,6 +162,12 @@ namespace ACalHost
             var selected = list.SelectedItems.Cast<ListViewItem>().Select(i => i.Tag).ToList();
             foreach (var old in explorer.Selection.Cast<object>().Where(o => !selected.Contains(o)).ToList()) explorer.RemoveFromSelection(old);
             foreach (var item in selected) explorer.AddToSelection(item);
+            // Selecting an appointment in a calendar view selects its start, as in Outlook; the day shown follows.
+            if (explorer.CurrentView is Outlook.CalendarView v && selected.OfType<Outlook.AppointmentItem>().FirstOrDefault() is Outlook.AppointmentItem a)
+            {
+                v.SelectedStartTime = a.Start;
+                filling = true; day.Value = a.Start.Date; filling = false;
+            }
         }
 
         /// <summary>The add-in's ribbon context menu for calendar items, when a calendar item is right-clicked.</summary>

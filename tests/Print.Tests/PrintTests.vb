@@ -124,6 +124,14 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub WeekPreviewIsTitledWithTheWeeksStart()
+        Preview(New Date(2026, 9, 9), Sub(p) p.ShowPrintWeekPreview())
+
+        Dim frm = System.Windows.Forms.Application.OpenForms.OfType(Of frmPrint).Single
+        Assert.Equal("Academic Calendar: Selected week begins on " & New Date(2026, 9, 7).ToLongDateString, frm.Text)
+    End Sub
+
+    <Fact>
     Public Sub TermPreviewNumbersTheWeeksOfTheTermHoldingTheSelectedDate()
         Dim ds = Preview(New Date(2026, 9, 10), Sub(p) p.ShowPrintTermPreview())
 
