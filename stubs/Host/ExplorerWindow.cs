@@ -45,6 +45,7 @@ namespace ACalHost
             list.SelectedIndexChanged += (s, e) => { if (!filling) Select(); };
             // Picking a day selects it in the calendar view, as clicking a day's time slot does in Outlook.
             day.ValueChanged += (s, e) => { if (!filling && explorer.CurrentView is Outlook.CalendarView v) v.SelectedStartTime = day.Value.Date; };
+            day.MouseDown += (s, e) => day.Focus(); // back from another window, a click gives the picker the keyboard again
             list.DoubleClick += (s, e) => { foreach (ListViewItem i in list.SelectedItems) ((dynamic)i.Tag).Display(); };
             itemMenu.Opening += (s, e) => e.Cancel = !FillItemMenu();
             explorer.FolderSwitch += () => ShowFolder();
