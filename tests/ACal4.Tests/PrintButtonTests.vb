@@ -13,7 +13,7 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 Public Class PrintButtonTests
     <Theory>
     <InlineData("AdxRibbonButtonPrint", "optDay", frmPrint.PrintoutType.DayWithSessions, "20260910", "20260910")>
-    <InlineData("AdxRibbonButtonPrint5", "optWeek", frmPrint.PrintoutType.ListWeek, "20260907", "20260913")>
+    <InlineData("AdxRibbonButtonPrint5", "optWeek", frmPrint.PrintoutType.WeekWithSessions, "20260907", "20260913")>
     <InlineData("AdxRibbonButtonPrint5c", "optTerm", frmPrint.PrintoutType.ListTerm, "20260902", "20260918")>
     Public Sub PrintButtonOpensThePreviewChosenForTheSelectedDate(button As String, span As String, mode As frmPrint.PrintoutType, first As String, last As String)
         Dim app As New Outlook.Application()
