@@ -77,6 +77,8 @@ namespace CyviTia.AddinUtils
             }
         }
         public static bool WebCallReturned { get => webCallReturned; set => webCallReturned = value; }
+        /// <summary>Raised when the schools service answers the ACal status call, which records the environment details.</summary>
+        public static event EventHandler EnvironmentDetailsRecorded;
 
         public static bool RenewalDue
         {
@@ -390,6 +392,7 @@ namespace CyviTia.AddinUtils
         {
             if (args.Error == null)
             {
+                EnvironmentDetailsRecorded?.Invoke(null, EventArgs.Empty);
                 unencryptedLicence = args.Result;
                 AfterCallbackWithLIcence();
             }

@@ -27,16 +27,21 @@ Friend Module VersionChecking
             End If
             If Not My.Settings.VersionDetailsHaveBeenRecordedOnWeb Then
                 ' The licence status call sends the add-in, Outlook and Windows versions with it.
-                ' A licence in the reply is stored as a registry licence.
+                ' A licence in the reply is stored as a registry licence. Only an answer marks the
+                ' details as recorded, so a refused call is tried again at the next start.
+                AddHandler Licence.EnvironmentDetailsRecorded, AddressOf VersionDetailsRecordedOnWeb
                 Licence.GetLicenceFromWeb(Licence.AppToLicence.ACal, Info.UsersSMTPAddress, Licence.LicenceDeliveryMethod.Registry)
-                My.Settings.VersionDetailsHaveBeenRecordedOnWeb = True
-                My.Settings.Save()
             End If
         Catch ex As System.Configuration.ConfigurationErrorsException
             Settings.RestartRequired = ErrorHandler.HandlingConfigErrorRequiresRestart(ex)
         Catch ex As Exception
             ErrorHandler.Handle(ex, "VersionChecking.WhenVersionChanges", "")
         End Try
+    End Sub
+
+    Private Sub VersionDetailsRecordedOnWeb(ByVal sender As Object, ByVal e As EventArgs)
+        My.Settings.VersionDetailsHaveBeenRecordedOnWeb = True
+        My.Settings.Save()
     End Sub
 
     ''' <summary>

@@ -119,7 +119,7 @@ Friend Module Views
 
     Friend Sub ShowCategoryTableView()
         Try
-            If Not OLUtils.CurrentFolderIsForCalendar() OrElse CurrentCalendarFolder.OutlookFolder Is Nothing Then
+            If Not OLUtils.CurrentFolderIsForCalendar() OrElse OLUtils.CurrentFolderName() = ACalStrings.TemplateFolderName OrElse CurrentCalendarFolder.OutlookFolder Is Nothing Then
                 ShowCurrentCalendar()
             End If
             CurrentCalendarFolder.ApplyCategoryTableview()

@@ -32,12 +32,10 @@ Public Class frmSendData
         Else
             lblUserName.Text = AddinUtils.Info.OutlookUserName & " has sent you calendar details for"
             LoadDataAndRefreshCheckBoxes()
-            If selectedMode = Mode.ManageManyCalendars Then
-                ' This runs after LoadDataAndRefreshCheckBoxes. Setting Checked raises the
-                ' CheckedChanged handlers, which write the same values back to TaskSettings(0) and
-                ' rebuild lblUserName.
-                PopulateCheckBoxes()
-            End If
+            ' This runs after LoadDataAndRefreshCheckBoxes. Setting Checked raises the
+            ' CheckedChanged handlers, which write the same values back to TaskSettings(0) and
+            ' rebuild lblUserName.
+            PopulateCheckBoxes()
         End If
 
 
