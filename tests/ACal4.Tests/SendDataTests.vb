@@ -20,6 +20,8 @@ Public Class SendDataTests
     Private ReadOnly said As New List(Of String)
     Private reply As DialogResult = DialogResult.Yes
     Private mailBody As String
+    Private termDatesTicked As Boolean = True
+    Private ReadOnly tickedOnOpening As New List(Of String)
 
     Public Sub New()
         ' A store of this test's own, so the Inbox and calendar start empty.
@@ -65,14 +67,16 @@ Public Class SendDataTests
     End Sub
 
     ''' <summary>
-    ''' Answers frmSendData (message, both boxes ticked), the mail window (addressed to the user, the body
-    ''' replaced by mailBody when given, sent) and frmReceivingData (reply).
+    ''' Answers frmSendData (message, Events and, unless termDatesTicked is False, Term Dates ticked; the
+    ''' ticks it opened with are kept), the mail window (addressed to the user, the body replaced by mailBody
+    ''' when given, sent) and frmReceivingData (reply).
     ''' </summary>
     Private Sub Answer(f As Form)
         Select Case f.GetType().Name
             Case "frmSendData"
                 f.Controls.Find("txtSenderMessage", True)(0).Text = "Our dates for next year"
-                CType(f.Controls.Find("chkTermDates", True)(0), CheckBox).Checked = True
+                tickedOnOpening.Add($"{CType(f.Controls.Find("chkTermDates", True)(0), CheckBox).Checked} {CType(f.Controls.Find("chkEvents", True)(0), CheckBox).Checked}")
+                CType(f.Controls.Find("chkTermDates", True)(0), CheckBox).Checked = termDatesTicked
                 CType(f.Controls.Find("chkEvents", True)(0), CheckBox).Checked = True
                 Press(f, "btnOK")
             Case "InspectorForm"
@@ -145,6 +149,18 @@ Public Class SendDataTests
                       "24/09 Open evening [Events 2026-2027]"}, Calendar())
         Assert.Contains(said, Function(s) s.StartsWith("Academic Calendar: 3 new items were entered."))
         Assert.Equal(0, Folder(Outlook.OlDefaultFolders.olFolderInbox).Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ASecondSendShowsTheLastTicksAndWithOnlyEventsTickedSaysAndSendsEventsOnly()
+        SendThenReceive(Sub() ACalHost.AddinStart.Click([module], "AdxRibbonButtonSendDataToColleage"))
+        termDatesTicked = False
+        reply = DialogResult.No
+        SendThenReceive(Sub() ACalHost.AddinStart.Click([module], "AdxRibbonButtonSendDataToColleage"))
+
+        Assert.Equal("True True", tickedOnOpening.Last())
+        Assert.Equal("Data for Academic Calendar:  Events", Folder(Outlook.OlDefaultFolders.olFolderSentMail).Items(2).Subject)
+        Assert.StartsWith("Received: Teacher has sent you calendar details of   Events, with", said.Last(Function(s) s.StartsWith("Received")))
     End Sub
 
     <Fact>

@@ -1356,8 +1356,8 @@ namespace CyviTia.ACalWinFormLib.Data {
         public string SelectedItmesAsString()
         {
             System.Text.StringBuilder sb = new System.Text.StringBuilder();
-            // Because of this leading space, sb.Length is always greater than zero, so the length
-            // checks below are always true.
+            // Because of this leading space, an item is already listed only when sb.Length is
+            // greater than one.
             sb.Append(" ");
             if (TaskSettings[0].TermDates)
             {
@@ -1365,7 +1365,7 @@ namespace CyviTia.ACalWinFormLib.Data {
             }
             if (TaskSettings[0].Events)
             {
-                if (sb.Length > 0)
+                if (sb.Length > 1)
                 {
                     // With timetables also selected, a comma separates Events from the item that
                     // follows. Otherwise " and " is used.
@@ -1382,7 +1382,7 @@ namespace CyviTia.ACalWinFormLib.Data {
             }
             if (TaskSettings[0].IndividualTimetables)
             {
-                if (sb.Length > 0)
+                if (sb.Length > 1)
                 {
                     // This branch only runs when IndividualTimetables is true, so " and " is
                     // always the separator appended before "Timetable details".
