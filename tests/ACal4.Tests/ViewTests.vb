@@ -91,6 +91,17 @@ Public Class ViewTests
     End Sub
 
     <Fact>
+    Public Sub ByCategoryFromTheTemplateFolderShowsTheCalendarsCategoryView()
+        Dim explorer = app.ActiveExplorer()
+        AddinOnStandIn.RunAnswering(Sub() ACalHost.AddinStart.Click(m, "AdxRibbonButtonTemplateList2"), Function(s) DialogResult.Yes)
+        Assert.Equal("AcademicCalendarTemplates", explorer.CurrentFolder.Name)
+
+        Click("AdxRibbonButtonByCategory2")
+        Assert.Same(app.Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderCalendar), explorer.CurrentFolder)
+        Assert.Equal("CategoryListView", explorer.CurrentView.Name)
+    End Sub
+
+    <Fact>
     Public Sub OpenedInTheFirstTermItShowsOnlyThatTermsRows()
         ' The second term now starts after today, so today is in the first term, whose tab is selected from the start.
         ACalData.BasicData.Terms(1).StartDate = Date.Today.AddDays(30) : ACalData.BasicData.Terms(1).EndDate = Date.Today.AddDays(60)
