@@ -127,4 +127,17 @@ Public Class StartTests
             AddinOnStandIn.Stop(m, app)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub AVersionRecordTheServiceRefusedIsLeftToBeTriedAtTheNextStart()
+        AddinSettings().VersionDetailsHaveBeenRecordedOnWeb = False
+        AddinSettings().Save()
+        Dim app As New Outlook.Application()
+        Dim m = AddinOnStandIn.Start(app)
+        Try
+            Assert.False(AddinSettings().VersionDetailsHaveBeenRecordedOnWeb)
+        Finally
+            AddinOnStandIn.Stop(m, app)
+        End Try
+    End Sub
 End Class
