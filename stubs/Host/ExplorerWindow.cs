@@ -163,7 +163,7 @@ namespace ACalHost
             if (module == null || list.SelectedItems.Count == 0 || explorer.CurrentFolder.DefaultItemType != Outlook.OlItemType.olAppointmentItem) return false;
             foreach (var menu in module.GetRibbonContextMenus("Outlook.Explorer.ContextMenuCalendarItem"))
                 foreach (var c in menu.Controls.OfType<ADXRibbonClickable>().Where(c => c.Visible))
-                    itemMenu.Items.Add(c.Caption, c.GetImage(), (s, e) => c.PerformClick(explorer.Selection));
+                    itemMenu.Items.Add(c.Caption, c.GetImage(), (s, e) => { c.PerformClick(explorer.Selection); RibbonBar.EnableWindows(); ShowFolder(); });
             return itemMenu.Items.Count > 0;
         }
 

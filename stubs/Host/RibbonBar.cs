@@ -5,6 +5,7 @@ using System.Drawing;
 using System.Linq;
 using System.Windows.Forms;
 using AddinExpress.MSO;
+using Outlook = Microsoft.Office.Interop.Outlook;
 
 namespace ACalHost
 {
@@ -63,8 +64,20 @@ namespace ACalHost
         // Outlook's windows come back once the add-in's call returns, also after a dialog that ended with Hide().
         private void Done()
         {
-            foreach (Form f in Application.OpenForms) if (!f.Enabled) f.Enabled = true;
+            EnableWindows();
             Clicked?.Invoke();
+        }
+
+        internal static void EnableWindows()
+        {
+            foreach (Form f in Application.OpenForms) if (!f.Enabled) f.Enabled = true;
+        }
+
+        // A built-in Office control (IdMso) runs Outlook's own command on the item window, not the add-in's OnClick.
+        private void Run(ADXRibbonClickable button)
+        {
+            if (button.IdMso != "" && context is Outlook.Inspector inspector) inspector.CommandBars.ExecuteMso(button.IdMso);
+            else button.PerformClick(context);
         }
 
         private Control ControlFor(ADXRibbonComponent c)
@@ -82,7 +95,7 @@ namespace ACalHost
                     var b = new Button { Text = text, Image = image, Enabled = button.Enabled, AutoSize = true,
                                          TextImageRelation = TextImageRelation.ImageAboveText, Tag = button };
                     if (button.ToggleButton && button.Pressed) b.BackColor = SystemColors.Highlight;
-                    b.Click += (s, e) => { button.PerformClick(context); Done(); };
+                    b.Click += (s, e) => { Run(button); Done(); };
                     return b;
                 case ADXRibbonMenu menu:
                     var m = new Button { Text = menu.Caption + " \u25BE", AutoSize = true };

@@ -6,6 +6,13 @@ namespace Microsoft.Office.Core
 {
     public interface IRibbonControl { string Id { get; } object Context { get; } string Tag { get; } }
     public interface IRibbonUI { void Invalidate(); void InvalidateControl(string ControlID); }
+    // A window's command bars: ExecuteMso runs one of the window's built-in commands by its idMso.
+    public class CommandBars
+    {
+        readonly Action<string> execute;
+        internal CommandBars(Action<string> execute) { this.execute = execute; }
+        public void ExecuteMso(string idMso) => execute(idMso);
+    }
 }
 
 namespace Microsoft.Office.Interop.Outlook

@@ -127,7 +127,20 @@ namespace Microsoft.Office.Interop.Outlook
             Activate();
             if (modal) Window.ShowDialog(); else Window.Show();
         }
-        public void Activate() { app.Active = this; Window?.Activate(); activate?.Invoke(); }
+        public void Activate() { app.Active = this; Window?.Activate(); InspectorForm.UserIn = Window; activate?.Invoke(); }
+
+        // Outlook's built-in commands of the item window, by their idMso, as the window's ribbon runs them.
+        public Office.Core.CommandBars CommandBars => new Office.Core.CommandBars(ExecuteMso);
+        void ExecuteMso(string idMso)
+        {
+            switch (idMso)
+            {
+                case "SaveAndClose": (Window as InspectorForm)?.Commit(); Item.Save(); Close(); break;
+                case "Delete": Item.Delete(); Close(); break;
+                default: throw new ArgumentException("The command " + idMso + " is not available in this window.");
+            }
+        }
+
         public void Close(object SaveMode = null)
         {
             if (SaveMode != null && Convert.ToInt32(SaveMode) == 0) Item.Save();
@@ -187,17 +200,57 @@ namespace Microsoft.Office.Interop.Outlook
             if (mail != null && !mail.Sent) { var saveDraft = new Button { Text = "Save" }; saveDraft.Click += (s, e) => { Commit(); item.Save(); }; buttons.Controls.Add(saveDraft); }
             Controls.Add(grid); Controls.Add(buttons);
             Activated += (s, e) => insp.Activate();
+            item.PropertyChange += Show;
+            if (!watching) { watching = true; System.Windows.Forms.Application.AddMessageFilter(new InputWatch()); }
         }
 
-        void Commit()
+        // What the add-in changes on the item shows in the window at once, so that Save keeps it.
+        bool committing;
+        void Show(string name)
+        {
+            var item = insp.Item; var apt = item as OlAppointmentItem;
+            if (committing) return;
+            switch (name)
+            {
+                case "To": to.Text = ((OlMailItem)item).To; break;
+                case "Subject": subject.Text = item.Subject; Text = insp.Caption; break;
+                case "Categories": categories.Text = item.Categories; break;
+                case "Body": case "HTMLBody": body.Text = item.Body; break;
+                case "Start": if (apt != null) start.Value = apt.Start; break;
+                case "End": if (apt != null) end.Value = apt.End; break;
+                case "AllDayEvent": if (apt != null) allDay.Checked = apt.AllDayEvent; break;
+                case "Location": if (apt != null) location.Text = apt.Location; break;
+            }
+        }
+
+        internal void Commit()
         {
             var item = insp.Item;
+            committing = true;
             if (item is OlMailItem m && !m.Sent) m.To = to.Text;
             item.Subject = subject.Text; item.Categories = categories.Text == "" ? null : categories.Text; item.Body = body.Text;
             if (item is OlAppointmentItem a) { a.Start = start.Value; a.End = end.Value; a.AllDayEvent = allDay.Checked; a.Location = location.Text; }
+            committing = false;
         }
 
-        protected override void OnFormClosed(FormClosedEventArgs e) { base.OnFormClosed(e); if (insp.Window == this) insp.Window = null; insp.Close(); }
+        protected override void OnFormClosed(FormClosedEventArgs e) { base.OnFormClosed(e); insp.Item.PropertyChange -= Show; if (insp.Window == this) insp.Window = null; insp.Close(); }
+
+        // Mono under Xvfb (no window manager) raises no Form.Activated when the user comes back to a window, so the
+        // user's click or key in an item window after being in another window activates its inspector, as in Outlook.
+        internal static Form UserIn; // the window the user is in
+        static bool watching;
+        sealed class InputWatch : IMessageFilter
+        {
+            public bool PreFilterMessage(ref Message m)
+            {
+                if (m.Msg != 0x201 && m.Msg != 0x204 && m.Msg != 0x100) return false; // WM_LBUTTONDOWN, WM_RBUTTONDOWN, WM_KEYDOWN
+                var form = Control.FromChildHandle(m.HWnd)?.TopLevelControl as Form;
+                if (form == null || form == UserIn) return false;
+                UserIn = form;
+                if (form is InspectorForm f && !f.IsDisposed) f.insp.Activate();
+                return false;
+            }
+        }
     }
 
     // ---- views ----
