@@ -39,6 +39,7 @@ namespace ACalHost
             pending = false;
             if (IsDisposed) return;
             var selected = SelectedTab?.Tag;
+            var focused = FindForm()?.ActiveControl; // redrawing the ribbon leaves the keyboard where the user is
             SuspendLayout();
             TabPages.Clear();
             foreach (var tab in module.GetRibbonTabs(~ADXRibbons.msrNone).Where(t => t.Visible && forWindow(t.Ribbons)))
@@ -59,6 +60,7 @@ namespace ACalHost
             }
             Visible = TabPages.Count > 0;
             ResumeLayout();
+            if (focused != null && !focused.IsDisposed && !Contains(focused)) focused.Focus();
         }
 
         // Outlook's windows come back once the add-in's call returns, also after a dialog that ended with Hide().

@@ -127,7 +127,8 @@ namespace Microsoft.Office.Interop.Outlook
             Activate();
             if (modal) Window.ShowDialog(); else Window.Show();
         }
-        public void Activate() { app.Active = this; Window?.Activate(); InspectorForm.UserIn = Window; activate?.Invoke(); }
+        public void Activate() { Window?.Activate(); Activated(); }
+        internal void Activated() { app.Active = this; InspectorForm.UserIn = Window; activate?.Invoke(); }
 
         // Outlook's built-in commands of the item window, by their idMso, as the window's ribbon runs them.
         public Office.Core.CommandBars CommandBars => new Office.Core.CommandBars(ExecuteMso);
@@ -247,7 +248,7 @@ namespace Microsoft.Office.Interop.Outlook
                 var form = Control.FromChildHandle(m.HWnd)?.TopLevelControl as Form;
                 if (form == null || form == UserIn) return false;
                 UserIn = form;
-                if (form is InspectorForm f && !f.IsDisposed) f.insp.Activate();
+                if (form is InspectorForm f && !f.IsDisposed) f.BeginInvoke((Action)f.insp.Activated); // after the click or key itself
                 return false;
             }
         }
