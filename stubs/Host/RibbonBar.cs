@@ -5,6 +5,7 @@ using System.Drawing;
 using System.Linq;
 using System.Windows.Forms;
 using AddinExpress.MSO;
+using Outlook = Microsoft.Office.Interop.Outlook;
 
 namespace ACalHost
 {
@@ -38,6 +39,7 @@ namespace ACalHost
             pending = false;
             if (IsDisposed) return;
             var selected = SelectedTab?.Tag;
+            var focused = FindForm()?.ActiveControl; // redrawing the ribbon leaves the keyboard where the user is
             SuspendLayout();
             TabPages.Clear();
             foreach (var tab in module.GetRibbonTabs(~ADXRibbons.msrNone).Where(t => t.Visible && forWindow(t.Ribbons)))
@@ -58,13 +60,26 @@ namespace ACalHost
             }
             Visible = TabPages.Count > 0;
             ResumeLayout();
+            if (focused != null && !focused.IsDisposed && !Contains(focused)) focused.Focus();
         }
 
         // Outlook's windows come back once the add-in's call returns, also after a dialog that ended with Hide().
         private void Done()
         {
-            foreach (Form f in Application.OpenForms) if (!f.Enabled) f.Enabled = true;
+            EnableWindows();
             Clicked?.Invoke();
+        }
+
+        internal static void EnableWindows()
+        {
+            foreach (Form f in Application.OpenForms) if (!f.Enabled) f.Enabled = true;
+        }
+
+        // A built-in Office control (IdMso) runs Outlook's own command on the item window, not the add-in's OnClick.
+        private void Run(ADXRibbonClickable button)
+        {
+            if (button.IdMso != "" && context is Outlook.Inspector inspector) inspector.CommandBars.ExecuteMso(button.IdMso);
+            else button.PerformClick(context);
         }
 
         private Control ControlFor(ADXRibbonComponent c)
@@ -82,7 +97,7 @@ namespace ACalHost
                     var b = new Button { Text = text, Image = image, Enabled = button.Enabled, AutoSize = true,
                                          TextImageRelation = TextImageRelation.ImageAboveText, Tag = button };
                     if (button.ToggleButton && button.Pressed) b.BackColor = SystemColors.Highlight;
-                    b.Click += (s, e) => { button.PerformClick(context); Done(); };
+                    b.Click += (s, e) => { Run(button); Done(); };
                     return b;
                 case ADXRibbonMenu menu:
                     var m = new Button { Text = menu.Caption + " \u25BE", AutoSize = true };
