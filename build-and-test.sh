@@ -5,13 +5,16 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build ACal.sln -c Release -nologo -v q
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net481/xunit.console.exe"
+# The tests run as a new user with a HOME (registry, settings, data folder) and temp folder of their own,
+# removed at the end, so the user's registry and data folder are left as they were.
+testhome=$(mktemp -d); trap 'rm -rf "$testhome"' EXIT; mkdir "$testhome/tmp"
 passed=0; failed=0; rc=0
 for proj in tests/*/*.*proj; do
   grep -q "$(basename "$proj")" ACal.sln || continue
   name=$(basename "$proj" | sed 's/\.[a-z]*proj$//')
   dll="$(dirname "$proj")/bin/Release/$name.dll"
   xml=$(mktemp)
-  timeout 600 xvfb-run -a mono "$runner" "$dll" -parallel none -noappdomain -xml "$xml" || rc=1
+  HOME="$testhome" TMPDIR="$testhome/tmp" timeout 600 xvfb-run -a mono "$runner" "$dll" -parallel none -noappdomain -xml "$xml" || rc=1
   read -r p f < <(python3 -c "import sys,xml.etree.ElementTree as E;a=E.parse(sys.argv[1]).getroot().find('assembly');print(a.get('passed'),a.get('failed'))" "$xml" 2>/dev/null || echo "0 1")
   passed=$((passed + p)); failed=$((failed + f))
 done

@@ -16,17 +16,15 @@ Friend Module AddinOnStandIn
     ''' <summary>The data folder of the add-in last started: each start has a new one.</summary>
     Friend DataFolder As String
 
-    ''' <summary>Unlicensed user, no licence in the registry, an empty data folder.</summary>
+    ''' <summary>
+    ''' Unlicensed user, no licence in the registry, and a new user's empty application data folder
+    ''' (on this machine $XDG_CONFIG_HOME), where the add-in makes its default data folder.
+    ''' </summary>
     Friend Sub PrepareMachine()
         AddinSettings()
         Environment.SetEnvironmentVariable("ACAL_OUTLOOK_STORE", Path.Combine(Root, "Store"))
-        DataFolder = Path.Combine(Root, "Data" & Guid.NewGuid().ToString("N").Substring(0, 6))
-        Directory.CreateDirectory(DataFolder)
-        Using k = Registry.LocalMachine.CreateSubKey("Hardware\Description\System\CentralProcessor\0")
-            k.SetValue("Identifier", "Intel64 Family 6 Model 158")
-        End Using
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(Root, "AppData" & Guid.NewGuid().ToString("N").Substring(0, 6)))
         Using k = Registry.CurrentUser.CreateSubKey("Software\CyviTia\acal")
-            k.SetValue("DataFilePath", DataFolder)
             k.SetValue("Permission", "")
         End Using
         Licence.IsLicenced = False
@@ -65,8 +63,7 @@ Friend Module AddinOnStandIn
         CyviTia.ACalWinFormLib.Data.ACalData.MMCDataset = New CyviTia.ACalWinFormLib.Data.ACalMcmDataset()
         Dim m As ACal4.AddinModule = Nothing
         RunAnswering(Sub() m = ACalHost.AddinStart.Start(app), Function(s) DialogResult.No)
-        ' Test runs at the same time share this machine's registry: keep to this start's data folder.
-        GetType(Locations).GetField("_appDataFolderPath", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, DataFolder)
+        DataFolder = Locations.AppDataFolderPath
         ' As in a new Outlook session, the shared data in memory is this data folder's only.
         CyviTia.ACalWinFormLib.Data.ACalData.YearsDataset.ReadYearsFromXML()
         CyviTia.ACalWinFormLib.Data.ACalData.UsageLog.ReadLogFromXML()

@@ -67,15 +67,20 @@ namespace AddinUtils.Tests
             Assert.Contains("Form signed", rows[1]["PlainTextBody"].ToString());
             Assert.Equal(new[] { 1, 2, 3 }, rows.Select(r => (int)r["Number"]));
 
-            // The document, as for a licensed user: cover page with the message list, then the messages oldest first.
-            PfTOptions.SetOutputAllowedByLicenceAndOutputType = PfTOptions.OutputAllowed.Unlimited;
+            // The document for this unlicensed user, its output worked out from Licence as the PfT add-in does:
+            // in evaluation, the cover page with the message list, then the oldest message only.
+            Licence.CheckforLocalRecordOfLicence();
+            PfTOptions.SetOutputAllowedByLicenceAndOutputType = Licence.IsLicenced ? PfTOptions.OutputAllowed.Unlimited
+                : Licence.P4tPrintingAllowed ? PfTOptions.OutputAllowed.Limited : PfTOptions.OutputAllowed.None;
+            Assert.Equal(PfTOptions.OutputAllowed.Limited, PfTOptions.SetOutputAllowedByLicenceAndOutputType);
             PfTOptions.IncludeCoverPageInOutput = PfTOptions.IncludeMessagesInOutput = PfTOptions.ShowPageHeaderForEachPage = true;
             PfTOptions.SelectedTitleText = "Museum trip";
             string html = HTMLBuilder.HTMLCustomisedDoc();
             Assert.Contains("<H1>Museum trip</H1>", html);
             Assert.Contains("<td>Sara Khan</td>", html);
-            int first = html.IndexOf("Please return"), second = html.IndexOf("Form signed"), third = html.IndexOf("Yes, a packed lunch");
-            Assert.True(first > html.IndexOf("Message List") && first < second && second < third);
+            Assert.True(html.IndexOf("Please return") > html.IndexOf("Message List"));
+            Assert.DoesNotContain("Form signed", html);
+            Assert.DoesNotContain("Yes, a packed lunch", html);
         }
 
         [Fact]

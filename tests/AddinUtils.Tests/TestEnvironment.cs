@@ -6,8 +6,9 @@ using Microsoft.Win32;
 namespace AddinUtils.Tests
 {
     /// <summary>
-    /// Sets up, once, what AddinUtils.Init would: the product identity, and a data folder of its own
-    /// (registry value DataFilePath) so the tests neither read nor write the user's real ACal data.
+    /// Sets up, once, what AddinUtils.Init would: the product identity, and a new user's application data
+    /// folder of its own (on this machine $XDG_CONFIG_HOME), where the default data folder is made, so the
+    /// tests neither read nor write the user's real ACal data.
     /// </summary>
     internal static class TestEnvironment
     {
@@ -16,13 +17,13 @@ namespace AddinUtils.Tests
         static TestEnvironment()
         {
             Environment.SetEnvironmentVariable("ACAL_OUTLOOK_STORE", Path.Combine(DataFolder, "OutlookStore"));
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(DataFolder, "AppData"));
             Info.ProductCode = "ACal";
             Info.ProductName = "ACal";
             Info.CompanyName = "CyviTiaTests";
             Info.ProductVersion = new Version(4, 0);
             Info.UsersSMTPAddress = "teacher@school.example";
             Registry.CurrentUser.CreateSubKey("Software").Close();
-            RegManager.Write("DataFilePath", DataFolder);
             Locations.Init();
         }
 
