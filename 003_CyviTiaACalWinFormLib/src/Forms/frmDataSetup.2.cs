@@ -533,6 +533,8 @@ namespace CyviTia.ACalWinFormLib.Forms
             // user typed.
             ACalData.BasicData.Years[0].YearStartDate= yearStartDateDateTimePicker.Value;
             ACalData.BasicData.Years[0].YearName = ACalUtils.AcYearLongNameFromDate(ACalData.BasicData.Years[0].YearStartDate);
+            // Mono's DateTimePicker never raises CloseUp, so there a new date reveals the year name.
+            if (Type.GetType("Mono.Runtime") != null) yearStartDateDateTimePicker_CloseUp(sender, e);
         }
 
         private void yearOptionsNameTextBox_Validated(object sender, EventArgs e)
