@@ -355,8 +355,8 @@ namespace CyviTia.ACalWinFormLib.Forms
 
             yearStartDateDateTimePicker.Focus();
             // Focus can fail when the control cannot take focus yet. In that case focus moves to
-            // the next tab-stop control instead.
-            if (!yearStartDateDateTimePicker.Focused)
+            // the next tab-stop control instead (not under Mono, where that re-enters this handler).
+            if (!yearStartDateDateTimePicker.Focused && Type.GetType("Mono.Runtime") == null)
             {
                 this.SelectNextControl(this.ActiveControl, true, true, true, true); // Try to work-around a bug
             }
@@ -713,7 +713,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                 ShowOrHideDayCycleColumn();
                 SetupStartWithWeekComboBox();
                 termsDataGridView.Focus();
-                if (!termsDataGridView.Focused)
+                if (!termsDataGridView.Focused && Type.GetType("Mono.Runtime") == null)
                 {
                     this.SelectNextControl(this.ActiveControl, true, true, true, true);
                 }

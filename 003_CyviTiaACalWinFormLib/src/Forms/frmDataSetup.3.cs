@@ -305,8 +305,8 @@ namespace CyviTia.ACalWinFormLib.Forms
                 eventsDataGridView.Focus();
 
                 // If the grid could not take focus, focus moves to the next control in tab order
-                // instead.
-                if (!eventsDataGridView.Focused)
+                // instead (not under Mono, where that re-enters the tabs' Enter handlers).
+                if (!eventsDataGridView.Focused && Type.GetType("Mono.Runtime") == null)
                 {
                     SelectNextControl(ActiveControl, true, true, true, true);
                 }

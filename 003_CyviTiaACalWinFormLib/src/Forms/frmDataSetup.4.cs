@@ -57,7 +57,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                 //There seems to have to be at least one attempt to select the next 
                 // control before the select seems to 'stick'
                 // so testing for it is obviously not going to work
-                if (!sessionsDataGridView.Focused)
+                if (!sessionsDataGridView.Focused && Type.GetType("Mono.Runtime") == null)
 		        {
                     // The grid may not take focus at the first attempt, so focus is moved on once
                     // and, if still not on the grid, a second time.
