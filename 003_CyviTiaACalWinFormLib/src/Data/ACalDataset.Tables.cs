@@ -268,6 +268,8 @@ namespace CyviTia.ACalWinFormLib.Data {
                 this.columnDaysInCycle.DefaultValue = ((int)(0));
                 this.columnTwoWeekTimeTable.DefaultValue = false;
                 this.columnWeekStartDoW.DefaultValue = ((int)(1));
+                this.columnWeekAname.DefaultValue = "A";
+                this.columnWeekBname.DefaultValue = "B";
                 this.columnSundaysTimeTabled.DefaultValue = false;
                 this.columnMondaysTimeTabled.DefaultValue = false;
                 this.columnTuesdaysTimeTabled.DefaultValue = false;
