@@ -150,5 +150,16 @@ namespace WinFormLib.Tests
             loaded.ReadACalDatasetFromXMLOrCreateDefaultValues();
             Assert.Equal("First 2025-2026", loaded.Terms[0].Name);
         }
+
+        [Fact]
+        public void AddedYearIsKeptWhenTheYearsListIsReadAgain()
+        {
+            ACalData.YearsDataset.AddYear(D(9, 1), "2026-2027", true);
+            ACalData.YearsDataset.AddYear(new DateTime(2027, 9, 1), "2027-2028", true);
+
+            ACalData.YearsDataset.ReadYearsFromXML();
+            Assert.Equal(2, ACalData.YearsDataset.Years.Count);
+            Assert.Equal("ACalData2027-2028.xml", ACalData.YearsDataset.SelectedYearFileName());
+        }
     }
 }

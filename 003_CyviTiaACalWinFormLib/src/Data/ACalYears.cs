@@ -40,7 +40,7 @@ namespace CyviTia.ACalWinFormLib.Data {
             return YearFromDisplayName(displayName) != null;
         }
 
-        /// <summary>Adds the year (or updates the one with that name); a selected year becomes the only selected one.</summary>
+        /// <summary>Adds the year (or updates the one with that name) and saves the list; a selected year becomes the only selected one.</summary>
         public void AddYear(DateTime startDate, string displayName, bool selected) {
             YearsRow y = YearFromDisplayName(displayName);
             if (y == null) {
@@ -56,6 +56,8 @@ namespace CyviTia.ACalWinFormLib.Data {
             if (selected) {
                 MarkYearAsSelected(displayName);
             }
+
+            SaveYears();
         }
 
         public void MarkYearAsSelected(string displayName) {
