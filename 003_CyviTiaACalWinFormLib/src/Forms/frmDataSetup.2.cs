@@ -355,8 +355,8 @@ namespace CyviTia.ACalWinFormLib.Forms
 
             yearStartDateDateTimePicker.Focus();
             // Focus can fail when the control cannot take focus yet. In that case focus moves to
-            // the next tab-stop control instead.
-            if (!yearStartDateDateTimePicker.Focused)
+            // the next tab-stop control instead (not under Mono, where that re-enters this handler).
+            if (!yearStartDateDateTimePicker.Focused && Type.GetType("Mono.Runtime") == null)
             {
                 this.SelectNextControl(this.ActiveControl, true, true, true, true); // Try to work-around a bug
             }
@@ -533,6 +533,8 @@ namespace CyviTia.ACalWinFormLib.Forms
             // user typed.
             ACalData.BasicData.Years[0].YearStartDate= yearStartDateDateTimePicker.Value;
             ACalData.BasicData.Years[0].YearName = ACalUtils.AcYearLongNameFromDate(ACalData.BasicData.Years[0].YearStartDate);
+            // Mono's DateTimePicker never raises CloseUp, so there a new date reveals the year name.
+            if (Type.GetType("Mono.Runtime") != null) yearStartDateDateTimePicker_CloseUp(sender, e);
         }
 
         private void yearOptionsNameTextBox_Validated(object sender, EventArgs e)
@@ -711,7 +713,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                 ShowOrHideDayCycleColumn();
                 SetupStartWithWeekComboBox();
                 termsDataGridView.Focus();
-                if (!termsDataGridView.Focused)
+                if (!termsDataGridView.Focused && Type.GetType("Mono.Runtime") == null)
                 {
                     this.SelectNextControl(this.ActiveControl, true, true, true, true);
                 }
