@@ -491,7 +491,8 @@ ACalMcmDataset.TimetableRow newTTrow)
                 categoriesDataGridView.DataError += CategoriesDataGridView_DataError;
                 categoriesDataGridView.CurrentCellDirtyStateChanged += CategoriesDataGridView_CurrentCellDirtyStateChanged;
                 timetableCategoriesBindingSource.DataSource = MMCDataset.CommonCategories;
-                categoryColourComboBoxColumn.DataSource = ACalCategories.OutlookCategoriesColoursList();
+                categoryColourComboBoxColumn.Items.Clear();
+                categoryColourComboBoxColumn.Items.AddRange(ACalCategories.OutlookCategoriesColoursList().ToArray());
 
                 // The name column starts out white. CellFormatting then recolours each row from
                 // its chosen colour.
@@ -509,7 +510,8 @@ ACalMcmDataset.TimetableRow newTTrow)
                     yearGroupColoursDataGridView.DataError += YearGroupColoursDataGridView_DataError;
                     yearGroupColoursDataGridView.CurrentCellDirtyStateChanged += YearGroupColoursDataGridView_CurrentCellDirtyStateChanged;
                     yearGroupColoursBindingSource.DataSource = MMCDataset.YearGroupColours;
-                    yearColourNameComboBoxColumn.DataSource = ACalCategories.OutlookCategoriesColoursList();
+                    yearColourNameComboBoxColumn.Items.Clear();
+                    yearColourNameComboBoxColumn.Items.AddRange(ACalCategories.OutlookCategoriesColoursList().ToArray());
                 }
                 else
                 {
