@@ -399,6 +399,9 @@ namespace CyviTia.ACalWinFormLib.Forms
         public frmDataSetup()
         {
             InitializeComponent();
+            MonoGridNewRow.Attach(termsDataGridView, termsBindingSource);
+            MonoGridNewRow.Attach(eventsDataGridView, eventsBindingSource);
+            MonoGridNewRow.Attach(sessionsDataGridView, sessionsBindingSource);
         }
         /// <summary>
         /// Identifies the timetable shown on the timetable tab, and is set by the caller before the
