@@ -7,10 +7,10 @@ namespace CyviTia.ACalWinFormLib.Forms
 {
     /// <summary>
     /// Under Mono a bound DataGridView cannot take a new row (entering its new row adds the row
-    /// twice), and never raises DefaultValuesNeeded, RowValidating or RowValidated. There the
+    /// twice), and never raises DefaultValuesNeeded, RowValidating, RowValidated or UserDeletingRow. There the
     /// grid's own new row is turned off: a click below the last row, or Down on the last row, adds
     /// a row through the binding source with the form's default values, and leaving a row raises
-    /// the row validation, going back to the row when the form cancels it.
+    /// the row validation, going back to the row when the form cancels it; Delete asks the form first.
     /// </summary>
     internal static class MonoGridNewRow
     {
@@ -32,12 +32,25 @@ namespace CyviTia.ACalWinFormLib.Forms
             {
                 if (grid.AllowUserToDeleteRows && e.KeyCode == Keys.Down && grid.CurrentCell != null && grid.CurrentCell.RowIndex == grid.Rows.Count - 1)
                     AddRow(grid, bindingSource);
+                // Mono deletes the selected rows after this without raising UserDeletingRow.
+                if (grid.AllowUserToDeleteRows && e.KeyCode == Keys.Delete && !grid.IsCurrentCellInEditMode)
+                    foreach (DataGridViewRow row in grid.SelectedRows)
+                    {
+                        DataGridViewRowCancelEventArgs deleting = new DataGridViewRowCancelEventArgs(row);
+                        Raise(grid, "OnUserDeletingRow", deleting);
+                        if (deleting.Cancel) { grid.ClearSelection(); break; }
+                    }
             };
             grid.RowLeave += (s, e) =>
             {
-                if (adding || e.RowIndex < 0 || e.RowIndex >= grid.Rows.Count) return;
-                if (!RowValid(grid, e.ColumnIndex, e.RowIndex))
-                    grid.BeginInvoke((MethodInvoker)(() => { if (e.RowIndex < grid.Rows.Count) grid.CurrentCell = grid[e.ColumnIndex, e.RowIndex]; }));
+                if (adding || e.RowIndex < 0) return;
+                // Checked once the grid has moved, so that a click within the row validates nothing.
+                grid.BeginInvoke((MethodInvoker)(() =>
+                {
+                    if (e.RowIndex < grid.Rows.Count && grid.CurrentCell != null && grid.CurrentCell.RowIndex != e.RowIndex &&
+                        !RowValid(grid, e.ColumnIndex, e.RowIndex))
+                        grid.CurrentCell = grid[e.ColumnIndex, e.RowIndex];
+                }));
             };
         }
 
