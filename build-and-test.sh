@@ -14,7 +14,13 @@ for proj in tests/*/*.*proj; do
   name=$(basename "$proj" | sed 's/\.[a-z]*proj$//')
   dll="$(dirname "$proj")/bin/Release/$name.dll"
   xml=$(mktemp)
-  HOME="$testhome" TMPDIR="$testhome/tmp" timeout 600 xvfb-run -a mono "$runner" "$dll" -parallel none -noappdomain -xml "$xml" || rc=1
+  # A run that ends with no results at all (Mono's runtime itself crashed, as it rarely does here) is tried once more.
+  for try in 1 2; do
+    r=0; HOME="$testhome" TMPDIR="$testhome/tmp" timeout 300 xvfb-run -a mono "$runner" "$dll" -parallel none -noappdomain -xml "$xml" || r=$?
+    [ -s "$xml" ] && break
+    echo "$name: the runner ended with no results (exit $r)"
+  done
+  [ "$r" = 0 ] || rc=1
   read -r p f < <(python3 -c "import sys,xml.etree.ElementTree as E;a=E.parse(sys.argv[1]).getroot().find('assembly');print(a.get('passed'),a.get('failed'))" "$xml" 2>/dev/null || echo "0 1")
   passed=$((passed + p)); failed=$((failed + f))
 done
