@@ -784,6 +784,9 @@ namespace CyviTia.ACalWinFormLib.Data {
                 this.columnAllDay.DefaultValue = false;
                 this.columnToBeDeleted.DefaultValue = false;
                 this.columnInclude.DefaultValue = true;
+                this.columnCategory.DefaultValue = "";
+                this.columnBody.DefaultValue = "";
+                this.columnLocation.DefaultValue = "";
             }
 
             protected override global::System.Data.DataRow NewRowFromBuilder(global::System.Data.DataRowBuilder builder) { return new EventsRow(builder); }

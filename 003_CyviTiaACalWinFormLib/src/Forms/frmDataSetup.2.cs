@@ -785,6 +785,12 @@ namespace CyviTia.ACalWinFormLib.Forms
 
         private void termsDataGridView_CellValidated(object sender, DataGridViewCellEventArgs e)
         {
+            // Mono raises CellValidated before it stores the new value: the dates are compared once it is stored.
+            if (Type.GetType("Mono.Runtime") != null && sender == termsDataGridView)
+            {
+                BeginInvoke((MethodInvoker)(() => termsDataGridView_CellValidated(this, e)));
+                return;
+            }
             DataGridViewRow row = termsDataGridView.Rows[e.RowIndex];
 
             DataGridViewCell nameCell = row.Cells[termsDataGridView.Columns[TermNameTextBoxColumn.Index].Index];
