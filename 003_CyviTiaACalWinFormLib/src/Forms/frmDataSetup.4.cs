@@ -24,6 +24,8 @@ namespace CyviTia.ACalWinFormLib.Forms
 		        if (dayTypesBindingSource.Count == 0)
 		        {
 		            ACalData.BasicData.CreateDayTypeRowForNormalDay();
+		            // Mono's sessions list, bound while there was no day type, does not follow the new one until bound again.
+		            if (Type.GetType("Mono.Runtime") != null) { sessionsBindingSource.DataMember = ""; sessionsBindingSource.DataMember = "FK_DayTypes_Sessions"; }
                     StoreNormalSessionDetails();
 		        }
                 
