@@ -299,6 +299,8 @@ namespace CyviTia.ACalWinFormLib.Forms
             if (!blnTimetabledTabEntered)
             {
                 aCalTimetable.PopulateUsertimeTableSessionsTableIfNoEntiries(true);
+                // Mono's sessions list, bound while there was no timetable, does not follow the timetables read since until bound again.
+                if (Type.GetType("Mono.Runtime") != null) { fKTimetablesTimetableSessionsBindingSource.DataMember = ""; fKTimetablesTimetableSessionsBindingSource.DataMember = "FK_Timetables_TimetableSessions"; }
                 SetUpTimetableDataGridView();
                 CreateTimetableTabs();
                 timetablesBindingSource.PositionChanged += timetablesBindingSource_PositionChanged;
