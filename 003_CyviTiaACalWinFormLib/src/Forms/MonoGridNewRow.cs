@@ -43,7 +43,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             };
             grid.RowLeave += (s, e) =>
             {
-                if (adding || e.RowIndex < 0) return;
+                if (adding || e.RowIndex < 0 || !grid.IsHandleCreated) return;
                 // Checked once the grid has moved, so that a click within the row validates nothing.
                 grid.BeginInvoke((MethodInvoker)(() =>
                 {

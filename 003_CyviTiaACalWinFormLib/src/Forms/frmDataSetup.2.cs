@@ -786,7 +786,7 @@ namespace CyviTia.ACalWinFormLib.Forms
         private void termsDataGridView_CellValidated(object sender, DataGridViewCellEventArgs e)
         {
             // Mono raises CellValidated before it stores the new value: the dates are compared once it is stored.
-            if (Type.GetType("Mono.Runtime") != null && sender == termsDataGridView)
+            if (Type.GetType("Mono.Runtime") != null && sender == termsDataGridView && IsHandleCreated)
             {
                 BeginInvoke((MethodInvoker)(() => termsDataGridView_CellValidated(this, e)));
                 return;

@@ -749,6 +749,9 @@ namespace CyviTia.ACalWinFormLib.Forms
         {
             if (disposing && (this.components != null))
             {
+                // Mono's BindingSource goes on following the shared data set once disposed, so a closed form's handlers ran at the next open.
+                if (Type.GetType("Mono.Runtime") != null)
+                    foreach (IComponent component in this.components.Components) if (component is BindingSource) ((BindingSource)component).DataSource = null;
                 this.components.Dispose();
             }
             base.Dispose(disposing);
