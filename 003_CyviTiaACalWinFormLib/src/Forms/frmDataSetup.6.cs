@@ -132,6 +132,8 @@ namespace CyviTia.ACalWinFormLib.Forms
                     // read as the year to select and load.
                     System.Windows.Forms.Application.DoEvents();
                     ACalData.YearsDataset.MarkYearAsSelected(this.lblCurrentYearDisplayName.Text);
+                    // Saved, because loading the year reads the selected year from the years file.
+                    ACalData.YearsDataset.SaveYears();
                     this.LoadFileForSelectedYear(this.lblCurrentYearDisplayName.Text);
                 }
                 this.RenewDataBindings();
@@ -184,6 +186,8 @@ namespace CyviTia.ACalWinFormLib.Forms
                     // the previous year's name before it is used.
                     System.Windows.Forms.Application.DoEvents();
                     ACalData.YearsDataset.MarkYearAsSelected(this.lblCurrentYearDisplayName.Text);
+                    // Saved, because loading the year reads the selected year from the years file.
+                    ACalData.YearsDataset.SaveYears();
                     this.LoadFileForSelectedYear(this.lblCurrentYearDisplayName.Text);
                     this.RenewDataBindings();
                     this.panNavigation.Visible = true;
@@ -548,7 +552,8 @@ namespace CyviTia.ACalWinFormLib.Forms
         /// </summary>
         private void yearOptionsBindingSource_PositionChanged(object sender, EventArgs e)
         {
-            if (!blnFormLoaded)
+            // Mono raises PositionChanged while LoadFileForSelectedYear has the binding suspended over the half-loaded data.
+            if (!blnFormLoaded || (Type.GetType("Mono.Runtime") != null && this.yearOptionsBindingSource.IsBindingSuspended))
             {
                 return;
             }
