@@ -100,6 +100,22 @@ namespace WinFormLib.Tests
         }
 
         [Fact]
+        public void PreviousYearLoadsThePreviousYear()
+        {
+            SaveYear(false);
+            string folder = Locations.AppDataFolderPath;
+            File.WriteAllText(Path.Combine(folder, "ACalData2027-2028.xml"), File.ReadAllText(Path.Combine(folder, "ACalData2026-2027.xml")).Replace("2026-2027", "2027-2028"));
+            ACalData.YearsDataset.AddYear(new DateTime(2027, 9, 1), "2027-2028", true);
+            Setup(f =>
+            {
+                Call(f, "btnPreviousYear_Click", null, EventArgs.Empty);
+                f.Close();
+            });
+
+            Assert.Equal("2026-2027", ACalData.BasicData.Years[0].YearName);
+        }
+
+        [Fact]
         public void FirstYearGoesIntoTheYearsListTheFormNavigates()
         {
             SaveYear(false, listYear: false);
