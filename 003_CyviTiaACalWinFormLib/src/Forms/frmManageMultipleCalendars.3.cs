@@ -553,13 +553,9 @@ namespace CyviTia.ACalWinFormLib.Forms
         {
             // Staff mappings always hold exactly one row, which the mapping handlers read as row
             // 0.
-            // Binding is suspended while the row is replaced, so the bound labels cannot write into
-            // the new row before every view of the table has taken it in.
-            staffMappingsBindingSource.SuspendBinding();
             ACalData.MMCDataset.StaffMappings.Clear();
             ACalMcmDataset.StaffMappingsRow sm = ACalData.MMCDataset.StaffMappings.NewStaffMappingsRow();
             ACalData.MMCDataset.StaffMappings.AddStaffMappingsRow(sm);
-            staffMappingsBindingSource.ResumeBinding();
             ShowWizardPanel(panBlank);
             currentWebPage = ACalWebPage.MmcImportingStaff;
         }

@@ -431,7 +431,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             this.mappedToEmailComboBox.Name = "mappedToEmailComboBox";
             this.mappedToEmailComboBox.Size = new Size(250, 21);
             this.mappedToEmailComboBox.SelectedIndexChanged += new System.EventHandler(this.mappedToEmailComboBox_SelectedIndexChanged);
-            this.linkForEmailLabel1.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LinkForEmail", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.linkForEmailLabel1.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LinkForEmail", true, DataSourceUpdateMode.OnValidation));
             this.linkForEmailLabel1.Location = new Point(400, 8);
             this.linkForEmailLabel1.Name = "linkForEmailLabel1";
             this.linkForEmailLabel1.Size = new Size(340, 18);
@@ -447,7 +447,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             this.mappedToStaffCodeComboBox.Name = "mappedToStaffCodeComboBox";
             this.mappedToStaffCodeComboBox.Size = new Size(250, 21);
             this.mappedToStaffCodeComboBox.SelectedIndexChanged += new System.EventHandler(this.mappedToStaffCodeComboBox_SelectedIndexChanged);
-            this.linkForStaffCodeLabel1.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LinkForStaffCode", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.linkForStaffCodeLabel1.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LinkForStaffCode", true, DataSourceUpdateMode.OnValidation));
             this.linkForStaffCodeLabel1.Location = new Point(400, 8);
             this.linkForStaffCodeLabel1.Name = "linkForStaffCodeLabel1";
             this.linkForStaffCodeLabel1.Size = new Size(340, 18);
@@ -459,7 +459,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             this.mappedToStaffIDComboBox.Name = "mappedToStaffIDComboBox";
             this.mappedToStaffIDComboBox.Size = new Size(250, 21);
             this.mappedToStaffIDComboBox.SelectedIndexChanged += new System.EventHandler(this.mappedToStaffIDComboBox_SelectedIndexChanged);
-            this.linkForStaffIDLabel1.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LinkForStaffID", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.linkForStaffIDLabel1.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LinkForStaffID", true, DataSourceUpdateMode.OnValidation));
             this.linkForStaffIDLabel1.Location = new Point(400, 8);
             this.linkForStaffIDLabel1.Name = "linkForStaffIDLabel1";
             this.linkForStaffIDLabel1.Size = new Size(340, 18);
@@ -471,7 +471,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             this.mappedToFullNameComboBox.Name = "mappedToFullNameComboBox";
             this.mappedToFullNameComboBox.Size = new Size(250, 21);
             this.mappedToFullNameComboBox.SelectedIndexChanged += new System.EventHandler(this.mappedToFullNameComboBox_SelectedIndexChanged);
-            this.linkForFullNameLabel1.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LinkForFullName", true, DataSourceUpdateMode.OnPropertyChanged));
+            this.linkForFullNameLabel1.DataBindings.Add(new Binding("Text", this.staffMappingsBindingSource, "LinkForFullName", true, DataSourceUpdateMode.OnValidation));
             this.linkForFullNameLabel1.Location = new Point(400, 8);
             this.linkForFullNameLabel1.Name = "linkForFullNameLabel1";
             this.linkForFullNameLabel1.Size = new Size(340, 18);
