@@ -202,15 +202,25 @@ namespace Microsoft.Office.Interop.Outlook
             Controls.Add(grid); Controls.Add(buttons);
             Activated += (s, e) => insp.Activate();
             item.PropertyChange += Show;
+            subject.TextChanged += (s, e) => Edit("Subject", () => item.Subject = subject.Text);
+            categories.TextChanged += (s, e) => Edit("Categories", () => item.Categories = categories.Text == "" ? null : categories.Text);
+            body.TextChanged += (s, e) => Edit("Body", () => item.Body = body.Text);
+            if (mail != null) to.TextChanged += (s, e) => Edit("To", () => mail.To = to.Text);
+            if (apt != null)
+            {
+                start.ValueChanged += (s, e) => Edit("Start", () => apt.Start = start.Value); end.ValueChanged += (s, e) => Edit("End", () => apt.End = end.Value);
+                allDay.CheckedChanged += (s, e) => Edit("AllDayEvent", () => apt.AllDayEvent = allDay.Checked); location.TextChanged += (s, e) => Edit("Location", () => apt.Location = location.Text);
+            }
             if (!watching) { watching = true; System.Windows.Forms.Application.AddMessageFilter(new InputWatch()); }
         }
 
         // What the add-in changes on the item shows in the window at once, so that Save keeps it.
-        bool committing;
+        bool committing, showing;
         void Show(string name)
         {
             var item = insp.Item; var apt = item as OlAppointmentItem;
-            if (committing) return;
+            if (committing || name == editing) return;
+            showing = true;
             switch (name)
             {
                 case "To": to.Text = ((OlMailItem)item).To; break;
@@ -222,7 +232,13 @@ namespace Microsoft.Office.Interop.Outlook
                 case "AllDayEvent": if (apt != null) allDay.Checked = apt.AllDayEvent; break;
                 case "Location": if (apt != null) location.Text = apt.Location; break;
             }
+            showing = false;
         }
+
+        // What the user enters is on the item at once, as in Outlook, so the add-in reads it before Save (a session
+        // chosen after typing "Maths" gives "Lesson 3: Maths"); the other fields still show what the change moves.
+        string editing;
+        void Edit(string name, Action write) { if (showing || committing) return; editing = name; write(); editing = null; }
 
         internal void Commit()
         {
