@@ -58,6 +58,8 @@ namespace CyviTia.ACalWinFormLib.Logic
                 // dsReschedule must exist before the search is started, because
                 // ProcessAdvancedSearchResults fills it when the search completes.
                 frm.apptsToRescheduleBindingSource.DataSource = dsReschedule.ApptsToReschedule;
+                // Mono's grid, bound while its binding source had no list, shows the rows without their values until bound again.
+                if (Type.GetType("Mono.Runtime") != null) { frm.apptsToRescheduleDataGridView.DataSource = null; frm.apptsToRescheduleDataGridView.DataSource = frm.apptsToRescheduleBindingSource; }
 
                 SearchForRelatedAppointments(oAppt);
 
