@@ -31,12 +31,16 @@ namespace CyviTia.ACalWinFormLib.Forms
         public frmReschedule()
         {
             InitializeComponent();
+            // Mono raises SelectionChanged for each row a click deselects or selects, so there the
+            // rows selected before a click are kept when the mouse goes down (not on a double-click's second).
+            if (Type.GetType("Mono.Runtime") != null)
+                apptsToRescheduleDataGridView.MouseDown += (s, e) => { if (Reschedule.CurrentStep == Reschedule.RescheduleStep.Step2 && e.Clicks == 1) previousSelection = currentSelection; };
         }
 
         private void apptsToRescheduleDataGridView_SelectionChanged(object sender, EventArgs e)
         {
             if (Reschedule.CurrentStep != Reschedule.RescheduleStep.Step2) return;
-            previousSelection = currentSelection;
+            if (Type.GetType("Mono.Runtime") == null) previousSelection = currentSelection;
             currentSelection = new List<DataGridViewRow>();
             foreach (DataGridViewRow row in apptsToRescheduleDataGridView.SelectedRows)
             {
