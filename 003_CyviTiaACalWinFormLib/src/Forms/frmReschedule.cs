@@ -31,10 +31,20 @@ namespace CyviTia.ACalWinFormLib.Forms
         public frmReschedule()
         {
             InitializeComponent();
-            // Mono raises SelectionChanged for each row a click deselects or selects, so there the
-            // rows selected before a click are kept when the mouse goes down (not on a double-click's second).
-            if (Type.GetType("Mono.Runtime") != null)
-                apptsToRescheduleDataGridView.MouseDown += (s, e) => { if (Reschedule.CurrentStep == Reschedule.RescheduleStep.Step2 && e.Clicks == 1) previousSelection = currentSelection; };
+            // Mono raises SelectionChanged for each row a click deselects or selects (and none for the first
+            // row selected), so there the rows selected before a click are kept when the mouse goes down.
+            if (Type.GetType("Mono.Runtime") != null) apptsToRescheduleDataGridView.MouseDown += apptsToRescheduleDataGridView_MouseDown;
+        }
+
+        private void apptsToRescheduleDataGridView_MouseDown(object sender, MouseEventArgs e)
+        {
+            // The second click of a double-click leaves the rows of the first.
+            if (Reschedule.CurrentStep != Reschedule.RescheduleStep.Step2 || e.Clicks != 1) return;
+            previousSelection = new List<DataGridViewRow>();
+            foreach (DataGridViewRow row in apptsToRescheduleDataGridView.SelectedRows)
+            {
+                previousSelection.Add(row);
+            }
         }
 
         private void apptsToRescheduleDataGridView_SelectionChanged(object sender, EventArgs e)
