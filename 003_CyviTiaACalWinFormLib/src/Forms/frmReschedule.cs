@@ -32,7 +32,8 @@ namespace CyviTia.ACalWinFormLib.Forms
         {
             InitializeComponent();
             // Mono raises SelectionChanged for each row a click deselects or selects (and none for the first
-            // row selected), so there the rows selected before a click are kept when the mouse goes down.
+            // row selected), so there the rows selected before a click are kept when the mouse goes down
+            // and not changed while it is down.
             if (Type.GetType("Mono.Runtime") != null) apptsToRescheduleDataGridView.MouseDown += apptsToRescheduleDataGridView_MouseDown;
         }
 
@@ -50,7 +51,7 @@ namespace CyviTia.ACalWinFormLib.Forms
         private void apptsToRescheduleDataGridView_SelectionChanged(object sender, EventArgs e)
         {
             if (Reschedule.CurrentStep != Reschedule.RescheduleStep.Step2) return;
-            if (Type.GetType("Mono.Runtime") == null) previousSelection = currentSelection;
+            if (Type.GetType("Mono.Runtime") == null || Control.MouseButtons == MouseButtons.None) previousSelection = currentSelection;
             currentSelection = new List<DataGridViewRow>();
             foreach (DataGridViewRow row in apptsToRescheduleDataGridView.SelectedRows)
             {
