@@ -881,6 +881,16 @@ namespace CyviTia.ACalWinFormLib.Data {
                 // processed. (ABC)".
                 MMC.UpdateOnScreenFeedbackAndLog($"{i.ToString()} of {total.ToString()} timetable items processed. ({updateTT.Teacher})", true, false, false);
             }
+            // A lesson made before that the new timetable no longer has (a file with one line per
+            // lesson simply leaves it out) is deleted.
+            foreach (TimetableRow heldTT in Timetable)
+            {
+                if ((heldTT.UpdateAction == "Created" || heldTT.UpdateAction == "Changed")
+                    && Timetable2.Select($"[Session]='{heldTT.Session.Replace("'", "''")}' and [Teacher]='{heldTT.Teacher.Replace("'", "''")}'").Length == 0)
+                {
+                    heldTT.UpdateAction = "Delete";
+                }
+            }
         }
 
         /// <summary>

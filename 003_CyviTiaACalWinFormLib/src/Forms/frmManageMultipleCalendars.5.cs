@@ -492,6 +492,8 @@ namespace CyviTia.ACalWinFormLib.Forms
             // held in Timetable. The importers of this form fill Timetable itself, so the held
             // timetable is kept aside while they run and their rows are then moved to Timetable2.
             System.Data.DataTable heldTimetable = null;
+            // The new timetable of an earlier update is saved with the data set, so it is cleared first.
+            if (MMC.SelectedActionMode == MMC.ActionMode.UpdateTT) ACalData.MMCDataset.ClearTimetable2();
             if (MMC.SelectedActionMode == MMC.ActionMode.UpdateTT && fileType != "SIMS" && fileType != "KJ" && fileType != "Tabulex" && fileType != "Engage")
             {
                 heldTimetable = ACalData.MMCDataset.Timetable.Copy();
