@@ -55,7 +55,6 @@ namespace Microsoft.Office.Interop.Outlook
             Session = new NameSpace(this);
             Explorers = new Explorers(this);
             Inspectors = new Inspectors(this);
-            lock (Open) { foreach (var a in Open.Where(a => a.StoreFile == StoreFile)) a.Flush(); Open.Add(this); }
             Load();
             Explorers.Add(Session.GetDefaultFolder(OlDefaultFolders.olFolderInbox));
         }
@@ -83,7 +82,7 @@ namespace Microsoft.Office.Interop.Outlook
             return search;
         }
 
-        public void Quit() { Flush(); quit?.Invoke(); foreach (var i in Inspectors.List.ToList()) i.Close(); }
+        public void Quit() { quit?.Invoke(); foreach (var i in Inspectors.List.ToList()) i.Close(); }
 
         // Host side: Outlook has finished starting.
         public void RaiseStartup() => Startup?.Invoke();
@@ -146,19 +145,9 @@ namespace Microsoft.Office.Interop.Outlook
         }
 
         // Every change is written at once, as Outlook's store keeps it.
-        static readonly List<Application> Open = new List<Application>();
-        static Application() { AppDomain.CurrentDomain.ProcessExit += (s, e) => { lock (Open) foreach (var a in Open) a.Flush(); }; }
-        bool dirty;
         internal void SaveStore()
         {
             if (loading) return;
-            dirty = true;
-            Flush();
-        }
-        internal void Flush()
-        {
-            if (!dirty) return;
-            dirty = false;
             var doc = new XDocument(new XElement("store", Root.ToXml(), PublicRoot.ToXml(),
                 CategoryList.Select(c => new XElement("category", new XAttribute("name", c.Name), new XAttribute("color", (int)c.Color)))));
             var tmp = StoreFile + ".tmp";
