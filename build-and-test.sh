@@ -14,9 +14,10 @@ for proj in tests/*/*.*proj; do
   name=$(basename "$proj" | sed 's/\.[a-z]*proj$//')
   dll="$(dirname "$proj")/bin/Release/$name.dll"
   xml=$(mktemp)
-  # A run that ends with no results at all (Mono's runtime itself crashed, as it rarely does here) is tried once more.
+  # A run that ends with no results at all (Mono's runtime itself crashed or hung, as it rarely does here; a hung run
+  # is ended after 300 s, the runner itself and not only xvfb-run, so nothing is left holding the output) is tried once more.
   for try in 1 2; do
-    r=0; HOME="$testhome" TMPDIR="$testhome/tmp" timeout 300 xvfb-run -a mono "$runner" "$dll" -parallel none -noappdomain -xml "$xml" || r=$?
+    r=0; HOME="$testhome" TMPDIR="$testhome/tmp" xvfb-run -a timeout -k 10 300 mono "$runner" "$dll" -parallel none -noappdomain -xml "$xml" || r=$?
     [ -s "$xml" ] && break
     echo "$name: the runner ended with no results (exit $r)"
   done
