@@ -22,11 +22,8 @@ namespace MailPrinting
         {
             string outputRoot = Path.GetFullPath(args.Length > 0 ? args[0] : Path.Combine(Path.GetTempPath(), "MailPrintingOutput"));
             User.AnswerDialogs();
-            // Windows describes its processor here; Mono's emulated registry starts empty.
-            using (var cpu = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"Hardware\Description\System\CentralProcessor\0"))
-            {
-                if (cpu.GetValue("Identifier") == null) { cpu.SetValue("Identifier", "Intel64 Family 6 Model 158 Stepping 10"); }
-            }
+            // What Windows writes at each boot: the processor's description, as the host writes it.
+            ACalHost.Processor.Describe();
 
             // What the add-in does at start-up.
             var outlook = new Outlook.Application();

@@ -1,7 +1,6 @@
 // Host stand-in for Outlook loading and unloading the add-in: makes ACal4.AddinModule, connects it to the
 // Outlook stand-in's Application and raises the start-up and shut-down events in the order Outlook does.
 using System;
-using System.Linq;
 using AddinExpress.MSO;
 using Outlook = Microsoft.Office.Interop.Outlook;
 
@@ -15,7 +14,7 @@ namespace ACalHost
         {
             // Outlook's own key in the user's hive, which Outlook writes at its first start (it also makes HKCU\Software).
             using (Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@"Software\Microsoft\Office\Outlook")) { }
-            DescribeProcessor();
+            Processor.Describe();
             var module = new ACal4.AddinModule();
             module.Connect(app);
             module.LoadRibbon();
@@ -25,22 +24,6 @@ namespace ACalHost
             explorer.Display();
             explorer.CurrentFolder = app.Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderCalendar);
             return module;
-        }
-
-        /// <summary>Windows describes the processor under HKLM\HARDWARE, made anew at each boot; here from /proc/cpuinfo.</summary>
-        private static void DescribeProcessor()
-        {
-            if (!System.IO.File.Exists("/proc/cpuinfo")) return;
-            var info = System.IO.File.ReadAllLines("/proc/cpuinfo").Select(l => l.Split(':')).Where(p => p.Length == 2)
-                .GroupBy(p => p[0].Trim()).ToDictionary(g => g.Key, g => g.First()[1].Trim());
-            string Field(string name) => info.TryGetValue(name, out var v) ? v : "0";
-            var arch = Environment.Is64BitOperatingSystem ? (Field("vendor_id") == "GenuineIntel" ? "Intel64" : "AMD64") : "x86";
-            try
-            {
-                using (var key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"HARDWARE\DESCRIPTION\System\CentralProcessor\0"))
-                    key.SetValue("Identifier", arch + " Family " + Field("cpu family") + " Model " + Field("model") + " Stepping " + Field("stepping"));
-            }
-            catch (UnauthorizedAccessException) { }
         }
 
         /// <summary>Closes Outlook: the explorer closes (ExplorerClose), Outlook quits (Quit), the add-in is told

@@ -17,11 +17,12 @@ Public Class PrintTests
     Private ReadOnly olApp As Outlook.Application
 
     Public Sub New()
-        ' What the add-in's start sets up, with a data folder of the test's own (registry value DataFilePath).
+        ' What the add-in's start sets up, for a new user whose application data folder (on this machine
+        ' $XDG_CONFIG_HOME) is the test's own, so the add-in makes its default data folder there.
         Info.ProductCode = "ACal" : Info.ProductName = "ACal" : Info.CompanyName = "CyviTiaPrintTests"
         Info.ProductVersion = New Version(4, 0) : Info.UsersSMTPAddress = "teacher@school.example"
         Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software").Close()
-        RegManager.Write("DataFilePath", folder)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(folder, "AppData"))
         Locations.Init()
         Environment.SetEnvironmentVariable("ACAL_OUTLOOK_STORE", Path.Combine(folder, "store"))
         olApp = New Outlook.Application
@@ -73,7 +74,7 @@ Public Class PrintTests
         CType(explorer.CurrentView, Outlook.CalendarView).SelectedStartTime = selected.AddHours(9)
         show(New clsCalendarPrinter)
         Dim ds As New dsPrintData
-        ds.ReadXml(Path.Combine(folder, "ACalPrintdata.xml"))
+        ds.ReadXml(Path.Combine(Locations.AppDataFolderPath, "ACalPrintdata.xml"))
         Return ds
     End Function
 
