@@ -154,6 +154,10 @@ Public Class frmOptions
         If System.IO.File.Exists(Locations.AppDataFolderPath & "\" & ACalStrings.YearsDataFileName) Then
             Dim frm As New frmYears
             frm.ShowDialog()
+            ' The years form may delete the year read in Load or select another, so the data is read
+            ' again for the year selected now (none when every year is deleted) before OK saves words.
+            ACalData.BasicData.Clear()
+            ACalData.BasicData.ReadACalDatasetFromXMLOrCreateDefaultValues()
         Else
             MessageBox.Show("No data for any Academic Year has yet be set up or received", "No data", MessageBoxButtons.OK)
             doNotClose = True
