@@ -92,8 +92,8 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
-    Public Sub DeletingOneOfTwoYearsTakesItsFileAndCategoriesAndOneYearMustStaySelected()
-        ACalData.YearsDataset.AddYear(New Date(2025, 9, 1), "2025-2026", False)
+    Public Sub DeletingTheYearInUseOfTwoTakesItsFileAndCategoriesOneYearMustStaySelectedAndTheWordsGoToTheYearLeft()
+        ACalData.YearsDataset.AddYear(New Date(2025, 9, 1), "2025-2026", True)
         ACalData.YearsDataset.SaveYears()
         File.Copy(Path.Combine(DataFolder, "ACalData2026-2027.xml"), Path.Combine(DataFolder, "ACalData2025-2026.xml"))
         For Each c In {"Term dates 2025-2026", "Term dates 2026-2027"}
@@ -106,7 +106,10 @@ Public Class OptionsTests
                    End Sub
 
         Dim said = Play("AdxRibbonButtonOptions5", New Dictionary(Of String, Queue(Of Action(Of Form))) From {
-            {"frmOptions", New Queue(Of Action(Of Form))({Sub(f) Click(f, "btnDeleteYears"), Sub(f) Click(f, "btnOK")})},
+            {"frmOptions", New Queue(Of Action(Of Form))({Sub(f)
+                                                              Ctl(f, "txtTerm").Text = "Block"
+                                                              Click(f, "btnDeleteYears")
+                                                          End Sub, Sub(f) Click(f, "btnOK")})},
             {"frmYears", New Queue(Of Action(Of Form))({Sub(f)
                                                             tick("2025-2026")
                                                             Click(f, "btnDelete")
@@ -123,7 +126,9 @@ Public Class OptionsTests
         years.ReadYearsFromXML()
         Assert.Equal({"2026-2027 True"}, years.Years.Select(Function(y) y.DisplayName & " " & y.Selected))
         Assert.False(File.Exists(Path.Combine(DataFolder, "ACalData2025-2026.xml")))
-        Assert.True(File.Exists(Path.Combine(DataFolder, "ACalData2026-2027.xml")))
+        Dim saved As New ACalDataset()
+        saved.ReadACalDatasetFromXMLOrCreateDefaultValues()
+        Assert.Equal({"2026-2027", "Block"}, {saved.Settings(0).LastSelectedYearName, saved.WordForTerm()})
         Assert.Equal({"Term dates 2026-2027"}, app.Session.Categories.Cast(Of Outlook.Category)().Select(Function(c) c.Name).Where(Function(n) n.StartsWith("Term dates 202")))
     End Sub
 
