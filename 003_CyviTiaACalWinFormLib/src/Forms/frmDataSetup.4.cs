@@ -19,8 +19,8 @@ namespace CyviTia.ACalWinFormLib.Forms
 			Log.NewMethod("ACalTimetable.PrepareSessionTab");
 		    try
 		    {
-		        // Mono's sessions list, bound while the day types were not read, shows the day types until bound again.
-		        if (Type.GetType("Mono.Runtime") != null) { sessionsBindingSource.DataMember = ""; sessionsBindingSource.DataMember = "FK_DayTypes_Sessions"; }
+		        // Mono's sessions list, bound while the day types were not read, shows the day types until bound again (its grid first goes to row 0: the rebind lists the fewer day types for a moment).
+		        if (Type.GetType("Mono.Runtime") != null) { sessionsBindingSource.Position = 0; sessionsBindingSource.DataMember = ""; sessionsBindingSource.DataMember = "FK_DayTypes_Sessions"; }
 		        // With no day types yet, the Normal Day row is created and its sessions captured
 		        // straight away, so later copies into new day types have a source.
 		        if (dayTypesBindingSource.Count == 0)

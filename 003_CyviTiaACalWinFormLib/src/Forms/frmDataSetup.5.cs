@@ -299,8 +299,8 @@ namespace CyviTia.ACalWinFormLib.Forms
             if (!blnTimetabledTabEntered)
             {
                 aCalTimetable.PopulateUsertimeTableSessionsTableIfNoEntiries(true);
-                // Mono's sessions list, bound while there was no timetable, does not follow the timetables read since until bound again.
-                if (Type.GetType("Mono.Runtime") != null) { fKTimetablesTimetableSessionsBindingSource.DataMember = ""; fKTimetablesTimetableSessionsBindingSource.DataMember = "FK_Timetables_TimetableSessions"; }
+                // Mono's sessions list, bound while there was no timetable, does not follow the timetables read since until bound again (its grid first goes to row 0: the rebind lists the fewer timetables for a moment).
+                if (Type.GetType("Mono.Runtime") != null) { timetableSessionsBindingSource.Position = 0; fKTimetablesTimetableSessionsBindingSource.DataMember = ""; fKTimetablesTimetableSessionsBindingSource.DataMember = "FK_Timetables_TimetableSessions"; }
                 SetUpTimetableDataGridView();
                 CreateTimetableTabs();
                 timetablesBindingSource.PositionChanged += timetablesBindingSource_PositionChanged;
