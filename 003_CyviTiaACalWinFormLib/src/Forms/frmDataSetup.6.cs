@@ -217,7 +217,10 @@ namespace CyviTia.ACalWinFormLib.Forms
             this.CopyTermsToNewYear(newACalData);
             this.CopyEventsToNewYear(newACalData);
             this.CopyCategoriesToNewYear(newACalData, newYearDisplayName);
+            // Saving makes newACalData the shared data set; the form's bindings stay on the shared one, which LoadFileForSelectedYear fills with the new year.
+            var boundData = ACalData.BasicData;
             newACalData.SaveACalDataset();
+            ACalData.BasicData = boundData;
 
             ACalData.YearsDataset.AddYear(newACalData.Years[0].YearStartDate, newYearDisplayName, true);
             return ACalStrings.DataFileNameStub + newYearDisplayName + ".xml";
