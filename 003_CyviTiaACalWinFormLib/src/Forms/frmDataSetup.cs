@@ -527,8 +527,8 @@ namespace CyviTia.ACalWinFormLib.Forms
 
         }
         /// <summary>
-        /// Pushes the first year's start date and name into the controls directly, in addition to
-        /// the binding sources.
+        /// Pushes the first year's start date, name and working days into the controls directly, in
+        /// addition to the binding sources.
         /// </summary>
         private void RenewDataBindings()
         {
@@ -544,6 +544,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                 // Called after the date and name are set, so the radio buttons reflect the loaded
                 // year's week-start day.
                 SetCorrectRadioButtonToStartWeekDoW();
+                ShowDaysOfWorkingWeekValues();
             }
         }
 
