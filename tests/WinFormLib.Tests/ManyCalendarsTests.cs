@@ -223,7 +223,7 @@ namespace WinFormLib.Tests
             "Mr Bob Hart|Mon:1|Create;Mrs Ann Lee|Mon:1|Change;Mrs Ann Lee|Mon:2|Delete")]
         [InlineData("KJ", "", "new.xml", Kj, "ABC|1(Day 1):Period 1|7B|Room01", "ABC|1(Day 1):Period 1|Change")]
         [InlineData("Other", "CSVOneLinePerLesson", "new.csv", "Teacher,Period,Class,Room\nAL,Mon:1,7A,M9\nAL,Mon:2,9C,M2\nAL,Mon:3,7A,M1",
-            "AL|Mon:1|7A|M1;AL|Mon:2|8B|M2;AL|Mon:4|9D|M4", "AL|Mon:1|Change;AL|Mon:2|Change;AL|Mon:3|Create;AL|Mon:4|Delete")]
+            "AL|Mon:1|7A|M1;AL|Mon:2|8B|M2;AL|Mon:4|9D|M4;BH|Mon:1|8B|M3", "AL|Mon:1|Change;AL|Mon:2|Change;AL|Mon:3|Create;AL|Mon:4|Delete")]
         public void UpdateRoute_ComparesNewTimetableWithHeldOne(string from, string layout, string name, string content, string held, string expected)
         {
             if (content == "sims") content = SimsAllStaff.Replace("10A/Ma M1", "10A/Ma M7").Replace("11B/Ma M2", " ");

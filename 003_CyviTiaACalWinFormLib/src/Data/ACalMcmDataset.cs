@@ -882,10 +882,12 @@ namespace CyviTia.ACalWinFormLib.Data {
                 MMC.UpdateOnScreenFeedbackAndLog($"{i.ToString()} of {total.ToString()} timetable items processed. ({updateTT.Teacher})", true, false, false);
             }
             // A lesson made before that the new timetable no longer has (a file with one line per
-            // lesson simply leaves it out) is deleted.
+            // lesson simply leaves it out) is deleted, when the new timetable holds its teacher (a
+            // file of some of the staff leaves the others' lessons as they are).
             foreach (TimetableRow heldTT in Timetable)
             {
                 if ((heldTT.UpdateAction == "Created" || heldTT.UpdateAction == "Changed")
+                    && Timetable2.Select($"[Teacher]='{heldTT.Teacher.Replace("'", "''")}'").Length > 0
                     && Timetable2.Select($"[Session]='{heldTT.Session.Replace("'", "''")}' and [Teacher]='{heldTT.Teacher.Replace("'", "''")}'").Length == 0)
                 {
                     heldTT.UpdateAction = "Delete";
