@@ -432,7 +432,7 @@ namespace CyviTia.ACalWinFormLib.Data {
         /// <summary>
         /// One category per subject in the timetable (named with the year, as the appointments
         /// carry it); a subject's colour is kept, or with useSharedColours taken from the
-        /// wizard's timetable/common categories, or else the next colour.
+        /// wizard's common categories or else its year-group colour rules, or else the next colour.
         /// </summary>
         public void UpdateCategoriesFromTimetable(bool useSharedColours) {
             HashSet<string> names = new HashSet<string>();
@@ -469,19 +469,13 @@ namespace CyviTia.ACalWinFormLib.Data {
         }
 
         private static string SharedColourFor(string name) {
-            foreach (ACalMcmDataset.TimetableCategoriesRow c in ACalData.MMCDataset.TimetableCategories) {
-                if (c.RowState != DataRowState.Deleted && ACalCategories.CategoryCheckedWithYearAdded(c.Name) == name) {
-                    return c.ColourName;
-                }
-            }
-
             foreach (ACalMcmDataset.CommonCategoriesRow c in ACalData.MMCDataset.CommonCategories) {
                 if (c.RowState != DataRowState.Deleted && ACalCategories.CategoryCheckedWithYearAdded(c.Name) == name) {
                     return c.ColourName;
                 }
             }
 
-            return null;
+            return ACalData.MMCDataset.ColorBasedOnInitialCapitals(name);
         }
 
         /// <summary>Adds the timetable's categories to Outlook's list, or corrects their colour.</summary>
