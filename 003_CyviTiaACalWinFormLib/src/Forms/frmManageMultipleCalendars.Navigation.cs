@@ -233,7 +233,8 @@ namespace CyviTia.ACalWinFormLib.Forms
             // sessions refuses the step.
             if (aCalTimetable.TimetableSessions.Count != sessionCount)
             {
-                NotifyUserThatSessionsDoNotMatch(sessionCount, aCalTimetable.TimetableSessions.Count);
+                // The message takes the list count, which holds the extra "none" entry that this count has not.
+                NotifyUserThatSessionsDoNotMatch(sessionCount + 1, aCalTimetable.TimetableSessions.Count);
                 return false;
             }
 
