@@ -217,6 +217,28 @@ namespace WinFormLib.Tests
             Assert.Equal(expected, got);
         }
 
+        /// <summary>Back and a new one-line-per-lesson file: the heading-links page keeps its headings and stores them for the new file.</summary>
+        [Fact]
+        public void MapTimetableHeadings_NewFileAfterBack_KeepsTheHeadingsChosen()
+        {
+            MMC.SelectedActionMode = MMC.ActionMode.Create;
+            string got = null;
+            Wizard(f =>
+            {
+                Set(f, "timetableImportLayout", Enum.Parse(Get(f, "timetableImportLayout").GetType(), "CSVOneLinePerLesson"));
+                Located(f, Write("a.csv", "Teacher,Period,Class,Room\nAL,Mon:1,7A,M1"), true);
+                Call(f, "MapTimetableDataHeadings");
+                foreach (var (box, heading) in new[] { ("fieldMappedToFullSessionNameComboBox", "Period"), ("fieldMappedToSubjectComboBox", "Class"), ("fieldMappedToLocationComboBox", "Room"), ("fieldMappedtoTeacherComboBox", "Teacher") })
+                    ((ComboBox)Get(f, box)).SelectedItem = heading;
+                Located(f, Write("b.csv", "Teacher,Period,Class,Room\nBH,Tue:2,9C,E2"), true);
+                Call(f, "MapTimetableDataHeadings");
+                Call(f, "ImportTimetableData");
+                var t = ACalData.MMCDataset.Timetable[0];
+                got = string.Join("|", t.Teacher, t.Session, t.Subject, t.Location);
+            });
+            Assert.Equal("BH|Tue:2|9C|E2", got);
+        }
+
         /// <summary>Update route: the new timetable is compared with the held one (rows "Created"), per format.</summary>
         [Theory]
         [InlineData("SIMS", "", "new.xml", "sims", "Mrs Ann Lee|Mon:1|10A/Ma|M1;Mrs Ann Lee|Mon:2|11B/Ma|M2",

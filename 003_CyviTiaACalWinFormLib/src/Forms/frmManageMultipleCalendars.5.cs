@@ -89,6 +89,10 @@ namespace CyviTia.ACalWinFormLib.Forms
                             this.fieldMappedtoTeacherComboBox.Items.Add(colNamesArr[i]);
                         }
                     }
+                    // A box keeps the heading chosen for an earlier file (Back and import again); choosing it again in the
+                    // new list stores it in the new file's mappings row, as the box shows.
+                    foreach (ComboBox box in new[] { fieldMappedToFullSessionNameComboBox, fieldMappedToSubjectComboBox, fieldMappedToLocationComboBox, fieldMappedtoTeacherComboBox })
+                        box.SelectedItem = box.Text;
                 }
                 catch (Exception ex)
                 {
