@@ -239,6 +239,16 @@ namespace WinFormLib.Tests
             Assert.Equal("BH|Tue:2|9C|E2", got);
         }
 
+        /// <summary>A wizard closed after a run leaves the shared data to the next run: its boxes are ticked and read there.</summary>
+        [Fact]
+        public void SecondRun_TickedBoxIsRead()
+        {
+            RunCreateRoute();
+            string step = null;
+            Wizard(f => { Check(f, "individualTimetablesCheckBox"); Next(f); step = Step(f); });
+            Assert.Equal("MatchImportSessionNamesWithACalSessionNames", step);
+        }
+
         /// <summary>Update route: the new timetable is compared with the held one (rows "Created"), per format.</summary>
         [Theory]
         [InlineData("SIMS", "", "new.xml", "sims", "Mrs Ann Lee|Mon:1|10A/Ma|M1;Mrs Ann Lee|Mon:2|11B/Ma|M2",

@@ -279,6 +279,9 @@ namespace CyviTia.ACalWinFormLib.Forms
         {
             if (disposing && components != null)
             {
+                // Mono's BindingSource goes on following the shared data set once disposed, so a closed wizard's bindings wrote to it at the next run.
+                if (Type.GetType("Mono.Runtime") != null)
+                    foreach (System.ComponentModel.IComponent component in components.Components) if (component is BindingSource) ((BindingSource)component).RaiseListChangedEvents = false;
                 components.Dispose();
             }
             base.Dispose(disposing);
