@@ -242,6 +242,8 @@ namespace CyviTia.ACalWinFormLib.Forms
             // Must run before PreviewTotalsMessage and before creation so the shared duplicate
             // flag matches the tick box of the chosen deployment option.
             SetCheckingForDuplicatesIfSelected();
+            // PreviewTotalsMessage warns from the batch mode, so it is chosen for this run before the message.
+            this.SelectBatchModeIfAppropriate();
             CyviTia.AddinUtils.Log.Record("Checking for duplicates: " + this.chkCheckForDuplicates.Checked.ToString());
             if (ACalData.MMCDataset.StaffSelectedCount() == 1)
             {
