@@ -886,9 +886,10 @@ namespace CyviTia.ACalWinFormLib.Data {
             // file of some of the staff leaves the others' lessons as they are).
             foreach (TimetableRow heldTT in Timetable)
             {
+                string teacherFilter = $"[Teacher]='{heldTT.Teacher.Replace("'", "''")}'";
                 if ((heldTT.UpdateAction == "Created" || heldTT.UpdateAction == "Changed")
-                    && Timetable2.Select($"[Teacher]='{heldTT.Teacher.Replace("'", "''")}'").Length > 0
-                    && Timetable2.Select($"[Session]='{heldTT.Session.Replace("'", "''")}' and [Teacher]='{heldTT.Teacher.Replace("'", "''")}'").Length == 0)
+                    && Timetable2.Select(teacherFilter).Length > 0
+                    && Timetable2.Select($"[Session]='{heldTT.Session.Replace("'", "''")}' and {teacherFilter}").Length == 0)
                 {
                     heldTT.UpdateAction = "Delete";
                 }
