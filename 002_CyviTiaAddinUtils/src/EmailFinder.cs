@@ -46,14 +46,18 @@ namespace CyviTia.AddinUtils
                 // Single quotes are doubled so that an address with an apostrophe cannot end the
                 // quoted value in the Outlook filter string early.
                 string filterAddress = (emailAddress ?? string.Empty).Replace("'", "''");
-                olFirstItemFound = (MailItem)olItems.Find("[SenderEmailAddress]='" + filterAddress + "'");
-                if (olFirstItemFound == null)
+                object olNextItem = olItems.Find("[SenderEmailAddress]='" + filterAddress + "'");
+                if (olNextItem == null)
                 {
                     MessageBox.Show("No matching emails found for " + emailAddress);
                     return false;
                 }
 
-                CopyToTempFolder(olFirstItemFound, tempFolder);
+                // A meeting request or report from the sender is passed over, like in the loop below.
+                if (olNextItem is MailItem)
+                {
+                    CopyToTempFolder((MailItem)olNextItem, tempFolder);
+                }
                 // Cleared so the first loop pass does not release the item already handled; each
                 // later pass releases the previous match before moving on to the next one.
                 olFirstItemFound = null;
@@ -64,13 +68,14 @@ namespace CyviTia.AddinUtils
                         CyviTia.AddinUtils.ComObjects.ReleaseComObject(olFirstItemFound);
                     }
 
-                    olFirstItemFound = (MailItem)olItems.FindNext();
+                    olNextItem = olItems.FindNext();
+                    olFirstItemFound = olNextItem as MailItem;
                     if (olFirstItemFound != null)
                     {
                         CopyToTempFolder(olFirstItemFound, tempFolder);
                     }
                 }
-                while (olFirstItemFound != null);
+                while (olNextItem != null);
                 return true;
             }
             catch (System.Exception ex)
