@@ -12,8 +12,8 @@ namespace CyviTia.AddinUtils
     public static class MessageSent
     {
         /// <summary>
-        /// Shared across calls and never reset in On, so a date found by an earlier call stays set
-        /// and makes the header search below stop on the first line.
+        /// Shared across calls; reset at the start of On so a date found by an earlier call does
+        /// not carry over into the header search below.
         /// </summary>
         static DateTime dtSentOn;
         static MessageSent()
@@ -30,6 +30,7 @@ namespace CyviTia.AddinUtils
             // Built before the search because SentOnFromMessageIfNoHeaderFound rewrites entries of
             // the array in place; this keeps the lines the user sees in their original form.
             string strLinesAsOneString = LinesAsString(lines);
+            dtSentOn = DateTime.MinValue;
             try
             {
                 for (int count = 0; count < lines.Length; count++)
@@ -369,7 +370,7 @@ namespace CyviTia.AddinUtils
         {
             if (string.IsNullOrEmpty(SelectedCorrespondence.HtmlBodyForEmailBeingProcessed))
                 Log.Record("No HTMLBody");
-            string BodyContent = HtmlBodyWithoutPreviousSections(SelectedCorrespondence.HtmlBodyForEmailBeingProcessed);
+            string BodyContent = HtmlBodyWithoutPreviousSections(SelectedCorrespondence.HtmlBodyForEmailBeingProcessed ?? string.Empty);
             SelectedCorrespondence.dsCorrespondence.MinDateMessageInfo.AddMinDateMessageInfoRow(BodyContent);
             return AskUserToEnterDate(sentOn, lines);
         }
@@ -391,8 +392,8 @@ namespace CyviTia.AddinUtils
             {
                 // Both pickers start at their lowest value so that a value the user has not set
                 // can be told apart from a real date.
-                frmDateTimeEdit.datePicker.MinDate = DateTime.MinValue;
-                frmDateTimeEdit.timePicker.MinDate = DateTime.MinValue;
+                frmDateTimeEdit.datePicker.MinDate = DateTimePicker.MinimumDateTime;
+                frmDateTimeEdit.timePicker.MinDate = DateTimePicker.MinimumDateTime;
                 frmDateTimeEdit.datePicker.Value = frmDateTimeEdit.datePicker.MinDate;
                 frmDateTimeEdit.timePicker.Value = frmDateTimeEdit.timePicker.MinDate;
                 frmDateTimeEdit.txtMessageHeading.Text = lines;
