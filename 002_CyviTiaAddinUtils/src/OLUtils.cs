@@ -790,11 +790,11 @@ namespace CyviTia.AddinUtils
 
 			// Loops until the folder is empty and always takes the first item, so deleting never
 			// shifts a loop index. A folder whose items cannot be deleted keeps this loop going
-			// forever. Each pass casts to MailItem, so a non-mail item in the folder makes the
-			// cast throw and stops the loop.
+			// forever. Each pass calls Delete late-bound, so items of any type in the folder are
+			// deleted.
 			while (olFolder.Items.Count > 0)
 			{
-				Outlook.MailItem itm = olFolder.Items.GetFirst();
+				dynamic itm = olFolder.Items.GetFirst();
 				itm.Delete();
 			}
 		}
