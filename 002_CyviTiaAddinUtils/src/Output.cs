@@ -381,14 +381,22 @@ namespace CyviTia.AddinUtils
 
             if (messageText.ToLower().Contains("<b>attachments"))
             {
-                // The label is found case-insensitively above but located here with the exact text
-                // "<B>Attachments:". The span up to the next "<BR/>" after it is replaced by the
-                // link text built for messageID.
-                int indexOfEndOfLabel = messageText.IndexOf("<B>Attachments:") + 24;
+                // The label is located case-insensitively as "<B>Attachments:". The span up to the
+                // next "<BR/>" after it is replaced by the link text built for messageID.
+                int indexOfLabel = messageText.IndexOf("<B>Attachments:", StringComparison.OrdinalIgnoreCase);
+                if (indexOfLabel < 0 || indexOfLabel + 24 > messageText.Length)
+                {
+                    return messageText;
+                }
+                int indexOfEndOfLabel = indexOfLabel + 24;
 
                 restOfMessageBeforeAttachments = messageText.Substring(0, indexOfEndOfLabel);
                 attachmentsTextSnippet = messageText.Substring(indexOfEndOfLabel);
-                int indexOfEndOfAttachmentsSnippet = attachmentsTextSnippet.IndexOf("<BR/>");
+                int indexOfEndOfAttachmentsSnippet = attachmentsTextSnippet.IndexOf("<BR/>", StringComparison.OrdinalIgnoreCase);
+                if (indexOfEndOfAttachmentsSnippet < 0)
+                {
+                    return messageText;
+                }
                 restOfMessageAfterAttachments = attachmentsTextSnippet.Substring(indexOfEndOfAttachmentsSnippet);
 
                 attachmentsTextSnippet = SelectedCorrespondence.dsCorrespondence.HRefTextForAttachmentsForMessage(messageID);
