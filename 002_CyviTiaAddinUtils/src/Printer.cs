@@ -249,12 +249,16 @@ namespace CyviTia.AddinUtils
                 }
                 catch (Exception ex)
                 {
-                    // Only this exact English exception message gets a user notice. Every other
-                    // failure, and the same failure on a non-English system, is swallowed
-                    // silently.
+                    // Only this exact English exception message gets the specific user notice. Every
+                    // other failure, and the same failure on a non-English system, goes to the
+                    // error handler.
                     if (ex.Message == "No application is associated with the specified file for this operation")
                     {
                         NotifyNoApplicationAssociatedWithTheSpecifiedFileForThisOperation(fileName);
+                    }
+                    else
+                    {
+                        ErrorHandler.Handle(ex, "Printing file", fileName);
                     }
                 }
             }
