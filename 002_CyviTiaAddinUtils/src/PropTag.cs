@@ -40,7 +40,7 @@ namespace CyviTia.AddinUtils
             ContactsEmail2 = "\"http://schemas.microsoft.com/mapi/id/{00062004-0000-0000-C000-000000000046}/8094001f\"";
             ContactsEmail3 = "\"http://schemas.microsoft.com/mapi/id/{00062004-0000-0000-C000-000000000046}/80a4001f\"";
 
-            Body = "\"http://schemas.microsoft.com/mapi/proptag/0x0FFF0102\"";
+            Body = "\"http://schemas.microsoft.com/mapi/proptag/0x1000001F\"";
             Start = "\"urn:schemas:calendar:dtstart\"";
 
             Category = "\"urn:schemas-microsoft-com:office:office#Keywords\"";
