@@ -136,9 +136,8 @@ namespace CyviTia.AddinUtils
                
 
                 FullValueName = retKey.Name;
-                // The hive chosen above is used only to name the key in logs. The lookup itself
-                // always reopens HKEY_CURRENT_USER.
-                using (retKey = Registry.CurrentUser.OpenSubKey("Software", true))
+                // The hive chosen above is used to name the key in logs and for the lookup itself.
+                using (retKey)
                 {
 
 
