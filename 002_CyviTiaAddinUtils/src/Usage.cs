@@ -357,6 +357,7 @@ namespace CyviTia.AddinUtils
 
 			sbHeadings.Append("Hdr wrd,");
 			sbCheckString.Append(HeadingWord + ",");
+			sbHeadings.Append("Hdr num,");
 			sbCheckString.Append(BoolAsString(HeadingIncludeNumber) + ",");
 
 
@@ -435,7 +436,7 @@ namespace CyviTia.AddinUtils
 			sbCheckString.Append(BoolAsString(KeepFormOpen) + ",");
 
 			sbHeadings.Append("Save name,");
-			sbCheckString.Append(SaveName);
+			sbCheckString.Append(SaveName + ",");
 
 			sbHeadings.Append("Welcome frm,");
 			sbCheckString.Append(BoolAsString(ShowWelcomeForm) + ",");
@@ -463,7 +464,7 @@ namespace CyviTia.AddinUtils
 			sbHeadings2.Append("UVersion,");
 			sbUsage.Append(Version.ToString() + ",");
 			sbHeadings2.Append("Check,");
-			// For a row whose text values contain no commas, the count is 64 + 4 = 68. A different
+			// For a row whose text values contain no commas, the count is 65 + 4 = 69. A different
 			// number means the values did not split into the expected columns.
 			sbUsage.Append(CommasInString(sbCheckString.ToString()).ToString() + ",");
 			sbHeadings2.Append("PfT ver,");
