@@ -33,16 +33,16 @@ namespace CyviTia.AddinUtils
             object style2 = "Heading 2";
             oPara2.Range.set_Style(ref style2);
 
-            // Pasting over doc.Range() replaces the whole document, including the two headings
-            // added above.
-            doc.Range().Paste();
+            // Pasting at the end of the document keeps the two headings added above.
+            doc.Range(doc.Content.End - 1, doc.Content.End - 1).Paste();
 
             //Arrange headers and footers with page numbers
+            Word.Application wordApp2 = null;
             try
             {
-                // A second, hidden Word instance is started; it is only quit on success, so an
-                // exception leaves it running.
-                Word.Application wordApp2 = new Word.Application();
+                // A second, hidden Word instance is started; it is quit on success or on an
+                // exception.
+                wordApp2 = new Word.Application();
                 wordApp2.Visible = false;
                 object missing = System.Reflection.Missing.Value;
                 Word.Document aDoc = wordApp2.Documents.Add(ref missing, ref missing, ref missing, ref missing);
@@ -56,9 +56,8 @@ namespace CyviTia.AddinUtils
                     headerRange.ParagraphFormat.Alignment = Word.WdParagraphAlignment.wdAlignParagraphCenter;
                     headerRange.Font.ColorIndex = Word.WdColorIndex.wdBlue;
                     headerRange.Font.Size = 10;
-                    // Setting Text after adding the PAGE field replaces the range, so the field is
-                    // overwritten by the text.
-                    headerRange.Text = "Header text goes here";
+                    // Inserting the text before the PAGE field keeps the field in the header.
+                    headerRange.InsertBefore("Header text goes here");
                 }
                 foreach (Word.Section wordSection in aDoc.Sections)
                 {
@@ -71,7 +70,11 @@ namespace CyviTia.AddinUtils
 
                 }
 
-                Clipboard.SetText(HTMLBuilder.HTMLOpeningBlock);
+                // The HTML clipboard format needs its header of byte offsets before the markup.
+                string htmlHeader = "Version:0.9\r\nStartHTML:{0:D10}\r\nEndHTML:{1:D10}\r\nStartFragment:{0:D10}\r\nEndFragment:{1:D10}\r\n";
+                int htmlStart = string.Format(htmlHeader, 0, 0).Length;
+                int htmlEnd = htmlStart + Encoding.UTF8.GetByteCount(HTMLBuilder.HTMLOpeningBlock);
+                Clipboard.SetText(string.Format(htmlHeader, htmlStart, htmlEnd) + HTMLBuilder.HTMLOpeningBlock, TextDataFormat.Html);
 
                 //Header / footer with pages - Paste Content at the beginning of the document
                 aDoc.Content.SetRange(0, 0);
@@ -136,6 +139,11 @@ namespace CyviTia.AddinUtils
             }
             catch (Exception ex)
             {
+                if (wordApp2 != null)
+                {
+                    wordApp2.Quit(Word.WdSaveOptions.wdDoNotSaveChanges);
+                    wordApp2 = null;
+                }
                 MessageBox.Show(ex.Message);
             }
         }
@@ -264,7 +272,7 @@ namespace CyviTia.AddinUtils
                 Word.Hyperlink objHyperink;
 
                 //address within doc
-                object address = "#MessageList";
+                object address = addressForJump;
                 object oMissing = System.Reflection.Missing.Value;
                 object target = text;
                 object addressItem = target;

@@ -66,6 +66,11 @@ namespace Microsoft.Office.Interop.Word
         {
             Quit();
         }
+
+        public void Quit(WdSaveOptions SaveChanges)
+        {
+            Quit();
+        }
     }
 
     public class Documents : IEnumerable
@@ -105,6 +110,7 @@ namespace Microsoft.Office.Interop.Word
         Range Content { get; }
         Range Range();
         Range Range(ref object Start, ref object End);
+        Range Range(object Start, object End);
         Sections Sections { get; }
         Tables Tables { get; }
         Bookmarks Bookmarks { get; }
@@ -170,6 +176,11 @@ namespace Microsoft.Office.Interop.Word
             int start = Start is int s ? s : 0;
             int end = End is int e ? e : length;
             return new Range(Body, start, end, this);
+        }
+
+        public Range Range(object Start, object End)
+        {
+            return Range(ref Start, ref End);
         }
 
         public Sections Sections { get => sections; }
@@ -253,8 +264,8 @@ namespace Microsoft.Office.Interop.Word
             SetRange(start, end);
         }
 
-        internal int Start { get => start; }
-        internal int End { get => end; }
+        public int Start { get => start; }
+        public int End { get => end; }
 
         public string Text
         {
@@ -314,6 +325,12 @@ namespace Microsoft.Office.Interop.Word
         internal void InsertAfter(string Text)
         {
             Story.Replace(end, end, Text);
+            end += Text.Length;
+        }
+
+        public void InsertBefore(string Text)
+        {
+            Story.Replace(start, start, Text);
             end += Text.Length;
         }
 
@@ -842,6 +859,7 @@ namespace Microsoft.Office.Interop.Word
     public enum WdExportItem { wdExportDocumentContent }
     public enum WdExportCreateBookmarks { wdExportCreateWordBookmarks }
     public enum WdSaveFormat { wdFormatHTML }
+    public enum WdSaveOptions { wdDoNotSaveChanges }
     public enum WdRecoveryType { wdFormatOriginalFormatting }
     public enum WdLineSpacing { wdLineSpaceSingle }
 }
