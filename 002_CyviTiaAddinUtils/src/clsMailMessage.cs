@@ -1081,10 +1081,16 @@ namespace CyviTia.AddinUtils
 
                     try
                     {
-                        // Both bodies are restored from the backups taken in the constructor, then
-                        // saved. A failure is logged and not raised.
-                        olMail.Body = plainTextBodyBackup;
-                        olMail.HTMLBody = HtmlBodyBackup;
+                        // The body matching the mail's format is restored from the backups taken in
+                        // the constructor, then saved. A failure is logged and not raised.
+                        if (olMail.BodyFormat == Outlook.OlBodyFormat.olFormatPlain)
+                        {
+                            olMail.Body = plainTextBodyBackup;
+                        }
+                        else
+                        {
+                            olMail.HTMLBody = HtmlBodyBackup;
+                        }
                         olMail.Save();
                     }
                     catch (Exception exc)
