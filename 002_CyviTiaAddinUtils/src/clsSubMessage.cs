@@ -205,7 +205,7 @@ namespace CyviTia.AddinUtils
             else
             {
                 bodyHTML = HTMLbody;
-                bodyText = Mail.TidyBody(HTMLbody, true);
+                bodyText = Mail.PlainText(HTMLbody);
                 sentOn = olMail.SentOn;
                 sentTo = olMail.To;
                 sentFrom = olMail.SenderName;
