@@ -693,7 +693,7 @@ namespace CyviTia.ACalWinFormLib.Data {
                             if (ThisIsSubjectElement(nodeName, previousNodeName, reader.IsEmptyElement)) {
                                 colNum++;
 
-                                if (colNum > colNames.Count) {
+                                if (colNum >= colNames.Count) {
                                     colNum = 1;
                                 }
 
@@ -934,7 +934,7 @@ namespace CyviTia.ACalWinFormLib.Data {
             string[] nameParts = fullName.Split(' ');
 
             string firstName = string.Empty;
-            firstName = nameParts[0];
+            firstName = nameParts[0].Substring(0, 1);
             if ((nameParts[0] == "Mr") || (nameParts[0] == "Ms") || (nameParts[0] == "Mrs") || (nameParts[0] == "Dr") || (nameParts[0] == "Sir")) {
                 firstName = nameParts[1].Substring(0, 1);
             }
