@@ -230,9 +230,9 @@ namespace CyviTia.ACalWinFormLib.Forms
             {
                 // This branch covers a dt that falls before the week-start day in DayOfWeek
                 // numbering (Sunday = 0). It moves forward to the next start, then adds the count
-                // of ticked days.
+                // of ticked days less one.
                 int noOfDaysToNextStart = (int)dowWeekStart - (int)dt.DayOfWeek;
-                dtLastWeekDay = dt.AddDays(noOfDaysToNextStart + intNumberOfDaysThatAreTimetabled);
+                dtLastWeekDay = dt.AddDays(noOfDaysToNextStart + intNumberOfDaysThatAreTimetabled - 1);
             }
 
             return dtLastWeekDay;
