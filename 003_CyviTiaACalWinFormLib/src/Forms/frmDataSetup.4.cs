@@ -342,7 +342,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                         messageString.AppendLine("Please enter a name for the session.");
                         isIncompleteRow = true;
                     }
-                    if (startCell.Value == null)
+                    if (startCell.Value == null || startCell.Value is DBNull)
                     {
                         messageString.AppendLine("Please enter a start time.");
                         isIncompleteRow = true;
@@ -394,7 +394,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             // The default length changes only when two rows validated one after another have the
             // same length, e.g. 50 then 50 minutes sets it to 50, while 50 then 60 leaves it as it
             // was and remembers 60.
-            if (cell1.Value != null)
+            if (cell1.Value != null && !(cell1.Value is DBNull) && cell2.Value != null && !(cell2.Value is DBNull))
             {
                 DateTime dtmSessionStart = (DateTime)cell1.Value;
                 TimeSpan tmpNewSessionLength = (DateTime)cell2.Value - dtmSessionStart;
@@ -468,7 +468,7 @@ namespace CyviTia.ACalWinFormLib.Forms
         private DateTime StartTimeFromRow(int rowIndex)
         {
             DataGridViewCell cell = sessionsDataGridView.Rows[rowIndex].Cells[SessionStartTimeTextBoxColumn.Index];
-            if (cell.Value != null)
+            if (cell.Value != null && !(cell.Value is DBNull))
             {
                 return (DateTime)cell.Value;
             }
@@ -477,7 +477,7 @@ namespace CyviTia.ACalWinFormLib.Forms
         private DateTime EndTimeFromRow(int rowIndex)
         {
             DataGridViewCell cell = sessionsDataGridView.Rows[rowIndex].Cells[SessionEndTimeTextBoxColumn.Index];
-            if (cell.Value != null)
+            if (cell.Value != null && !(cell.Value is DBNull))
             {
                 return (DateTime)cell.Value;
             }
