@@ -656,9 +656,9 @@ namespace CyviTia.ACalWinFormLib.Forms
 
         private void mnuRenameTimetableTab_Click(object sender, EventArgs e)
         {
-            // The default tab is identified by the page object here. Delete identifies it by its
-            // text instead.
-            if (tabControlTimetables.SelectedTab == tabTimetable1)
+            // The default tab is identified by the page object or its first position here. Delete
+            // identifies it by its text instead.
+            if (tabControlTimetables.SelectedTab == tabTimetable1 || tabControlTimetables.SelectedIndex == 0)
             {
                 StringBuilder message = new StringBuilder();
                 message.AppendLine("The currently selected tab is " + tabControlTimetables.SelectedTab.Text);
@@ -897,7 +897,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             if (e.ColumnIndex == categoryNameTextBoxColumn.Index)
             {
 
-                string outlookColourName = categoriesDataGridView[categoryColourComboBoxColumn.Index, e.RowIndex].Value.ToString();
+                string outlookColourName = Convert.ToString(categoriesDataGridView[categoryColourComboBoxColumn.Index, e.RowIndex].Value);
                 // The literal quoted "None" is the entry for no colour. That entry and an empty
                 // value keep the default cell style.
                 if (outlookColourName != "\"None\"" && (!String.IsNullOrEmpty(outlookColourName)))
