@@ -374,13 +374,13 @@ namespace CyviTia.ACalWinFormLib.Forms
                 chkUseTemplateForTT.Checked = ACalData.MMCDataset.TaskSettings[0].UseTemplatesForTT;
             }
             ACalTemplates.FillTemplateList();
+            string s = ACalData.MMCDataset.TaskSettings[0].SelectedTemplate;
             comboBoxForTimetableTemplates.DataSource = ACalTemplates.TemplateList;
 
-            string s = ACalData.MMCDataset.TaskSettings[0].SelectedTemplate;
             // A saved template name is restored only if it is still in the refreshed template
             // list.
             if (ACalTemplates.TemplateList.Contains(s))
-                comboBoxForTimetableTemplates.SelectedText = s;
+                comboBoxForTimetableTemplates.SelectedItem = s;
 
             comboBoxForTimetableTemplates.Visible = chkUseTemplateForTT.Checked;
             // Lets the combo box and checkbox repaint before the wizard panel changes.
