@@ -346,7 +346,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                 if (ACalData.MMCDataset.StaffMappings[0].FieldMappedToStaffCode == string.Empty)
                     importStaffCode = false;
 
-                importStaffID = false;
+                importStaffID = true;
                 if (ACalData.MMCDataset.StaffMappings[0].FieldMappedToStaffID == string.Empty)
                     importStaffID = false;
 
