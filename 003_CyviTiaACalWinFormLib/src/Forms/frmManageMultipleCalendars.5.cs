@@ -60,9 +60,8 @@ namespace CyviTia.ACalWinFormLib.Forms
                     this.fieldMappedToLocationComboBox.Items.Clear();
                     this.fieldMappedToSubjectComboBox.Items.Clear();
                     this.fieldMappedtoTeacherComboBox.Items.Clear();
-                    // The file is reopened from the dialog's current name, not from the stored
-                    // mapping file name checked above, so both must refer to the same file.
-                    System.IO.StreamReader sr = new StreamReader(this.openFileDialog1.FileName);
+                    // The file is reopened from the stored mapping file name checked above.
+                    System.IO.StreamReader sr = new StreamReader(ACalData.MMCDataset.TimetableMappings[0].FileName);
                     colNames = sr.ReadLine();
                     firstRowData = sr.ReadLine();//used when no column name
                     string[] colNamesArr = colNames.Split(',');
@@ -675,28 +674,14 @@ namespace CyviTia.ACalWinFormLib.Forms
             System.IO.StreamReader sr = new StreamReader(ACalData.MMCDataset.TimetableMappings[0].FileName);
             string[] colNamesArr = sr.ReadLine().Split(',');
 
-            // Each index stays 0 when its mapped name is not among columns 1 to 3, so that field
+            // Each index stays 0 when its mapped name is not among the header columns, so that field
             // is then read from column 0 of every data line. With headers
             // "CHK,Period,Room,Subject", period maps to 1, location to 2 and subject to 3.
-            int periodIndex = 0;
-            // The header must have at least four comma-separated entries, or indexing column 3
-            // throws. When a name appears in more than one column, the highest matching index wins
-            // because the later checks overwrite earlier ones.
-            if (colNamesArr[1] == navFullSessionName) { periodIndex = 1; }
-            if (colNamesArr[2] == navFullSessionName) { periodIndex = 2; }
-            if (colNamesArr[3] == navFullSessionName) { periodIndex = 3; }
-            int subjectIndex = 0;
-            if (colNamesArr[1] == navSubject) { subjectIndex = 1; }
-            if (colNamesArr[2] == navSubject) { subjectIndex = 2; }
-            if (colNamesArr[3] == navSubject) { subjectIndex = 3; }
-            int locationIndex = 0;
-            if (colNamesArr[1] == navLocation) { locationIndex = 1; }
-            if (colNamesArr[2] == navLocation) { locationIndex = 2; }
-            if (colNamesArr[3] == navLocation) { locationIndex = 3; }
-            int teacherIdIndex = 0;
-            if (colNamesArr[1] == navTeacher) { teacherIdIndex = 1; }
-            if (colNamesArr[2] == navTeacher) { teacherIdIndex = 2; }
-            if (colNamesArr[3] == navTeacher) { teacherIdIndex = 3; }
+            // When a name appears in more than one column, the highest matching index wins.
+            int periodIndex = Math.Max(0, Array.LastIndexOf(colNamesArr, navFullSessionName));
+            int subjectIndex = Math.Max(0, Array.LastIndexOf(colNamesArr, navSubject));
+            int locationIndex = Math.Max(0, Array.LastIndexOf(colNamesArr, navLocation));
+            int teacherIdIndex = Math.Max(0, Array.LastIndexOf(colNamesArr, navTeacher));
 
             // Skip the first line, it is the column headings including the date in column 1
             string line;
