@@ -735,10 +735,14 @@ namespace CyviTia.ACalWinFormLib.Forms
             Data.ACalData.MMCDataset.TaskSettings[0].MISDBName = txtMISdbName.Text;
             Data.ACalData.MMCDataset.TaskSettings[0].MISUserName = txtMISUserName.Text;
             // The password is written only when the user asks for it to be remembered. Otherwise
-            // any password saved earlier stays unchanged.
+            // any password saved earlier is cleared.
             if (chkRememberMISPassword.Checked)
             {
                 Data.ACalData.MMCDataset.TaskSettings[0].MISPassword = txtMISPassword.Text;
+            }
+            else
+            {
+                Data.ACalData.MMCDataset.TaskSettings[0].MISPassword = string.Empty;
             }
             // Saving here keeps the connection details even if the wizard is left before
             // finishing.
