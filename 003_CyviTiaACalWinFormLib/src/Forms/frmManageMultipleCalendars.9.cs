@@ -353,8 +353,8 @@ namespace CyviTia.ACalWinFormLib.Forms
         /// <param name="e">event arguments</param>
         private void staffDataGridView_KeyPress(object sender, KeyPressEventArgs e)
         {
-            // This throws when no cell is current or the cell value is null.
-            string newValue = staffDataGridView.CurrentCell.Value.ToString();
+            // An empty string is used when no cell is current or the cell value is null.
+            string newValue = staffDataGridView.CurrentCell?.Value?.ToString() ?? string.Empty;
 
             if (e.KeyChar == '@')
             {
