@@ -48,6 +48,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             node6 = new TreeNode();  // this node will be for a restriction in an MDT type e.g. XDataRecord
 
             nodeX = new TreeNode();
+            topNode = null;
 
             tView1.Nodes.Clear();
             elementNamesAlreadyProcessed.Clear();
@@ -114,6 +115,7 @@ namespace CyviTia.ACalWinFormLib.Forms
             }
             finally
             {
+                reader.Close();
                 // Expands whatever was built, even after an error partway through the file.
                 tView1.ExpandAll();
             }
