@@ -134,6 +134,11 @@ namespace CyviTia.ACalWinFormLib.Logic
                 GetUsersTemplateFolder();
             }
 
+            if (olTemplateFolder == null)
+            {
+                return;
+            }
+
             Outlook.AppointmentItem oTemplate = null;
              for (int i = 1; i < olTemplateFolder.Items.Count + 1; i++)
             {
