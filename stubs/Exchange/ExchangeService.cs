@@ -115,7 +115,7 @@ namespace Microsoft.Exchange.WebServices.Data
         internal FindItemsResults<Item> FindItemsIn(string mailbox, WellKnownFolderName folder, SearchFilter searchFilter, ItemView view)
         {
             List<Item> matching = MailboxStore.Load(this, mailbox, folder).Where(i => searchFilter == null || searchFilter.Matches(i)).ToList();
-            return new FindItemsResults<Item>(matching.Count, matching.Skip(view.Offset).Take(view.PageSize));
+            return new FindItemsResults<Item>(matching.Count, view.Offset, matching.Skip(view.Offset).Take(view.PageSize));
         }
 
         /// <summary>

@@ -117,15 +117,19 @@ namespace Microsoft.Exchange.WebServices.Data
 
     public sealed class FindItemsResults<TItem> : IEnumerable<TItem> where TItem : Item
     {
-        internal FindItemsResults(int totalCount, IEnumerable<TItem> items)
+        private readonly int offset;
+
+        internal FindItemsResults(int totalCount, int offset, IEnumerable<TItem> items)
         {
             TotalCount = totalCount;
+            this.offset = offset;
             Items = new Collection<TItem>(items.ToList());
         }
 
         public int TotalCount { get; }
         public Collection<TItem> Items { get; }
-        public bool MoreAvailable => Items.Count < TotalCount;
+        public bool MoreAvailable => offset + Items.Count < TotalCount;
+        public int? NextPageOffset => MoreAvailable ? offset + Items.Count : (int?)null;
         public IEnumerator<TItem> GetEnumerator() => Items.GetEnumerator();
         IEnumerator IEnumerable.GetEnumerator() => Items.GetEnumerator();
     }

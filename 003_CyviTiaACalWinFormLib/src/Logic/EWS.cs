@@ -1285,8 +1285,7 @@ namespace CyviTia.ACalWinFormLib.Logic
             //loop through all the appointments within the calendar object,
             //searching for and deleting appointments according to category.
             ItemView v = new ItemView(int.MaxValue);
-            foreach (Appointment apt in exchangeService.FindItems(WellKnownFolderName.Calendar,
-                                    v))
+            foreach (Appointment apt in AllCalendarAppointments(v))
                 {
                 //v2.5 loop through properties of the appointment looking for the category and for search text
                 if (AptIsWithinValidDateRange(apt, dateRangeStart, dateRangeEnd))
@@ -1407,18 +1406,39 @@ namespace CyviTia.ACalWinFormLib.Logic
             return result;
             }
 
+        private static Collection<Appointment> AllCalendarAppointments(ItemView v)
+            {
+            Collection<Appointment> all = new Collection<Appointment>();
+            FindItemsResults<Item> results;
+            do
+                {
+                results = exchangeService.FindItems(WellKnownFolderName.Calendar, v);
+                foreach (Appointment apt in results)
+                    {
+                    all.Add(apt);
+                    }
+                if (results.NextPageOffset.HasValue)
+                    {
+                    v.Offset = results.NextPageOffset.Value;
+                    }
+                }
+            while (results.MoreAvailable && results.NextPageOffset.HasValue);
+            return all;
+            }
+
         private static bool SearchTextFoundInSubject(Appointment apt, string searchText, bool ignoreCase)
             {
+            string subject = apt.Subject ?? string.Empty;
             if (ignoreCase)
                 {
-                if (apt.Subject.ToLower().Contains(searchText.ToLower()))
+                if (subject.ToLower().Contains(searchText.ToLower()))
                     {
                     return true;
                     }
                 }
             else
                 {
-                if (apt.Subject.Contains(searchText))
+                if (subject.Contains(searchText))
                     {
                     return true;
                     }
