@@ -551,10 +551,13 @@ namespace CyviTia.ACalWinFormLib.Logic
             if (sessionName.Contains('['))
             {
                 int startIndex = sessionName.IndexOf('[');
-                int endIndex = sessionName.IndexOf(']');
-                // The brackets are included, so "[Mon] P1" gives "[Mon]". A ']' before the '['
-                // makes the length negative and throws an exception, which CopySessions swallows.
-                prefix = sessionName.Substring(startIndex, endIndex - startIndex + 1);
+                int endIndex = sessionName.IndexOf(']', startIndex);
+                // The brackets are included, so "[Mon] P1" gives "[Mon]". Without a ']' after the
+                // '[', the prefix stays empty.
+                if (endIndex >= 0)
+                {
+                    prefix = sessionName.Substring(startIndex, endIndex - startIndex + 1);
+                }
             }
             return prefix;
         }
