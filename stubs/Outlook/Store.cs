@@ -949,5 +949,12 @@ namespace Microsoft.Office.Interop.Outlook
         public int Count => list.Count;
         public dynamic this[object Index] => list[Convert.ToInt32(Index) - 1];
         public IEnumerator GetEnumerator() => list.ToList().GetEnumerator();
+        public void Sort(string Property, object Descending = null)
+        {
+            string name = Property.Trim('[', ']', ' ');
+            var sorted = list.OrderBy(i => Filter.Value(i, name) as IComparable).ToList();
+            if (Descending is bool d && d) sorted.Reverse();
+            list.Clear(); list.AddRange(sorted);
+        }
     }
 }

@@ -196,11 +196,11 @@ namespace CyviTia.ACalWinFormLib.Logic
                 string[] cats = oAppt.Categories.Split(',');
                 for (int i = 0; i < cats.Length; i++)
                 {
-                    // Returns the first category that does not contain "My Timetable". The parts
-                    // are not trimmed, so later parts keep the leading space left by ", ".
+                    // Returns the first category that does not contain "My Timetable". The part
+                    // is trimmed of the leading space left by ", ".
                     if (!cats[i].Contains("My Timetable"))
                     {
-                        return cats[i];
+                        return cats[i].Trim();
                     }
                 }
                 return string.Empty;
@@ -232,7 +232,7 @@ namespace CyviTia.ACalWinFormLib.Logic
 
         /// <summary>
         /// Handles the AdvancedSearchComplete event. Searches whose tag does not start with "ACal"
-        /// are ignored. Each result is added as a grid row in the order Outlook returns it.
+        /// are ignored. Each result is added as a grid row in ascending order of start date.
         /// </summary>
         public static void ProcessAdvancedSearchResults(object hostObj)
         {
@@ -248,6 +248,8 @@ namespace CyviTia.ACalWinFormLib.Logic
             if (oResults.Count > 0)
             {
                 Outlook.AppointmentItem currentApt;
+
+                oResults.Sort("[Start]", false);
 
                 // The Outlook Results collection is 1-based.
                 for (int i = 1; i <= oResults.Count; i++)
