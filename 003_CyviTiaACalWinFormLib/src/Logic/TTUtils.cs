@@ -65,11 +65,15 @@ namespace CyviTia.ACalWinFormLib.Logic {
         /// <param name="dayAndSessionInUnkownOrder">The value of a time-table entry which represents the day and session\slot\period number, but in either-or order.</param>
         /// <returns>The input value, but in a standardised order.</returns>
         private static string DayAndSessionInStandardOrder(string dayAndSessionInUnkownOrder) {//(2023-08-20) Ensure that all day\ value are in the sme format, i.e. Mon003 not 003Mon.
-            // Only one leading digit is moved, so "3Mon001" becomes "Mon0013". An empty string
+            // All leading digits are moved, so "003Mon" becomes "Mon003". An empty string
             // throws on [0].
             if (char.IsNumber(dayAndSessionInUnkownOrder[0])) {/* e.g. "3Mon001" or "3Tue002" > reverse leading digit to trailing digit */
-                string thisDigit = dayAndSessionInUnkownOrder.Substring(0, 1);//2023-08-20(s217) Reverse int & day name
-                return dayAndSessionInUnkownOrder.Substring(1) + thisDigit;
+                int digitCount = 0;
+                while (digitCount < dayAndSessionInUnkownOrder.Length && char.IsNumber(dayAndSessionInUnkownOrder[digitCount])) {
+                    digitCount++;
+                }
+                string thisDigit = dayAndSessionInUnkownOrder.Substring(0, digitCount);//2023-08-20(s217) Reverse int & day name
+                return dayAndSessionInUnkownOrder.Substring(digitCount) + thisDigit;
             }
             return dayAndSessionInUnkownOrder;  /* e.g. "Mon003" or "Tue002" */
         }
