@@ -39,7 +39,7 @@ namespace CyviTia.ACalWinFormLib.Logic {
                 doc.Save(Locations.AppDataFolderPath + "\\" + fileName + ".xml");
             } catch (Exception e) {
                 // else print in text format
-                File.WriteAllText(fileName + ".txt", traceContent);
+                File.WriteAllText(Locations.AppDataFolderPath + "\\" + fileName + ".txt", traceContent);
             }
         }
     }
