@@ -295,6 +295,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                         break;
                 }
             }
+            reader.Close();
         }
     }
 }
