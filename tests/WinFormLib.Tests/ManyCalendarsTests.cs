@@ -190,6 +190,7 @@ namespace WinFormLib.Tests
         [InlineData("Tabulex", "", "tab.csv", "Teacher;GroupType;Group;Weeknr;Day;Lesson;Starthour;startminute;EndHour;EndMinute;Length;Subject;Room\nLee, Mrs;Class;AL;12;1;2;8;30;9;15;45;Ma;M1", "", "1:AL|8:30|12-1|2")]
         [InlineData("Engage", "", "eng.csv", "engage", "", "1:AL|Day3: Session 04|7A Ma|Lab")]
         [InlineData("Other", "CSVOneLinePerLesson", "les.csv", "Teacher,Period,Class,Room\nAL,Mon:1,7A,M1", "Period,Class,Room,Teacher", "1:AL|Mon:1|7A|M1")]
+        [InlineData("Other", "CSVOneLinePerLesson", "les5.csv", "Id,Teacher,Period,Class,Room\n1,AL,Mon:1,7A,M1", "Period,Class,Room,Teacher", "1:AL|Mon:1|7A|M1")]
         [InlineData("Other", "CSVOneLinePerMemberOfStaff", "per.csv", "Code,Name,Mon:1,Mon:2\nAL,Ann,7A Ma M1,", "0,2", "2:AL|Mon:1|7A|M1")]
         [InlineData("Other", "XML", "gen.xml", "<L><Lesson><P>Mon:1</P><C>7A</C><R>M1</R><T>AL</T></Lesson></L>", "L\\Lesson\\P,L\\Lesson\\C,L\\Lesson\\R,L\\Lesson\\T", "1:AL|Mon:1|7A|M1")]
         [InlineData("Other", "XML", "TBTR1.xml", "<TBTR><LESSON PERIOD=\"Mon:1\" CLASS=\"7A\" ROOM=\"M1\" TCHR=\"AL\"/></TBTR>", "PERIOD,CLASS,ROOM,TCHR", "1:AL|Mon:1|7A|M1")]
