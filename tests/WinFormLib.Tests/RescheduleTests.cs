@@ -80,8 +80,8 @@ namespace WinFormLib.Tests
         {
             Lesson(-7, "P1: Maths - Algebra", "Algebra notes");
             var first = Lesson(0, "P1: Maths - Fractions", "Fractions notes");
+            Lesson(2, "P1: Maths - Percent", "Percent notes"); // made before the day before it: the search gives them out of date order
             Lesson(1, "P2: Maths - Decimals", "Decimals notes");
-            Lesson(2, "P1: Maths - Percent", "Percent notes");
             Lesson(3, "P3: Maths", "");
             Lesson(1, "P4: Physics - Forces", "Forces notes", "Physics");
             app.ActiveExplorer().AddToSelection(first);
