@@ -33,7 +33,7 @@ namespace WinFormLib.Tests
             ACalData.BasicData = ds;
             app = new Outlook.Application();
             Info.OutlookApplication = app;
-            // As AddinModule.4.vb: a finished "ACal" search that is not for dummy data goes to Reschedule.
+            // As AddinModule.ConstructionAndShutdown.vb: a finished "ACal" search that is not for dummy data goes to Reschedule.
             app.AdvancedSearchComplete += search =>
             {
                 searches++;
