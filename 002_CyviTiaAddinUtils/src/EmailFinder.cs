@@ -40,42 +40,43 @@ namespace CyviTia.AddinUtils
                 OLUtils.DeleteAllItemsInFolder(tempFolder);
             }
 
-            MailItem olFirstItemFound = null;
+            MailItem olMailFound = null;
             try
             {
                 // Single quotes are doubled so that an address with an apostrophe cannot end the
                 // quoted value in the Outlook filter string early.
                 string filterAddress = (emailAddress ?? string.Empty).Replace("'", "''");
-                object olNextItem = olItems.Find("[SenderEmailAddress]='" + filterAddress + "'");
-                if (olNextItem == null)
+                object olItemFound = olItems.Find("[SenderEmailAddress]='" + filterAddress + "'");
+                if (olItemFound == null)
                 {
                     MessageBox.Show("No matching emails found for " + emailAddress);
                     return false;
                 }
 
                 // A meeting request or report from the sender is passed over, like in the loop below.
-                if (olNextItem is MailItem)
+                olMailFound = olItemFound as MailItem;
+                if (olMailFound != null)
                 {
-                    CopyToTempFolder((MailItem)olNextItem, tempFolder);
+                    CopyToTempFolder(olMailFound, tempFolder);
                 }
                 // Cleared so the first loop pass does not release the item already handled; each
                 // later pass releases the previous match before moving on to the next one.
-                olFirstItemFound = null;
+                olMailFound = null;
                 do
                 {
-                    if (olFirstItemFound != null)
+                    if (olMailFound != null)
                     {
-                        CyviTia.AddinUtils.ComObjects.ReleaseComObject(olFirstItemFound);
+                        CyviTia.AddinUtils.ComObjects.ReleaseComObject(olMailFound);
                     }
 
-                    olNextItem = olItems.FindNext();
-                    olFirstItemFound = olNextItem as MailItem;
-                    if (olFirstItemFound != null)
+                    olItemFound = olItems.FindNext();
+                    olMailFound = olItemFound as MailItem;
+                    if (olMailFound != null)
                     {
-                        CopyToTempFolder(olFirstItemFound, tempFolder);
+                        CopyToTempFolder(olMailFound, tempFolder);
                     }
                 }
-                while (olNextItem != null);
+                while (olItemFound != null);
                 return true;
             }
             catch (System.Exception ex)

@@ -72,8 +72,8 @@ namespace CyviTia.ACalWinFormLib.Logic {
                 while (digitCount < dayAndSessionInUnkownOrder.Length && char.IsNumber(dayAndSessionInUnkownOrder[digitCount])) {
                     digitCount++;
                 }
-                string thisDigit = dayAndSessionInUnkownOrder.Substring(0, digitCount);//2023-08-20(s217) Reverse int & day name
-                return dayAndSessionInUnkownOrder.Substring(digitCount) + thisDigit;
+                string leadingDigits = dayAndSessionInUnkownOrder.Substring(0, digitCount);//2023-08-20(s217) Reverse int & day name
+                return dayAndSessionInUnkownOrder.Substring(digitCount) + leadingDigits;
             }
             return dayAndSessionInUnkownOrder;  /* e.g. "Mon003" or "Tue002" */
         }
