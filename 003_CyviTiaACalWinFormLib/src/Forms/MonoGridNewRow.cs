@@ -71,6 +71,9 @@ namespace CyviTia.ACalWinFormLib.Forms
         {
             try
             {
+                // A click in the grid gives it the focus, as on Windows; Mono leaves it where a message box put it, and
+                // the forms validate only while their grid has the focus.
+                grid.Focus();
                 if (!grid.EndEdit() || (grid.CurrentCell != null && !RowValid(grid, grid.CurrentCell.ColumnIndex, grid.CurrentCell.RowIndex))) return;
                 adding = true;
                 DataRowView rowView = ((DataView)bindingSource.List).AddNew();
