@@ -218,6 +218,31 @@ namespace WinFormLib.Tests
             Assert.Equal(expected, got);
         }
 
+        /// <summary>Staff from an XML file, with email, staff code and staff ID ticked and linked on the headings page: each person is a row with all three.</summary>
+        [Fact]
+        public void StaffXml_MappedFieldsFillEachStaffRow()
+        {
+            string xml = Write("staff.xml", "<Staff><Person><Email>al@school.example</Email><Code>AL</Code><Id>101</Id></Person>"
+                + "<Person><Email>bh@school.example</Email><Code>BH</Code><Id>102</Id></Person></Staff>");
+            MMC.SelectedActionMode = MMC.ActionMode.Create;
+            string got = null;
+            Wizard(f =>
+            {
+                Located(f, xml, false);
+                Call(f, "IdentifyWhichStaffDataFileHeadingsToUse");
+                foreach (TreeNode n in ((TreeView)Get(f, "treeView1")).Nodes[0].Nodes[0].Nodes) n.Checked = true;
+                Call(f, "MapStaffDataHeadings");
+                foreach (var (box, heading) in new[] { ("mappedToEmailComboBox", "Email"), ("mappedToStaffCodeComboBox", "Code"), ("mappedToStaffIDComboBox", "Id") })
+                {
+                    var combo = (ComboBox)Get(f, box);
+                    combo.SelectedItem = combo.Items.Cast<string>().First(i => i.Trim() == heading);
+                }
+                Call(f, "ImportStaffData");
+                got = string.Join(";", ACalData.MMCDataset.Staff.Select(r => r.Email + "|" + r.StaffCode + "|" + r.StaffID));
+            });
+            Assert.Equal("al@school.example|AL|101;bh@school.example|BH|102", got);
+        }
+
         /// <summary>Back and a new one-line-per-lesson file: the heading-links page keeps its headings and stores them for the new file.</summary>
         [Fact]
         public void MapTimetableHeadings_NewFileAfterBack_KeepsTheHeadingsChosen()

@@ -239,48 +239,40 @@ namespace CyviTia.ACalWinFormLib.Data {
 
             public string StaffCode {
                 get {
-                    try {
-                        return ((string)(this[this.tableStaff.StaffCodeColumn]));
+                    if (this.IsStaffCodeNull()) {
+                        return string.Empty;
                     }
-                    catch (global::System.InvalidCastException e) {
-                        throw new global::System.Data.StrongTypingException("The value for column \'StaffCode\' in table \'Staff\' is DBNull.", e);
-                    }
+                    return ((string)(this[this.tableStaff.StaffCodeColumn]));
                 }
                 set { this[this.tableStaff.StaffCodeColumn] = value; }
             }
 
             public string FullName {
                 get {
-                    try {
-                        return ((string)(this[this.tableStaff.FullNameColumn]));
+                    if (this.IsFullNameNull()) {
+                        return string.Empty;
                     }
-                    catch (global::System.InvalidCastException e) {
-                        throw new global::System.Data.StrongTypingException("The value for column \'FullName\' in table \'Staff\' is DBNull.", e);
-                    }
+                    return ((string)(this[this.tableStaff.FullNameColumn]));
                 }
                 set { this[this.tableStaff.FullNameColumn] = value; }
             }
 
             public string Email {
                 get {
-                    try {
-                        return ((string)(this[this.tableStaff.EmailColumn]));
+                    if (this.IsEmailNull()) {
+                        return string.Empty;
                     }
-                    catch (global::System.InvalidCastException e) {
-                        throw new global::System.Data.StrongTypingException("The value for column \'Email\' in table \'Staff\' is DBNull.", e);
-                    }
+                    return ((string)(this[this.tableStaff.EmailColumn]));
                 }
                 set { this[this.tableStaff.EmailColumn] = value; }
             }
 
             public string StaffID {
                 get {
-                    try {
-                        return ((string)(this[this.tableStaff.StaffIDColumn]));
+                    if (this.IsNull(this.tableStaff.StaffIDColumn)) {
+                        return string.Empty;
                     }
-                    catch (global::System.InvalidCastException e) {
-                        throw new global::System.Data.StrongTypingException("The value for column \'StaffID\' in table \'Staff\' is DBNull.", e);
-                    }
+                    return ((string)(this[this.tableStaff.StaffIDColumn]));
                 }
                 set { this[this.tableStaff.StaffIDColumn] = value; }
             }

@@ -40,6 +40,7 @@ namespace CyviTia.ACalWinFormLib.Forms
                     return;
                 case xmlExtension:
                     PutXmlFullyQualifiedFieldNameInLabelBoundToStaffMappingsDataset(selectedField, linkForStaffCodeLabel1);
+                    ACalData.MMCDataset.StaffMappings[0].LinkForStaffCode = linkForStaffCodeLabel1.Text;
                     return;
             }
         }

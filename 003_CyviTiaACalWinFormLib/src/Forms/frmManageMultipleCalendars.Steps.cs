@@ -706,9 +706,8 @@ namespace CyviTia.ACalWinFormLib.Forms
                     ACalData.MMCDataset.StaffMappings[0].LinkForStaffID = elt;
                     break;
                 case xmlExtension:
-                    // For XML the staff ID link is written only to the label, not directly to the
-                    // mappings row.
                     PutXmlFullyQualifiedFieldNameInLabelBoundToStaffMappingsDataset(s, linkForStaffIDLabel1);
+                    ACalData.MMCDataset.StaffMappings[0].LinkForStaffID = linkForStaffIDLabel1.Text;
                     break;
                 default:
                     break;
