@@ -24,6 +24,9 @@ namespace CyviTia.ACalWinFormLib.Forms
             grid.AllowUserToAddRowsChanged += (s, e) => grid.AllowUserToAddRows = false;
             grid.MouseDown += (s, e) =>
             {
+                // A click in the grid gives it the focus, as on Windows; Mono leaves it where a message box put it, and
+                // the forms' row checks and Delete work only while their grid has the focus.
+                grid.Focus();
                 if (grid.AllowUserToDeleteRows && grid.HitTest(e.X, e.Y).Type == DataGridViewHitTestType.None &&
                     (grid.Rows.Count == 0 || e.Y > grid.GetRowDisplayRectangle(grid.Rows.Count - 1, false).Bottom))
                     AddRow(grid, bindingSource);
@@ -71,9 +74,6 @@ namespace CyviTia.ACalWinFormLib.Forms
         {
             try
             {
-                // A click in the grid gives it the focus, as on Windows; Mono leaves it where a message box put it, and
-                // the forms validate only while their grid has the focus.
-                grid.Focus();
                 if (!grid.EndEdit() || (grid.CurrentCell != null && !RowValid(grid, grid.CurrentCell.ColumnIndex, grid.CurrentCell.RowIndex))) return;
                 adding = true;
                 DataRowView rowView = ((DataView)bindingSource.List).AddNew();
