@@ -576,8 +576,7 @@ namespace Microsoft.Office.Interop.Outlook
         {
             if (cache != null && version == folder.Version) return cache;
             var l = (fixedList ?? folder.List).Where(i => i.Folder != null).ToList();
-            if (sortBy != null) l = l.OrderBy(i => Filter.Value(i, sortBy) as IComparable).ToList();
-            if (descending) l.Reverse();
+            if (sortBy != null) l = Sorted(l, sortBy, descending);
             version = folder.Version;
             return cache = l;
         }
@@ -613,6 +612,13 @@ namespace Microsoft.Office.Interop.Outlook
         }
         public Items Restrict(string Filter) { var f = Outlook.Filter.Parse(Filter); return new Items(folder, Current().Where(f).ToList()) { sortBy = sortBy, descending = descending, IncludeRecurrences = IncludeRecurrences }; }
         public void Sort(string Property, object Descending = null) { sortBy = Property.Trim('[', ']', ' '); descending = Descending is bool d && d; cache = null; }
+        // Sort for Items and Results: by the named property, as Outlook's Sort("[Start]", descending).
+        internal static List<OlItem> Sorted(IEnumerable<OlItem> l, string name, bool descending)
+        {
+            var sorted = l.OrderBy(i => Filter.Value(i, name) as IComparable).ToList();
+            if (descending) sorted.Reverse();
+            return sorted;
+        }
         public dynamic GetFirst() => Current().FirstOrDefault();
         public IEnumerator GetEnumerator() => Current().GetEnumerator();
         public event Action<object> ItemAdd { add => folder.ItemAddH += value; remove => folder.ItemAddH -= value; }
@@ -951,9 +957,7 @@ namespace Microsoft.Office.Interop.Outlook
         public IEnumerator GetEnumerator() => list.ToList().GetEnumerator();
         public void Sort(string Property, object Descending = null)
         {
-            string name = Property.Trim('[', ']', ' ');
-            var sorted = list.OrderBy(i => Filter.Value(i, name) as IComparable).ToList();
-            if (Descending is bool d && d) sorted.Reverse();
+            var sorted = Items.Sorted(list, Property.Trim('[', ']', ' '), Descending is bool d && d);
             list.Clear(); list.AddRange(sorted);
         }
     }
