@@ -302,13 +302,12 @@ Public Class ADXOlForm1
                             state = "Finding the optButton that matches the period just found"
                             Try
                                 Dim strFullPeriodName As String = period("Name")
-                                ' Buttons hold the full Name, so a match needs this to return the
-                                ' name unchanged.
+                                ' Buttons hold the full Name, so the match uses the full name.
                                 strPeriodName = GetPeriodNameFromSessionTimesData(strFullPeriodName)
                                 If strFullPeriodName <> "" Then
 
                                     For Each ctrl As Control In FlowLayoutPanel1.Controls
-                                        If Not String.IsNullOrEmpty(ctrl.Text) AndAlso ctrl.Text = strPeriodName Then
+                                        If Not String.IsNullOrEmpty(ctrl.Text) AndAlso ctrl.Text = strFullPeriodName Then
                                             ' Only one of these two steps takes effect. The direct
                                             ' call acts only if the button is already checked, and
                                             ' setting Checked raises CheckedChanged only if it was
@@ -372,7 +371,7 @@ Public Class ADXOlForm1
 
                             ' If text contains ":", throw away everything before it
                             If newText.IndexOf(":") > 0 Then
-                                newText = Split(newText, ":")(1).Trim
+                                newText = newText.Substring(newText.IndexOf(":") + 1).Trim
                             End If
                             ' "P2: Maths" with P3 picked becomes "P3: Maths". An empty subject
                             ' becomes "P3:".
