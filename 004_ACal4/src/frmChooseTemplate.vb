@@ -64,6 +64,7 @@ Public Class frmChooseTemplate
                     ' last template listed, not the one the user picks.
                     _templateItem = CType(_templateItems.Item(i), Outlook.AppointmentItem)
                     ListBox1.Items.Add(_templateItem.Subject)
+                    If i < _templateItems.Count Then ComObjects.ReleaseComObject(_templateItem)
                 Next
             End If
 
