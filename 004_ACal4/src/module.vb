@@ -57,6 +57,7 @@ Module PrintLauncher
                 End If
             End Try
         End If
+        frm.Dispose()
         frm = Nothing
     End Sub
 
