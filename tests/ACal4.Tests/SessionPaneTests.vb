@@ -100,6 +100,13 @@ Public Class SessionPaneTests
         Assert.Equal("P2: Maths", lesson.Subject)
         Assert.Equal(New Date(2026, 9, 8, 12, 0, 0), lesson.End)
 
+        Dim moved As Outlook.AppointmentItem = app.CreateItem(Outlook.OlItemType.olAppointmentItem)
+        moved.Subject = "P2: Maths at 10:30" : moved.Start = New Date(2026, 9, 8, 9, 0, 0) : moved.End = New Date(2026, 9, 8, 10, 0, 0)
+
+        OpenPane(Sub() moved.Display())
+
+        Assert.Equal("P1: Maths at 10:30", moved.Subject)
+
         Dim saturday As Outlook.AppointmentItem = app.CreateItem(Outlook.OlItemType.olAppointmentItem)
         saturday.Subject = "Open morning" : saturday.Start = New Date(2026, 9, 12, 9, 0, 0) : saturday.End = New Date(2026, 9, 12, 10, 0, 0)
 
