@@ -676,11 +676,12 @@ Public Class frmPrint
         Next
     End Sub
     ''' <summary>
-    ''' Moves dtDate to the year's week start day. With a Monday start, a Wednesday moves back 2
-    ''' days (1 - 3), but a Sunday moves forward 1 day (1 - 0) to the following Monday.
+    ''' Moves dtDate back to the year's week start day. With a Monday start, a Wednesday moves back
+    ''' 2 days (1 - 3), and a Sunday moves back 6 days (1 - 0 - 7) to the Monday before it.
     ''' </summary>
     Private Sub SetWeekStartDate(dtDate As Date)
         Dim days = dsAcalDataInForm.WeekStartDayForYearFormDate(dtDate) - dtDate.DayOfWeek
+        If days > 0 Then days -= 7
         dtWeekStart = dtDate.AddDays(days)
 
     End Sub

@@ -216,7 +216,7 @@ namespace CyviTia.AddinUtils
             }
             else
             {
-                sb.Append("<P " + page_break + "> ");
+                sb.Append("<P " + page_break + (page_break == string.Empty ? "" : Strings.Chr(34).ToString()) + "> ");
                 sb.Append(" <A " + bookmark_name + "></A>");
                 sb.Append("</P>");
             }
@@ -371,11 +371,11 @@ namespace CyviTia.AddinUtils
                 }
                 else
                 {
-                    // The returned attribute is deliberately left open: it ends after "always; "
-                    // without a closing quote. In the H2 branch the caller appends
-                    // styleForPageHeading straight after it, and that style string ends with the
-                    // quote that closes this attribute. For PDF and Word output no page-break
-                    // style is ever emitted.
+                    // The returned attribute is left open: it ends after "always; " without a
+                    // closing quote. In the H2 branch the caller appends styleForPageHeading
+                    // straight after it, and that style string ends with the quote that closes
+                    // this attribute; the P branch closes it with a quote. For PDF and Word output
+                    // no page-break style is ever emitted.
                     return "style=" + Strings.Chr(34) + "page-break-before: always; ";
                 }
             }

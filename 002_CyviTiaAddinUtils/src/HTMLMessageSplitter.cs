@@ -624,7 +624,7 @@ namespace CyviTia.AddinUtils
 			}
 			else
 			{
-				return string.Empty;
+				return fileName;
 			}
 		}
 
@@ -750,9 +750,8 @@ namespace CyviTia.AddinUtils
             else
             {
                 ServicePointManager.Expect100Continue = true;
-                // This changes the protocol setting for the whole process, not only for this
-                // request.
-                ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls13;
+                // TLS 1.2 and 1.3 are added to the protocols the process already allows.
+                ServicePointManager.SecurityProtocol |= SecurityProtocolType.Tls12 | SecurityProtocolType.Tls13;
 
                 HttpWebResponse response = null;
 

@@ -18,7 +18,7 @@ namespace CyviTia.AddinUtils
 
         public static void StartMailChecking(System.Windows.Forms.Timer mailCheckTimer)
         {
-            ProhibitEmailMonitoringIfRegistryKeySet();
+            if (ProhibitEmailMonitoringIfRegistryKeySet()) return;
 
             try
             {
@@ -50,7 +50,7 @@ namespace CyviTia.AddinUtils
             }
 
         }
-        private static void ProhibitEmailMonitoringIfRegistryKeySet()
+        private static bool ProhibitEmailMonitoringIfRegistryKeySet()
         {
             string val = string.Empty;
 
@@ -61,6 +61,7 @@ namespace CyviTia.AddinUtils
                 if (val.ToLower() == "true")
                 {
                     Log.Record("Prohibit email Monitoring is true");
+                    return true;
                 }
                 else
                 {
@@ -72,6 +73,7 @@ namespace CyviTia.AddinUtils
             {
                 ErrorHandler.Handle(ex, "Registry value: " + val);
             }
+            return false;
         }
 
         public static void SaveNewMailAsSyncItem(string entryIDCollection)

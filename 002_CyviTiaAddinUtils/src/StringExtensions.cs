@@ -213,14 +213,13 @@ namespace CyviTia.AddinUtils
             {
                 if (str.ToLower().Contains(c))
                 {
-                    // The match test lower-cases the text but IndexOf does not, so ".JPG" passes
-                    // the test and then returns -1. When nothing matches, the result is 0, which
-                    // cannot be told apart from a match at the start.
-                    return str.IndexOf(c);
+                    // Both the test and the index use the lower-cased text, so ".JPG" is found.
+                    // When nothing matches, the result is -1.
+                    return str.ToLower().IndexOf(c);
                 }
             }
 
-            return 0;
+            return -1;
         }
 
         public static int IndexOfEndOfImageFileName(this string str)
@@ -370,15 +369,14 @@ namespace CyviTia.AddinUtils
             return str;
         }
         /// <summary>
-        /// Removing "am" and "pm" also cuts those letters from inside names, so "Pamela" becomes
-        /// "Pela". Kept words are joined with a trailing space.
+        /// "am" and "pm" are removed only as a word or after a number, so "Pamela" stays. Kept
+        /// words are joined with a trailing space.
         /// </summary>
         public static string WithNumbersMonthsAndDayNamesRemoved(this string str)
         {
             str = str.Replace(",", "");
-            str = str.Replace("AM", ""); str = str.Replace("PM", "");
-            str = str.Replace("am", "");
-            str = str.Replace("pm", "");
+            str = Regex.Replace(str, @"\b(\d*)(AM|PM)\b", "$1");
+            str = Regex.Replace(str, @"\b(\d*)(am|pm)\b", "$1");
             str = str.Replace("a.m.", "");
             str = str.Replace("p.m.", "");
             string[] strs = str.Split(new char[] { ' ' });

@@ -619,9 +619,9 @@ Handles AdxRibbonCheckBoxApplyTemplateToCurrentMyTimetable.OnClick
 
 #Region "Template Options"
     ''' <summary>
-    ''' Opens template options for the appointment in the current inspector. A missing "Days" user
-    ''' property is added; "IfSubjectIncludes" must already be there, because both are read
-    ''' through .Value.ToString before the form is shown. Changes are written back and saved only
+    ''' Opens template options for the appointment in the current inspector. A missing "Days" or
+    ''' "IfSubjectIncludes" user property is added, because both are read through .Value.ToString
+    ''' before the form is shown. Changes are written back and saved only
     ''' when the form returns OK.
     ''' </summary>
     Private Sub AdxRibbonButtonTemplateOptions_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) _
@@ -645,6 +645,7 @@ Handles AdxRibbonButtonTemplateOptions.OnClick
         frm.panWeek2.Visible = YearRow.TwoWeekTimeTable
 
         If olAppointment.UserProperties("Days") Is Nothing Then olAppointment.UserProperties.Add("Days", OlUserPropertyType.olText)
+        If olAppointment.UserProperties("IfSubjectIncludes") Is Nothing Then olAppointment.UserProperties.Add("IfSubjectIncludes", OlUserPropertyType.olText)
         frm.Days = olAppointment.UserProperties("Days").Value.ToString
         frm.SubjectFilter = olAppointment.UserProperties("IfSubjectIncludes").Value.ToString
 

@@ -517,7 +517,7 @@ Partial Class AddinModule
         Me.AdxRibbonGroup5.Controls.Add(Me.AdxRibbonButtonDeleteTemplate)
         Me.AdxRibbonGroup5.Id = "adxRibbonGroup_f90d0ae7c4d04a6bab6a72a8ab67d2cc"
         Me.AdxRibbonGroup5.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonGroup5.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonGroup5.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonButtonSaveTemplate
         '
@@ -525,7 +525,7 @@ Partial Class AddinModule
         Me.AdxRibbonButtonSaveTemplate.Id = "adxRibbonButton_b1a82d6b779d4f52ad652b48b8f3b74a"
         Me.AdxRibbonButtonSaveTemplate.IdMso = "SaveAndClose"
         Me.AdxRibbonButtonSaveTemplate.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButtonSaveTemplate.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonButtonSaveTemplate.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         Me.AdxRibbonButtonSaveTemplate.Size = AddinExpress.MSO.ADXRibbonXControlSize.Large
         '
         'AdxRibbonButtonDeleteTemplate
@@ -534,7 +534,7 @@ Partial Class AddinModule
         Me.AdxRibbonButtonDeleteTemplate.Id = "adxRibbonButton_cd98c548d4354987a320e21b2dd45dce"
         Me.AdxRibbonButtonDeleteTemplate.IdMso = "Delete"
         Me.AdxRibbonButtonDeleteTemplate.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButtonDeleteTemplate.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonButtonDeleteTemplate.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         Me.AdxRibbonButtonDeleteTemplate.Size = AddinExpress.MSO.ADXRibbonXControlSize.Large
         '
         'AdxRibbonGroup6
@@ -545,25 +545,25 @@ Partial Class AddinModule
         Me.AdxRibbonGroup6.Controls.Add(Me.AdxRibbonLabel3)
         Me.AdxRibbonGroup6.Id = "adxRibbonGroup_f1c591fb3d9d498bb593fa05ea3c287f"
         Me.AdxRibbonGroup6.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonGroup6.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonGroup6.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonLabel1
         '
         Me.AdxRibbonLabel1.Caption = "1. Enter name for template in the Subject box"
         Me.AdxRibbonLabel1.Id = "adxRibbonLabel_f6ea54235d204e1e9875202ca20b510c"
-        Me.AdxRibbonLabel1.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonLabel1.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonLabel2
         '
         Me.AdxRibbonLabel2.Caption = "2. Enter the content for the template in the main notes box."
         Me.AdxRibbonLabel2.Id = "adxRibbonLabel_1010e4128e8d41319d0b0b60324fb1c2"
-        Me.AdxRibbonLabel2.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonLabel2.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonLabel3
         '
         Me.AdxRibbonLabel3.Caption = "3. Select the categories to link to this template, then save."
         Me.AdxRibbonLabel3.Id = "adxRibbonLabel_e1955c116ea44b80a3281f52235a0757"
-        Me.AdxRibbonLabel3.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonLabel3.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonGroup7
         '
@@ -572,13 +572,13 @@ Partial Class AddinModule
         Me.AdxRibbonGroup7.Controls.Add(Me.AdxRibbonMenu1)
         Me.AdxRibbonGroup7.Id = "adxRibbonGroup_7b46848e5a30457383c5d508a7eba60f"
         Me.AdxRibbonGroup7.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonGroup7.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonGroup7.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonCheckBoxApplyTemplateToCurrentMyTimetable
         '
         Me.AdxRibbonCheckBoxApplyTemplateToCurrentMyTimetable.Caption = "My Timetable"
         Me.AdxRibbonCheckBoxApplyTemplateToCurrentMyTimetable.Id = "adxRibbonCheckBox_cbbac98b6c92414c8eee5b3a031473a3"
-        Me.AdxRibbonCheckBoxApplyTemplateToCurrentMyTimetable.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonCheckBoxApplyTemplateToCurrentMyTimetable.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonMenu1
         '
@@ -586,7 +586,7 @@ Partial Class AddinModule
         Me.AdxRibbonMenu1.Id = "adxRibbonMenu_9558f3fdbdd842b8a9ea876bdd11475e"
         Me.AdxRibbonMenu1.IdMso = "CategorizeMenu"
         Me.AdxRibbonMenu1.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonMenu1.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonMenu1.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonGroup8
         '
@@ -595,7 +595,7 @@ Partial Class AddinModule
         Me.AdxRibbonGroup8.Controls.Add(Me.AdxRibbonButtonUseExistingTemplate)
         Me.AdxRibbonGroup8.Id = "adxRibbonGroup_8280cefa5a9e466b943320b18ca82ecb"
         Me.AdxRibbonGroup8.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonGroup8.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonGroup8.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonButtonTemplateOptions
         '
@@ -603,7 +603,7 @@ Partial Class AddinModule
         Me.AdxRibbonButtonTemplateOptions.Id = "adxRibbonButton_738798bfd87947ee9f3fefbafcfabe40"
         Me.AdxRibbonButtonTemplateOptions.ImageMso = "ComAddInsDialog"
         Me.AdxRibbonButtonTemplateOptions.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButtonTemplateOptions.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonButtonTemplateOptions.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         Me.AdxRibbonButtonTemplateOptions.Size = AddinExpress.MSO.ADXRibbonXControlSize.Large
         '
         'AdxRibbonButtonUseExistingTemplate
@@ -613,7 +613,7 @@ Partial Class AddinModule
         Me.AdxRibbonButtonUseExistingTemplate.Image = 0
         Me.AdxRibbonButtonUseExistingTemplate.ImageList = Me.ImageList32bit
         Me.AdxRibbonButtonUseExistingTemplate.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButtonUseExistingTemplate.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonButtonUseExistingTemplate.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         Me.AdxRibbonButtonUseExistingTemplate.Size = AddinExpress.MSO.ADXRibbonXControlSize.Large
         '
         'AdxRibbonGroup9
@@ -622,7 +622,7 @@ Partial Class AddinModule
         Me.AdxRibbonGroup9.Controls.Add(Me.AdxRibbonButtonShowMeNewTemplate)
         Me.AdxRibbonGroup9.Id = "adxRibbonGroup_66ac35964b55468aba089e650028d9a6"
         Me.AdxRibbonGroup9.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonGroup9.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonGroup9.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonButtonShowMeNewTemplate
         '
@@ -630,7 +630,7 @@ Partial Class AddinModule
         Me.AdxRibbonButtonShowMeNewTemplate.Image = 0
         Me.AdxRibbonButtonShowMeNewTemplate.ImageList = Me.ImageList16bit
         Me.AdxRibbonButtonShowMeNewTemplate.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButtonShowMeNewTemplate.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonButtonShowMeNewTemplate.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         Me.AdxRibbonButtonShowMeNewTemplate.Size = AddinExpress.MSO.ADXRibbonXControlSize.Large
         '
         'AdxRibbonTabAppointmentInspector
@@ -649,7 +649,7 @@ Partial Class AddinModule
         Me.AdxRibbonGroup10.Controls.Add(Me.AdxRibbonLabel5)
         Me.AdxRibbonGroup10.Id = "adxRibbonGroup_cc5d9fa909f244d9b5f4934d35090e3e"
         Me.AdxRibbonGroup10.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonGroup10.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonGroup10.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonButtonChooseTemplate
         '
@@ -658,20 +658,20 @@ Partial Class AddinModule
         Me.AdxRibbonButtonChooseTemplate.Image = 0
         Me.AdxRibbonButtonChooseTemplate.ImageList = Me.ImageList32bit
         Me.AdxRibbonButtonChooseTemplate.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButtonChooseTemplate.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonButtonChooseTemplate.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         Me.AdxRibbonButtonChooseTemplate.Size = AddinExpress.MSO.ADXRibbonXControlSize.Large
         '
         'AdxRibbonLabel4
         '
         Me.AdxRibbonLabel4.Caption = "Click the button to see a list of the templates available"
         Me.AdxRibbonLabel4.Id = "adxRibbonLabel_84367e0d17cc4fb181273157ec986378"
-        Me.AdxRibbonLabel4.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonLabel4.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxRibbonLabel5
         '
         Me.AdxRibbonLabel5.Caption = "which you can choose to insert or replace the body text of this appointment."
         Me.AdxRibbonLabel5.Id = "adxRibbonLabel_ed4d9d7288bf468dba799cfec1039bee"
-        Me.AdxRibbonLabel5.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookMailRead
+        Me.AdxRibbonLabel5.Ribbons = AddinExpress.MSO.ADXRibbons.msrOutlookAppointment
         '
         'AdxOlFormsManager1
         '

@@ -719,9 +719,8 @@ Friend Module Templates
                             Else
                                 ' is not MyTimetable so try to apply a template
                                 GetTemplatesMatchingCategoryAndApplyOne(sCategory)
-                                ' Only CopyTemplateToAppointment sets this flag. When two or more
-                                ' templates fit, the choice made in the selection form does not
-                                ' set it, so the loop goes on to the next category.
+                                ' CopyTemplateToAppointment sets this flag, and so does a choice
+                                ' made in the selection form when two or more templates fit.
                                 If blnTemplateHasBeenCopied Then
                                     ' This tests whether the first template found and copied
                                     ' only one template can be copied into the body
@@ -834,8 +833,7 @@ Friend Module Templates
     End Sub
 
     ''' <summary>
-    ''' This precondition assumes the two-digit year is the last three characters. Any space
-    ''' followed by two digits anywhere in the text triggers removing the last three characters.
+    ''' A space and two digits at the end of the text are the two-digit year and are removed.
     ''' Example: "Maths 10" becomes "Maths".
     ''' </summary>
     Private Function RemoveAcademicYearSuffix(cat) As String
@@ -844,7 +842,7 @@ Friend Module Templates
         'Categories are sometimes stored in calendar items as Maths 10, with a leading space.
         'This is to show the year of the term dates that should apply.
 
-        Dim r As New System.Text.RegularExpressions.Regex(" [0-9][0-9]")
+        Dim r As New System.Text.RegularExpressions.Regex(" [0-9][0-9]$")
         If r.Matches(cat).Count > 0 Then
             'leaves off last 3 chars (year)
             cat = cat.Substring(0, cat.Length - 3)
@@ -1149,6 +1147,7 @@ Friend Module Templates
                 End If
             Catch ex As Exception
                 Log.Error(ex, "", "", False)
+                Exit Sub
             End Try
         End If
 
@@ -1157,6 +1156,7 @@ Friend Module Templates
             blnGettingWordTextFromInspector = True
             GetFormattedTextOfTemplateAndCopyItToAppointment(olSelectedTemplate, CurrentAppointmentInInspector)
             blnGettingWordTextFromInspector = False
+            blnTemplateHasBeenCopied = True
         End If
     End Sub
 

@@ -539,7 +539,7 @@ namespace CyviTia.ACalWinFormLib.Forms
 		private void CreateNewAppointment(DataGridViewCellEventArgs e)
 		{
 			// A slot without a time cannot seed an appointment, so nothing happens.
-			if (appointmentsDataGridView[dateAndTimeTextBoxColumn.Index, e.RowIndex].Value == null)
+			if (appointmentsDataGridView[dateAndTimeTextBoxColumn.Index, e.RowIndex].Value == null || appointmentsDataGridView[dateAndTimeTextBoxColumn.Index, e.RowIndex].Value == DBNull.Value)
 				return;
 
 			DateTime dt = (DateTime)appointmentsDataGridView[dateAndTimeTextBoxColumn.Index, e.RowIndex].Value;

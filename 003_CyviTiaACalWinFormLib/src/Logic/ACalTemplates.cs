@@ -51,12 +51,13 @@ namespace CyviTia.ACalWinFormLib.Logic
             set
             {
                 currentTemplate = value;
+                currentTemplateHtmlBody = null;
             }
         }
 
         /// <summary>
-        /// Cached after the first read; a new CurrentTemplate does not refresh it unless the cached
-        /// text is empty, and a failed conversion returns empty so the next read tries again.
+        /// Cached after the first read until a new CurrentTemplate is set; a failed conversion
+        /// returns empty so the next read tries again.
         /// </summary>
         public static string CurrentTemplateHtmlBody
         {
@@ -147,7 +148,7 @@ namespace CyviTia.ACalWinFormLib.Logic
                  // in the folder wins.
                  if (oTemplate.Subject == strTemplate)
                 {
-                    currentTemplate = oTemplate;
+                    CurrentTemplate = oTemplate;
                 }
             }
         }

@@ -957,7 +957,7 @@ namespace CyviTia.ACalWinFormLib.Logic
                                     Appointment aptCreatedFromAcalApt = ExchangeAppointmentFromACalAppointment(aCalApt);
                                     batchedAppointmentsToCreate.Add(aptCreatedFromAcalApt);
                                     return ACalStrings.AddedToBatchToCreateThenDelete;
-                                case "Delete":
+                                case "Delete" when aptToChangeOrDelete.Subject == aCalApt.Subject:
                                     batchedAppointmentsToDelete.Add(aptToChangeOrDelete.Id);
                                     return ACalStrings.AddedToBatchToDelete;
                                 default:

@@ -315,11 +315,10 @@ namespace CyviTia.ACalWinFormLib.Logic
 
 
         /// <summary>
-        /// Takes the content of the selected rows in ascending order. It clears every row from the
-        /// first selected row to the last, then writes the content into consecutive rows starting
-        /// at the clicked row. For example, with selected rows 2 and 4 and a click on 6, rows 2 to
-        /// 4 are cleared and rows 6 and 7 receive the content. The clicked row plus the count must
-        /// stay within the grid.
+        /// Takes the content of the selected rows in ascending order. It clears the selected rows,
+        /// then writes the content into consecutive rows starting at the clicked row. For example,
+        /// with selected rows 2 and 4 and a click on 6, rows 2 and 4 are cleared and rows 6 and 7
+        /// receive the content. The clicked row plus the count must stay within the grid.
         /// </summary>
         internal static void MoveContentInPreviewGrid(int rowIndexClicked)
         {
@@ -342,11 +341,8 @@ namespace CyviTia.ACalWinFormLib.Logic
 
             Application.DoEvents();
 
-            int limitForClearRow = IndexOfLastSelectedRow(selectedRowsIndexes) + 1;
-
-            // Every row between the first and last selection is cleared, including unselected rows
-            // in between.
-            for (int i = selectedRowsIndexes[0]; i < limitForClearRow; i++)
+            // Only the selected rows are cleared; unselected rows between them keep their content.
+            foreach (int i in selectedRowsIndexes)
             {
                 RemoveExtraContentFromRow(i);
             }
