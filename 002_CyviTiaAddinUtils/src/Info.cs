@@ -1030,11 +1030,11 @@ namespace CyviTia.AddinUtils
                                         }
                                         finally
                                         {
-                                            // The property buffer and the opened entry are
+                                            // The property buffer is freed and the opened entry
                                             // released even when reading the proxy addresses
                                             // throws.
                                             if (prop != IntPtr.Zero)
-                                                Marshal.Release(prop);
+                                                MAPI.MAPIFreeBuffer(prop);
                                             if (objectInterface != IntPtr.Zero)
                                                 Marshal.Release(objectInterface);
                                         }
