@@ -32,12 +32,12 @@ namespace AddinUtils.Tests
             PfTOptions.ProcessAppendedMessages = true;
         }
 
-        private static Outlook.MailItem SelectedMail(Outlook.Application outlook)
+        private static Outlook.MailItem SelectedMail(Outlook.Application outlook, string body = null)
         {
             Outlook.MailItem mail = outlook.CreateItem(Outlook.OlItemType.olMailItem);
             mail.To = "teacher@school.example";
             mail.Subject = "RE: Museum trip " + Guid.NewGuid();
-            mail.HTMLBody = Thread;
+            mail.HTMLBody = body ?? Thread;
             mail.Send();
             Outlook.MAPIFolder inbox = outlook.Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderInbox);
             Outlook.MailItem received = inbox.Items.Cast<Outlook.MailItem>().Last(m => m.Subject == mail.Subject);
@@ -81,6 +81,28 @@ namespace AddinUtils.Tests
             Assert.True(html.IndexOf("Please return") > html.IndexOf("Message List"));
             Assert.DoesNotContain("Form signed", html);
             Assert.DoesNotContain("Yes, a packed lunch", html);
+
+            // Without per-page headers, the page break before a message in HTML output closes its style before the bookmark.
+            PfTOptions.ShowPageHeaderForEachPage = false;
+            PfTOptions.UsePagebreaks = true;
+            PfTOptions.SelectedOutputType = PfTOptions.OutputType.HTML;
+            Assert.Contains("page-break-before: always; \">  <A name=", HTMLBuilder.HTMLCustomisedDoc());
+        }
+
+        [Fact]
+        public void PfTTakesTheSenderNameFromAnOnWroteLineWithAmAfterTheTime()
+        {
+            var outlook = new Outlook.Application();
+            Info.OutlookApplication = outlook;
+            SelectedMail(outlook, "<html><body><div>Yes, Friday suits.</div><br><div class=\"gmail_quote\"><div class=\"gmail_attr\">"
+                + "On Mon 3 May 2021 at 10:15 am, Pamela Smith wrote:<br></div><blockquote>Can we meet on Friday?</blockquote></div></body></html>");
+            SelectedCorrespondence.LoadSelectedEmails = true;
+
+            Assert.True(SelectedCorrespondence.Process(new Label(), HTMLMessageSplitter.SplitMethod.ByText));
+
+            var rows = SelectedCorrespondence.dsCorrespondence.SortedMessagesDataView().Cast<DataRowView>().ToList();
+            Assert.Equal(2, rows.Count);
+            Assert.Equal("Pamela Smith", rows[0]["From"].ToString());
         }
 
         [Fact]

@@ -313,6 +313,11 @@ namespace WinFormLib.Tests
         [Fact]
         public void UpdateRoute_AppliesChangesInEachSelectedMailbox()
         {
+            // Ann's own meeting at the time of a lesson the update deletes (held first in her calendar): it is not that lesson, so it stays.
+            var meeting = new Microsoft.Exchange.WebServices.Data.Appointment(new Microsoft.Exchange.WebServices.Data.ExchangeService { Url = new Uri("https://localhost/EWS/Exchange.asmx"),
+                ImpersonatedUserId = new Microsoft.Exchange.WebServices.Data.ImpersonatedUserId(Microsoft.Exchange.WebServices.Data.ConnectingIdType.SmtpAddress, "ann@school.example") })
+                { Subject = "Staff meeting", Start = new DateTime(2026, 9, 7, 10, 0, 0), End = new DateTime(2026, 9, 7, 11, 0, 0) };
+            meeting.Save(Microsoft.Exchange.WebServices.Data.SendInvitationsMode.SendToNone);
             RunCreateRoute();
             string newXml = Write("new.xml", SimsAllStaff.Replace("<CellRow> </CellRow>", "<CellRow>9C/Sc S1</CellRow>").Replace("10A/Ma M1", "10A/Fr M7").Replace("11B/Ma M2", " "));
             ACalData.MMCDataset = new ACalMcmDataset();
@@ -325,7 +330,7 @@ namespace WinFormLib.Tests
                 foreach (var st in ACalData.MMCDataset.Staff) st.Selected = true;
                 for (int i = 0; i < 5; i++) Next(f);
             });
-            Assert.Equal(new[] { "P1: 10A/Fr@2026-09-07T09:00", "P1: 10A/Fr@2026-09-14T09:00" }, Calendar("ann").Select(a => a.Split('|')[0]));
+            Assert.Equal(new[] { "P1: 10A/Fr@2026-09-07T09:00", "P1: 10A/Fr@2026-09-14T09:00", "Staff meeting@2026-09-07T10:00" }, Calendar("ann").Select(a => a.Split('|')[0]));
             Assert.Equal(new[] { "P1: 9C/En@2026-09-07T09:00", "P1: 9C/En@2026-09-14T09:00", "P2: 9C/Sc@2026-09-07T10:00", "P2: 9C/Sc@2026-09-14T10:00" }, Calendar("bob").Select(a => a.Split('|')[0]));
             Assert.Equal("Changed,Deleted,Created,Created", string.Join(",", ACalData.MMCDataset.Timetable.Select(r => r.UpdateAction)));
         }

@@ -107,6 +107,34 @@ namespace WinFormLib.Tests
         }
 
         [Fact]
+        public void TwoLessonsSelectedApartMovedOnLeaveTheLessonBetweenThemAsItWas()
+        {
+            // Another class than the other tests', so a class name left from an earlier run cannot pass for it.
+            var first = Lesson(0, "P1: Biology - Cells", "Cells notes", "Biology");
+            Lesson(1, "P2: Biology - Genes", "Genes notes", "Biology");
+            Lesson(2, "P1: Biology - Plants", "Plants notes", "Biology");
+            Lesson(3, "P3: Biology", "", "Biology");
+            Lesson(4, "P1: Biology", "", "Biology");
+            app.ActiveExplorer().AddToSelection(first);
+
+            Assert.Empty(Run(Reschedule.PrepareAndShowform));
+            var frm = Application.OpenForms.OfType<frmReschedule>().Single();
+            var grid = Find<DataGridView>(frm, "apptsToRescheduleDataGridView");
+            grid.ClearSelection();
+            grid.Rows[0].Selected = true;
+            grid.Rows[2].Selected = true; // row 1, between them, is not selected
+            grid.Rows[3].Selected = true; // the first click of the double-click changes the selection
+            typeof(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic | BindingFlags.Instance)
+                .Invoke(grid, new object[] { new DataGridViewCellEventArgs(0, 3) });
+            Find<Button>(frm, "btnSave").PerformClick();
+
+            var lessons = new Outlook.Application().Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderCalendar).Items
+                .Cast<Outlook.AppointmentItem>().OrderBy(a => a.Start).Select(a => a.Subject + " | " + a.Body);
+            Assert.Equal(new[] { "P1: Biology | ", "P2: Biology - Genes | Genes notes", "P1: Biology | ",
+                "P3: Biology - Cells | Cells notes", "P1: Biology - Plants | Plants notes" }, lessons);
+        }
+
+        [Fact]
         public void LessonWithNoContentIsNotRescheduled()
         {
             // Another class than the other tests', so a class name left from an earlier run cannot pass for it.
