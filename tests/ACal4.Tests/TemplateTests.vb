@@ -103,7 +103,7 @@ Public Class TemplateTests
         Dim monday = AddTemplate("Maths Monday", "Maths", Nothing, "Monday maths plan")
         AddTemplate("Maths lab", "Maths", "LAB", "Lab safety checklist")
         AddTemplate("English", "English", "", "Reading plan")
-        ' Days set through Template options, on a template made without the Days property.
+        ' Days set through Template options, on a template made without the Days and IfSubjectIncludes properties.
         fx.Open(monday, Sub() ACalHost.AddinStart.Click(fx.Addin, "AdxRibbonButtonTemplateOptions"),
                 Sub(f)
                     If Not TypeOf f Is ACal4.frmTemplateOptions Then Return
@@ -117,15 +117,22 @@ Public Class TemplateTests
         Assert.Equal("", Opened("P3: Maths", #1/15/2025 9:00 AM#, "Maths"))
         Assert.Equal("Reading plan", Opened("P4: English", #1/15/2025 10:00 AM#, "Drama, English 24"))
         Dim listed As New List(Of String)
-        Assert.Equal("Lab safety checklist", Opened("P5: Maths lab", #1/20/2025 9:00 AM#, "Maths", "Maths lab", listed))
+        ' The template chosen for the first category is the only one: English's is not added after it.
+        Assert.Equal("Lab safety checklist", Opened("P5: Maths lab", #1/20/2025 9:00 AM#, "Maths, English", "Maths lab", listed))
         Assert.Equal({"Maths Monday", "Maths lab"}, listed.OrderBy(Function(s) s, StringComparer.Ordinal))
+        ' Two digits inside a category are no year suffix: "Room 12 Lab" fits its own template only.
+        AddTemplate("Lab rules", "Room 12 Lab", "", "Goggles on")
+        AddTemplate("Office rota", "Room 12 Office", "", "Office rota")
+        Assert.Equal("Goggles on", Opened("P6: Chemistry", #1/21/2025 9:00 AM#, "Room 12 Lab"))
     End Sub
 
     Private Function AddTemplate(subject As String, category As String, subjectFilter As String, body As String) As Outlook.AppointmentItem
         Dim t As Outlook.AppointmentItem = fx.TemplateFolder().Items.Add("IPM.Appointment.Template")
         t.Subject = subject : t.Categories = category : t.Body = body : t.AllDayEvent = True
-        t.UserProperties.Add("IfSubjectIncludes", Outlook.OlUserPropertyType.olText).Value = If(subjectFilter, "")
-        If subjectFilter IsNot Nothing Then t.UserProperties.Add("Days", Outlook.OlUserPropertyType.olText)
+        If subjectFilter IsNot Nothing Then
+            t.UserProperties.Add("IfSubjectIncludes", Outlook.OlUserPropertyType.olText).Value = subjectFilter
+            t.UserProperties.Add("Days", Outlook.OlUserPropertyType.olText)
+        End If
         t.Save()
         Return t
     End Function

@@ -130,4 +130,21 @@ Public Class ViewTests
         Assert.False(boxes.Visible)
         Assert.Equal(all, Rows())
     End Sub
+
+    <Fact>
+    Public Sub DoubleClickingARowWithoutATimeDoesNothing()
+        ' A row of the saved term view data that has no time, as a file cut short leaves it.
+        ACalData.DummyData.ReadDummyDataFromXML()
+        Dim r = ACalData.DummyData.Appointments.NewAppointmentsRow()
+        r.Term = "T2" : r.Subject = "P9: " : r.EntryID = ""
+        ACalData.DummyData.Appointments.AddAppointmentsRow(r)
+        ACalData.DummyData.SaveDummyDataToXML()
+        Click("AdxRibbonButtonTimetable2")
+        Dim grid = Field(Of DataGridView)("appointmentsDataGridView")
+        Dim row = grid.Rows.Cast(Of DataGridViewRow)().Single(Function(x) x.Cells("dateAndTimeTextBoxColumn").Value Is DBNull.Value).Index
+
+        Dim said = AddinOnStandIn.RunAnswering(Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", Any).Invoke(grid, {New DataGridViewCellEventArgs(0, row)}), Function(s) DialogResult.No)
+
+        Assert.Empty(said) ' no "New appointment?" question and no error box
+    End Sub
 End Class

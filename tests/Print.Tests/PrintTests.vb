@@ -117,11 +117,14 @@ Public Class PrintTests
 
     <Fact>
     Public Sub WeekPreviewRunsFromTheYearsWeekStartDay()
-        Dim ds = Preview(New Date(2026, 9, 9), Sub(p) p.ShowPrintWeekPreview()) ' a Wednesday
+        ' A Wednesday, and the Sunday ending the same Monday-to-Sunday week.
+        For Each selected In {New Date(2026, 9, 9), New Date(2026, 9, 13)}
+            Dim ds = Preview(selected, Sub(p) p.ShowPrintWeekPreview())
 
-        Assert.Equal({"20260907", "20260908", "20260909", "20260910", "20260911", "20260912", "20260913"},
-                     ds.PrintData.Select(Function(r) r._Date).ToArray)
-        Assert.All(ds.PrintData, Sub(r) Assert.Equal(New Date(2026, 9, 7), r.WeekStartDate))
+            Assert.Equal({"20260907", "20260908", "20260909", "20260910", "20260911", "20260912", "20260913"},
+                         ds.PrintData.Select(Function(r) r._Date).ToArray)
+            Assert.All(ds.PrintData, Sub(r) Assert.Equal(New Date(2026, 9, 7), r.WeekStartDate))
+        Next
     End Sub
 
     <Fact>
