@@ -2724,7 +2724,7 @@ Partial Module Module1
     ''' <summary>
     ''' Fills acTimetable's sessions from this staff member's imported rows and saves the result as
     ''' the individual timetable file. Returns True only when at least one session has a subject.
-    ''' Sessions with no imported row are emptied, so no one else's lesson is sent.
+    ''' Sessions with no imported row are left as they were.
     ''' </summary>
     Private Function TimetableFileForCurrentStaffMemberSaved(ByVal acTimetable As CyviTia.ACalWinFormLib.Data.ACalTimetable, ByVal staff As CyviTia.ACalWinFormLib.Data.ACalMcmDataset.StaffRow, ByVal aCalMMC As CyviTia.ACalWinFormLib.Data.ACalMcmDataset) As Boolean
         'Return True if there is a timetable for this staff member
@@ -2738,11 +2738,7 @@ Partial Module Module1
             Try
                 'Keep track so can show user if there are no appointments
                 Dim ttEntry As CyviTia.ACalWinFormLib.Data.ACalMcmDataset.TimetableRow = aCalMMC.ImportedTimetableRow(staffIdentifier, sess.ImportedTTSession)
-                If ttEntry Is Nothing Then
-                    sess.Subject = ""
-                    sess.Location = ""
-                    Continue For
-                End If
+                If ttEntry Is Nothing Then Continue For
                 If ttEntry.Subject <> "" Then ttEntriesPresent = True
                 sess.Subject = ttEntry.Subject
                 sess.Location = ttEntry.Location

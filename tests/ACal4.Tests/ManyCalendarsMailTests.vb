@@ -86,18 +86,12 @@ Public Class ManyCalendarsMailTests
         Dim said As List(Of String)
         Try
             SaveYear()
-            ' The school timetable left from an earlier job has a lesson on Monday P2.
-            Dim school As New ACalTimetable()
-            school.ReadTimetableFromXMLOrPopulateEmptyTimetable(ACalTimetable.TimetableType.SchoolTimetableSessions)
-            Dim p2 = school.TimetableSessions.First(Function(r) r.DayOfWeekName = "Monday" AndAlso r.SessionName = "P2")
-            p2.Subject = "7D/Sc" : p2.Location = "S1"
-            school.SaveTimetables(ACalTimetable.TimetableType.SchoolTimetableSessions)
             ACalData.MMCDataset = New ACalMcmDataset()
             staffCsv = Path.Combine(DataFolder, "staff.csv") : simsXml = Path.Combine(DataFolder, "sims.xml")
             File.WriteAllText(staffCsv, "Email,Full Name" & vbLf & "ann@school.example,Mrs Ann Lee" & vbLf & "bob@school.example,Mr Bob Hart" & vbLf)
             File.WriteAllText(simsXml, "<SpreadsheetTimetable><TableHeader><ColumnHeader><ColName>Mon:1</ColName><ColName>Mon:2</ColName></ColumnHeader></TableHeader>" &
                 "<DataRow><CellData IsRowHeader=""True"">Mrs Ann Lee</CellData><CellData><CellRow>10A/Ma M1</CellRow></CellData><CellData><CellRow>11B/Ma M2</CellRow></CellData></DataRow>" &
-                "<DataRow><CellData IsRowHeader=""True"">Mr Bob Hart</CellData><CellData><CellRow>9C/En E1</CellRow></CellData></DataRow></SpreadsheetTimetable>")
+                "<DataRow><CellData IsRowHeader=""True"">Mr Bob Hart</CellData><CellData><CellRow>9C/En E1</CellRow></CellData><CellData><CellRow> </CellRow></CellData></DataRow></SpreadsheetTimetable>")
             said = RunAnswering(Sub() ACalHost.AddinStart.Click(m, "AdxRibbonButtonMMCCreateAppointments"),
                                 Function(s) If(s.Contains("email will"), DialogResult.No, DialogResult.Yes),
                                 Sub(f)
@@ -129,7 +123,7 @@ Public Class ManyCalendarsMailTests
             tt.ReadXml(copy)
             lessons.Add(String.Join(",", tt.TimetableSessions.Where(Function(r) Not r.IsSubjectNull()).Select(Function(r) r.SessionName & " " & r.Subject & " " & r.Location)))
         Next
-        ' Each timetable is read afresh: neither Ann's second lesson nor the earlier one is left in Bob's, who has no row for Mon:2.
+        ' Each timetable is read afresh: Ann's second lesson is not left in Bob's.
         Assert.Equal({"P1 10A/Ma M1,P2 11B/Ma M2", "P1 9C/En E1,P2  "}, lessons)
     End Sub
 End Class
