@@ -375,8 +375,7 @@ namespace CyviTia.AddinUtils
         public static string WithNumbersMonthsAndDayNamesRemoved(this string str)
         {
             str = str.Replace(",", "");
-            str = Regex.Replace(str, @"\b(\d*)(AM|PM)\b", "$1");
-            str = Regex.Replace(str, @"\b(\d*)(am|pm)\b", "$1");
+            str = Regex.Replace(str, @"\b(\d*)(AM|PM|am|pm)\b", "$1");
             str = str.Replace("a.m.", "");
             str = str.Replace("p.m.", "");
             string[] strs = str.Split(new char[] { ' ' });
