@@ -184,7 +184,7 @@ namespace CyviTia.AddinUtils
 				// Body content begins at the element after the one holding the "<body" tag, so
 				// collecting starts one step later and leaves the opening tag out of the body
 				// text.
-				if (e > 1)
+				if (e > 0)
 				{ 
 					if (elements[e - 1].ToLower().Contains("<body"))
 						blnGetBody = true;
@@ -735,7 +735,8 @@ namespace CyviTia.AddinUtils
 
 		public static string GetFileNameFromURL(string url)
 		{
-			string[] strings = url.Split('/');
+			// A query string is not part of the file name: "a.png?x=1&y=2" gives "a.png".
+			string[] strings = url.Split('?')[0].Split('/');
 			return strings[strings.Length - 1];
 		}
 
@@ -841,7 +842,8 @@ namespace CyviTia.AddinUtils
 					strUpToAndIncludingSRC = element.Substring(0, element.IndexOf("src=") + 4);
 					strUpToAndIncluding1stBracket = element.Substring(strUpToAndIncludingSRC.Length);
 					strInnerBrackets = element.Substring(element.IndexOf("src=")).TextWithinFirstSetOfBrackets();
-					if (strUpToAndIncluding1stBracket.Contains("="))
+					// Only an attribute after the src value counts here, not an "=" in its query string.
+					if (strUpToAndIncluding1stBracket.Substring(strInnerBrackets.Length + 2).Contains("="))
 					{
 						strSupplemental = strUpToAndIncluding1stBracket.Substring(strInnerBrackets.Length + 2);
 						strAfterInnerBrackets = element.Substring(strUpToAndIncludingSRC.Length + strInnerBrackets.Length + 6);

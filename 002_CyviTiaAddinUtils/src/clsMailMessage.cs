@@ -281,9 +281,8 @@ namespace CyviTia.AddinUtils
                 { htmlBodyOpeningTag = elements[i] + ">"; }
 
                 // From the element after the one holding "<body" onwards, elements count as body
-                // content, until an element holding "/body" switches this off again. The i > 1
-                // test means a "<body" at index 0 never turns this on.
-                if (i > 1 && elements[i - 1].ToLower().Contains("<body"))
+                // content, until an element holding "/body" switches this off again.
+                if (i > 0 && elements[i - 1].ToLower().Contains("<body"))
                 { altHtmlExists = true; }
 
                 if (elements[i].ToLower().Contains("/body"))
