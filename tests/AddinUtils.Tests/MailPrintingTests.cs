@@ -1,5 +1,6 @@
 using System;
 using System.Data;
+using System.IO;
 using System.Linq;
 using System.Windows.Forms;
 using CyviTia.AddinUtils;
@@ -124,6 +125,45 @@ namespace AddinUtils.Tests
             Assert.Equal(printed, mail.HTMLBody);
             pj1.CleanUp();
             Assert.Equal(original, mail.HTMLBody);
+        }
+
+        [Fact]
+        public void AMailThatBeginsAtItsBodyTagKeepsItsTextInPfTAndPJ1()
+        {
+            const string body = "<body><p>Yes, Friday suits.</p></body>";
+            Assert.Contains("Yes, Friday suits.", HTMLMessageSplitter.MessageBodies(body, HTMLMessageSplitter.SplitMethod.ByText)[0]);
+
+            var outlook = new Outlook.Application();
+            Info.OutlookApplication = outlook;
+            var pj1 = new clsMailMessage(SelectedMail(outlook, body), true, "Printed by PJ1", false, clsMailMessage.Mode.PrintJust1);
+            pj1.TrimMessageForPrintJust1();
+            Assert.Contains("Yes, Friday suits.", pj1.PrintJust1(true, 1));
+            pj1.CleanUp();
+        }
+
+        [Fact]
+        public void ARemoteImageWithAQueryStringIsSavedUnderItsNameAndLinkedInTheMessage()
+        {
+            string url = HTMLMessageSplitter.GetUrlFromElement("<img src=\"https://cdn.example/map.png?w=120&amp;h=40\"");
+            Assert.Equal("map.png", HTMLMessageSplitter.GetFileNameFromURL(url));
+
+            // Downloaded before, so the saved file is reused and no network is needed. An error dialog is closed and noted.
+            var outlook = new Outlook.Application();
+            Info.OutlookApplication = outlook;
+            Outlook.MailItem mail = SelectedMail(outlook, "<html><body><p>Here is the map.<img alt=\"Map\" src=\"" + url.Replace("&", "&amp;") + "\"></p></body></html>");
+            File.WriteAllText(Locations.CorrespondencePathWith_FileSubFolder(mail.SentOn.Ticks.ToString()) + "\\map.png", "png");
+            string dialog = null;
+            var timer = new Timer { Interval = 200 };
+            timer.Tick += (s, e) => { foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList()) { dialog = f.Text; f.Close(); } };
+            timer.Start();
+            PfTOptions.ShowEmbeddedImages = true;
+            SelectedCorrespondence.LoadSelectedEmails = true;
+            Assert.True(SelectedCorrespondence.Process(new Label(), HTMLMessageSplitter.SplitMethod.ByText));
+            timer.Stop();
+
+            Assert.Null(dialog);
+            string body = SelectedCorrespondence.dsCorrespondence.SortedMessagesDataView().Cast<DataRowView>().Single()["HTMLBody"].ToString();
+            Assert.Contains("map.png'", body);
         }
 
         [Theory]
